@@ -1,0 +1,2 @@
+Partial Class ELRITROOtherConstantsPlus
+End Class

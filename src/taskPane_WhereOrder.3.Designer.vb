@@ -1,0 +1,4 @@
+Partial Class taskPane_WhereOrder
+    Inherits System.Windows.Forms.UserControl
+
+End Class
