@@ -384,7 +384,7 @@ Partial Public Class RibTitaniumGP
     ''' Change Company
     ''' </summary>
     Private Sub rbBtn_LG_ChangeCompany_Click(sender As System.Object, e As Microsoft.Office.Tools.Ribbon.RibbonControlEventArgs) Handles rbBtn_LG_ChangeCompany.Click
-        TGPLogin(TGP_GlobalUserID, True)
+        ELRITROLogin(TGP_GlobalUserID, True)
         rb_GP_btnLogin.Label = "Logged as: " & TGP_GlobalIntercompanyID & " (" & TGP_GlobalUserID & ")"
     End Sub
 

@@ -117,8 +117,8 @@ Partial Public Class RibTitaniumGP
                     nextRow.Item("Action") = "UpdateLine"
                 End If
                 For Each colCtr As Data.DataColumn In headerDT.Columns
-                    If DetailDT1.Columns.Contains(colCtr.ColumnName.ToString.Replace("PODET1", "")) Then nextRow.Item(colCtr.ColumnName.ToString) = DetailDT1(RowCtr).Item(colCtr.ColumnName.ToString.Replace("PODET1", ""))
-                    If DetailDT2.Columns.Contains(colCtr.ColumnName.ToString.Replace("PODET2", "")) Then nextRow.Item(colCtr.ColumnName.ToString) = DetailDT2(RowCtr).Item(colCtr.ColumnName.ToString.Replace("PODET2", ""))
+                    If DetailDT1.Columns.Contains(colCtr.ColumnName.ToString.Replace("PODET1", "")) Then nextRow.Item(colCtr.ColumnName.ToString) = DetailDT1.Rows(RowCtr).Item(colCtr.ColumnName.ToString.Replace("PODET1", ""))
+                    If DetailDT2.Columns.Contains(colCtr.ColumnName.ToString.Replace("PODET2", "")) Then nextRow.Item(colCtr.ColumnName.ToString) = DetailDT2.Rows(RowCtr).Item(colCtr.ColumnName.ToString.Replace("PODET2", ""))
                 Next
             Next
 

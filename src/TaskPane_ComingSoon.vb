@@ -4,7 +4,7 @@ Public Class TaskPane_ComingSoon
 
     Private Sub BtnOpenInBrowser_Click(sender As System.Object, e As System.EventArgs) Handles btnOpenInBrowser.Click
         Process.Start(wbComingSoon.Source.ToString())
-        LanviTix.utaskCustomPaneComingSoon.Visible = False
+        TitaniumGP.utaskCustomPaneComingSoon.Visible = False
 
     End Sub
 

@@ -65,6 +65,26 @@ Public Class TaskPane_CopyPaste
         HighlightRange(Chk_CP_HighlightRange.Checked)
     End Sub
 
+    Private Sub TaskPane_CopyPaste_Load(sender As Object, e As EventArgs)
+        Throw New NotImplementedException("[paste]")
+    End Sub
+
+    Private Sub TaskPane_CopyPaste_Leave(sender As Object, e As EventArgs)
+        Throw New NotImplementedException("[paste]")
+    End Sub
+
+    Private Sub TaskPane_CopyPaste_Disposed(sender As Object, e As EventArgs)
+        Throw New NotImplementedException("[paste]")
+    End Sub
+
+    Private Sub TaskPane_CopyPaste_HandleDestroyed(sender As Object, e As EventArgs)
+        Throw New NotImplementedException("[paste]")
+    End Sub
+
+    Private Sub TaskPane_CopyPaste_VisibleChanged(sender As Object, e As EventArgs)
+        Throw New NotImplementedException("[paste]")
+    End Sub
+
     Private Sub ActiveWorksheet_SelectionChange(chRange As Excel.Range)
         HighlightRange(Chk_CP_HighlightRange.Checked)
         BorderforRange(Chk_CP_BorderinRange.Checked)

@@ -4,7 +4,7 @@ Public Class TaskPane_WksProperties
 
         ' Load fires only the first time the control is shown, so re-showing a hidden pane does
         ' not set "ON" again.
-        Call ELRITROFunctions.AddModCustomProperties("INT_WorksheetProperties", "ON")
+        Call TGPFunctions.AddModCustomProperties("INT_WorksheetProperties", "ON")
 
     End Sub
 
@@ -14,14 +14,14 @@ Public Class TaskPane_WksProperties
 
     Private Sub BtnRefreshProperties_Click(sender As Object, e As EventArgs) Handles BtnRefreshProperties.Click
 
-        Call ELRITROFunctions.ShowELRITROWorksheetProperties()
+        Call TGPFunctions.ShowTGPWorksheetProperties()
 
     End Sub
 
     Private Sub TaskPane_WksProperties_Disposed(sender As Object, e As EventArgs) Handles MyBase.Disposed
 
         ' Only disposal sets "OFF"; hiding the pane leaves the flag "ON".
-        Call ELRITROFunctions.AddModCustomProperties("INT_WorksheetProperties", "OFF")
+        Call TGPFunctions.AddModCustomProperties("INT_WorksheetProperties", "OFF")
 
     End Sub
 

@@ -12,7 +12,7 @@ Public Class TitaniumGP
     Friend Shared TGPNumberDecimalSeparator As String
     Friend Shared TGPDateFormat As String
     Friend Shared TGPVerify_Table As DataTable
-    Friend Shared advMessageFrm As frmMessage
+    Friend Shared advMessageFrm As frmInputMessage
     Friend Shared fLogin As frmLogin
     Friend Shared advLogRowID As String
     Public Const tgpDisabledMsg As String = "TGP+ is disabled, please visit/contact: " & vbCrLf & vbCrLf & "www.vendor.example, 555-0100 or sales@vendor.example to purchase"
@@ -23,11 +23,15 @@ Public Class TitaniumGP
     Friend Shared uTaskPaneScrollRecords As TaskPane_ScrollRecords
     Friend Shared uTaskPaneSmarterList As TaskPane_SmarterList
     Friend Shared uTaskPaneWhereOrder As taskPane_WhereOrder
-    Friend Shared uTaskPaneSSRS As TaskPane_SmarterList
+    Friend Shared uTaskPaneSSRS As TaskPane_SSRS
     Friend Shared uTaskPaneWKSProperties As TaskPane_WksProperties
     Friend Shared uTaskPaneComingSoon As TaskPane_ComingSoon
-    Friend Shared uTaskPaneReports As taskPane_Reports
+    Friend Shared uTaskPaneReports As TaskPane_SSRS
     Friend Shared uTaskPaneVerify As taskPane_Verify
+    Friend Shared uTaskPaneCustomSmarterList As Microsoft.Office.Tools.CustomTaskPane
+    Friend Shared uTaskPaneCustomCopyPaste As Microsoft.Office.Tools.CustomTaskPane
+    Friend Shared utaskCustomPaneComingSoon As Microsoft.Office.Tools.CustomTaskPane
+    Friend Shared uCurrentSQLName As String = ""
     Friend Shared TGPLastRangeHighlighted As Microsoft.Office.Interop.Excel.Range
     Friend Shared selectedPasteRange As Microsoft.Office.Interop.Excel.Range
 
@@ -782,7 +786,7 @@ Public Class TitaniumGP
     End Sub
 
     ''' <summary>
-    ''' Shows the shared frmMessage modally and returns its result, or DialogResult.None if anything
+    ''' Shows the shared frmInputMessage modally and returns its result, or DialogResult.None if anything
     ''' throws.
     ''' </summary>
     Friend Shared Function AdvMessage(Message As String, caption As String, Optional MsgButton As Integer = 0, Optional MsgIcon As Integer = 0, Optional errImage As String = "", Optional ByVal StatusColor As Color = Nothing, Optional ByVal Size As String = "Normal") As DialogResult
@@ -791,8 +795,8 @@ Public Class TitaniumGP
             ' One form instance is reused between calls and rebuilt only when it is missing or
             ' disposed. Because of that, a height or width set by a "Small" or "Large" call stays
             ' in place for later "Normal" calls on the same instance.
-            If advMessageFrm Is Nothing Then advMessageFrm = New frmMessage
-            If advMessageFrm.IsDisposed Then advMessageFrm = New frmMessage
+            If advMessageFrm Is Nothing Then advMessageFrm = New frmInputMessage
+            If advMessageFrm.IsDisposed Then advMessageFrm = New frmInputMessage
             ' Comparing a Color parameter with Nothing tests for the default Color value, so both
             ' an omitted argument and Color.Empty give a transparent status.
             If StatusColor = Nothing Then
@@ -874,6 +878,15 @@ Public Class TitaniumGP
         TheButton = 16
         GPResources = 17
         MibeLor = 18
+    End Enum
+
+    Public Enum ELRITROMsgDefaultButton As Integer
+        Button1 = 0
+    End Enum
+
+    Public Enum ELRITROMsgIcon As Integer
+        OK = 0
+        Critical = 1
     End Enum
 
 

@@ -161,7 +161,7 @@ Partial Class frmFindLicense
         '
         Me.AutoScaleDimensions = New System.Drawing.SizeF(6.0!, 13.0!)
         Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
-        Me.BackgroundImage = My.Resources.Resources.ELRITRO_Backgrnd
+        Me.BackgroundImage = My.Resources.Resources.TGP_Backgrnd
         Me.BackgroundImageLayout = System.Windows.Forms.ImageLayout.Stretch
         Me.ClientSize = New System.Drawing.Size(1010, 574)
         Me.Controls.Add(Me.btnGetTrialCode)

@@ -57,18 +57,18 @@ Public Class frmFindLicense
 
 
         If (Me.txtName.Text.ToString.Trim = "") Then
-            localUserName = ELRITRO_GlobalUserName
+            localUserName = TGP_GlobalUserName
         Else
             localUserName = Me.txtName.Text.ToString.Trim
         End If
 
         If (Me.txtEmail.Text.ToString.Trim = "") Then
-            localUserEmail = ELRITRO_GlobalUserEmail
+            localUserEmail = TGP_GlobalUserEmail
         Else
             localUserEmail = Me.txtEmail.Text.ToString.Trim
         End If
 
-        strMibeLorRegistration = ELRITROFunctions.RegisterAtLanviTix(localUserName, "", localUserEmail, strELRITROInstruct)
+        strMibeLorRegistration = TGPFunctions.RegisterAtLanviTix(localUserName, "", localUserEmail, strELRITROInstruct)
 
         If strMibeLorRegistration Is Nothing Then
             Return
@@ -107,8 +107,8 @@ Public Class frmFindLicense
 
             Me.txtName.Text = GetSetting("ELRITRO+", "Registration", "UserName", "")
             Me.txtEmail.Text = GetSetting("ELRITRO+", "Registration", "UserEmail", "")
-            ELRITRO_GlobalUserName = Me.txtName.Text.Trim
-            ELRITRO_GlobalUserEmail = Me.txtEmail.Text.Trim
+            TGP_GlobalUserName = Me.txtName.Text.Trim
+            TGP_GlobalUserEmail = Me.txtEmail.Text.Trim
 
 
             If (Not RegKey Is Nothing) Then
@@ -118,16 +118,16 @@ Public Class frmFindLicense
                 strValue = RegKey.GetValue("ADUserDisplayName")?.ToString
                 If Not strValue Is Nothing Then
                     Me.txtName.Text = strValue
-                    If ELRITRO_GlobalUserName.Trim = "" Then
-                        ELRITRO_GlobalUserName = strValue
+                    If TGP_GlobalUserName.Trim = "" Then
+                        TGP_GlobalUserName = strValue
                     End If
                 End If
 
                 strValue = RegKey.GetValue("ADUserName")?.ToString
                 If Not strValue Is Nothing Then
                     Me.txtEmail.Text = strValue
-                    If ELRITRO_GlobalUserEmail.Trim = "" Then
-                        ELRITRO_GlobalUserEmail = strValue
+                    If TGP_GlobalUserEmail.Trim = "" Then
+                        TGP_GlobalUserEmail = strValue
                     End If
                 End If
 
@@ -196,7 +196,7 @@ Public Class frmFindLicense
 
             Dim strLicCode As String
 
-            strLicCode = ELRITROLicense.GenerateNewLicense("14DayEvalLicense", ELRITRO_GlobalUserID)
+            strLicCode = ELRITROLicense.GenerateNewLicense("14DayEvalLicense", TGP_GlobalUserID)
             If ELRITROLicense.IsGoodELRITROLicense(strLicCode) Then
                 LicenseReceived = True
                 ELRITROLicense.ValidateLicense()
@@ -239,16 +239,16 @@ Public Class frmFindLicense
                 [
                     {
                         ""ActivationCode"": """ & strPayload & """,
-                        ""SiteName"": """ & ELRITRO_GlobalSiteName & " "",
-                        ""SiteID"": """ & ELRITRO_GlobalAccountNumber & " "",
-                        ""LicenseSingleUserID"": """ & ELRITRO_GlobalUserID & """,
-                        ""Users"": """ & ELRITRO_GlobalNumberOfUsers & """,
+                        ""SiteName"": """ & TGP_GlobalSiteName & " "",
+                        ""SiteID"": """ & TGP_GlobalAccountNumber & " "",
+                        ""LicenseSingleUserID"": """ & TGP_GlobalUserID & """,
+                        ""Users"": """ & TGP_GlobalNumberOfUsers & """,
                         ""GPVer"": """ & DynamicsGPVersion & " "",
-                        ""SQLVer"": """ & ELRITRO_GlobalSQLServerVersion & """,
-                        ""TPGVer"": """ & ELRITRO_GlobalELRITROVersion & """,
-                        ""City"": """ & ELRITRO_GlobalCompanyCity & """,
-                        ""State"": """ & ELRITRO_GlobalCompanyState & """,
-                        ""FirstDate"": """ & ELRITRO_GlobalCompanyFirstDate & " "",
+                        ""SQLVer"": """ & TGP_GlobalSQLServerVersion & """,
+                        ""TPGVer"": """ & TGP_GlobalTGPVersion & """,
+                        ""City"": """ & TGP_GlobalCompanyCity & """,
+                        ""State"": """ & TGP_GlobalCompanyState & """,
+                        ""FirstDate"": """ & TGP_GlobalCompanyFirstDate & " "",
                         ""Email"": """ & Me.txtEmail.Text & " "",
                         ""UserName"": """ & Me.txtName.Text & """
                     }
@@ -288,7 +288,7 @@ Public Class frmFindLicense
                     AdvMessage("This code has already been used", "ELRITRO+ Activation", 0, 0, "", Color.LightGoldenrodYellow, "Normal")
                 Case "FOUND", "INPROCESS"
 
-                    responseBody = ELRITROLicense.GenerateNewLicense(strLL, ELRITRO_GlobalUserID)
+                    responseBody = ELRITROLicense.GenerateNewLicense(strLL, TGP_GlobalUserID)
                     If ELRITROLicense.IsGoodELRITROLicense(responseBody) Then
                         LicenseReceived = True
                         ELRITROLicense.ValidateLicense()

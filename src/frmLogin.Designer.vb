@@ -190,7 +190,7 @@ Partial Class frmLogin
         'PictureBox1
         '
         Me.PictureBox1.BackColor = System.Drawing.Color.FromArgb(CType(CType(252, Byte), Integer), CType(CType(252, Byte), Integer), CType(CType(252, Byte), Integer))
-        Me.PictureBox1.Image = Global.MibeLor.My.Resources.Resources.ELRITRO_Animation
+        Me.PictureBox1.Image = Global.MibeLor.My.Resources.Resources.TGP_Animation
         Me.PictureBox1.Location = New System.Drawing.Point(0, 0)
         Me.PictureBox1.Name = "PictureBox1"
         Me.PictureBox1.Size = New System.Drawing.Size(184, 140)

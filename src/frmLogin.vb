@@ -85,11 +85,11 @@ Public Class frmLogin
                 sConn.Close()
             End If
 
-            tsVersion.Text = "ELRITRO+ Version: " & Assembly.GetExecutingAssembly().GetName().Version.ToString & " " & ELRITRO_GlobalSiteName
+            tsVersion.Text = "ELRITRO+ Version: " & Assembly.GetExecutingAssembly().GetName().Version.ToString & " " & TGP_GlobalSiteName
             CloseAllPanes()
             DisableMibeLorSecurity()
 
-            LanviTix.Activated = False
+            TitaniumGP.Activated = False
             '-------------------------Connect-----------------------
             Call ConnectToSQLtoVerifyCredentials()
         Catch ex As Exception
@@ -104,18 +104,18 @@ Public Class frmLogin
             sSelectedDSN = Me.cmbServer.SelectedItem.ToString
 
             '-- V5.0.4  Find the Server and DATABASE NAME
-            Call GetServerfromODBC(ELRITRO_GlobalSQLDataSourceName)
-            ELRITRO_GlobalSQLDataSourceName = Me.cmbServer.SelectedItem.ToString()
-            ELRITRO_GlobalSQLServer = GetServerfromODBC(ELRITRO_GlobalSQLDataSourceName)
-            ELRITRO_GlobalUserID = txtUserName.Text.Trim
-            ELRITRO_GlobalSQLPassword = txtPassword.Text.Trim
-            ELRITROSystemDatabase = GetDatabasefromODBC(Me.cmbServer.SelectedItem.ToString()).Trim
+            Call GetServerfromODBC(TGP_GlobalSQLDataSourceName)
+            TGP_GlobalSQLDataSourceName = Me.cmbServer.SelectedItem.ToString()
+            TGP_GlobalSQLServer = GetServerfromODBC(TGP_GlobalSQLDataSourceName)
+            TGP_GlobalUserID = txtUserName.Text.Trim
+            TGP_GlobalSQLPassword = txtPassword.Text.Trim
+            TGPSystemDatabase = GetDatabasefromODBC(Me.cmbServer.SelectedItem.ToString()).Trim
 
             tsErrorLogin.Text = ""
             tsErrorLogin.ForeColor = Color.Green
             '------------- Opens initial connection to GP System --------------
             Call SConnOpen(True)
-            ELRITROOpenSqlTimeOut = 15
+            TGPOpenSqlTimeOut = 15
             If (sConnSysDB.State = ConnectionState.Open) Then
                 Dim cmdSysDB As New SqlCommand
                 cmdSysDB.Connection = sConnSysDB
@@ -135,12 +135,12 @@ Public Class frmLogin
                         EXEC sp_sqlexec @sSQL  "
 
                 cmdSysDB.CommandText = sCommand
-                cmdSysDB.Parameters.AddWithValue("@SystemDatabase", If(LanviTix.ELRITROSystemDatabase, ""))
+                cmdSysDB.Parameters.AddWithValue("@SystemDatabase", If(TitaniumGP.TGPSystemDatabase, ""))
                 Dim readerSysDB As SqlDataReader = cmdSysDB.ExecuteReader
                 cmbCompany.Items.Clear()
 
                 If readerSysDB.Read Then
-                    ELRITROSystemDatabase = readerSysDB.Item(0).ToString.Trim
+                    TGPSystemDatabase = readerSysDB.Item(0).ToString.Trim
                 End If
                 readerSysDB.Close()
                 readerSysDB = Nothing
@@ -148,7 +148,7 @@ Public Class frmLogin
 
                 If ActivityTable("Check", True) Then 'See if the username is already in the ActivityTable
                     'User is indeed in the table, therefore already running.............
-                    If AdvMessage("User '" & ELRITRO_GlobalUserID & "' already logged in, do you want to close the other session?", "Duplicate Session", ELRITROMsgDefaultButton.Button1, ELRITROMsgIcon.Critical, "", Color.Red, "Normal") = DialogResult.OK Then
+                    If AdvMessage("User '" & TGP_GlobalUserID & "' already logged in, do you want to close the other session?", "Duplicate Session", ELRITROMsgDefaultButton.Button1, ELRITROMsgIcon.Critical, "", Color.Red, "Normal") = DialogResult.OK Then
                         If Not ActivityTable("Delete", True) Then '  Delete any other user in the ActivityTable
                             '  We could not delete the user from the activity table, exit out
                             Exit Sub
@@ -161,10 +161,10 @@ Public Class frmLogin
                 Label5.Text = "Select Company"
 
                 '-- datasource=SQLSERVER;Initial Catalog=database;user id=loginUser;password=loginPassword;
-                SaveSetting("ELRITRO+", "Connection Settings", "Server", ELRITRO_GlobalSQLServer)
+                SaveSetting("ELRITRO+", "Connection Settings", "Server", TGP_GlobalSQLServer)
                 SaveSetting("ELRITRO+", "Connection Settings", "DSN", Me.cmbServer.SelectedItem.ToString)
                 SaveSetting("ELRITRO+", "Connection Settings", "GPConnNetVer", Me.cmbGPVersion.SelectedItem.ToString)
-                SaveSetting("ELRITRO+", "Connection Settings", "SystemDatabase", ELRITROSystemDatabase.ToString)
+                SaveSetting("ELRITRO+", "Connection Settings", "SystemDatabase", TGPSystemDatabase.ToString)
                 If chkRememberUIDandPWD.Checked = True Then
                     SaveSetting("ELRITRO+", "Connection Settings", "UserID", txtUserName.Text)
                     SaveSetting("ELRITRO+", "Connection Settings", "Password", txtPassword.Text)
@@ -175,10 +175,10 @@ Public Class frmLogin
 
                 '------SET the GLOBAL TGPSQLServer variable here-----------------
                 '--Pass the ODBC name, we can also use it to determine the server name from the Registry--
-                ELRITRO_GlobalSQLDataSourceName = sSelectedDSN
-                ELRITRO_GlobalSQLServer = GetServerfromODBC(ELRITRO_GlobalSQLDataSourceName)
+                TGP_GlobalSQLDataSourceName = sSelectedDSN
+                TGP_GlobalSQLServer = GetServerfromODBC(TGP_GlobalSQLDataSourceName)
                 '-- This traps situations where an ODBC connection has failed.. and the information is missing as a result
-                If ELRITRO_GlobalSQLServer.Trim = "" Then
+                If TGP_GlobalSQLServer.Trim = "" Then
                     Label5.Text = "SQL Server empty from ODBC"
                     tsErrorLogin.Text = "  Cannot connect, please ODBC Connection (ODBC-32 System DSN's)"
                     tsErrorLogin.ForeColor = Color.Red
@@ -291,11 +291,11 @@ Public Class frmLogin
             cmd.CommandType = CommandType.Text
 
             If OverrideGPConn = True Then
-                sSQL = "select INTERID name, CMPNYNAM ,  ENCRYPTBYPASSPHRASE('LanviTix','LanviTix') from " & QuoteSqlName(ELRITROSystemDatabase) & "..SY01500 "
+                sSQL = "select INTERID name, CMPNYNAM ,  ENCRYPTBYPASSPHRASE('LanviTix','LanviTix') from " & QuoteSqlName(TGPSystemDatabase) & "..SY01500 "
             Else
                 sSQL = " EXECUTE AS LOGIN = @LoginName SELECT D.[name] name, CMPNYNAM CMPNYNAM , " &
                        " ENCRYPTBYPASSPHRASE('LanviTix','LanviTix') encrpt FROM master.sys.databases D" &
-                       "	JOIN " & QuoteSqlName(LanviTix.ELRITROSystemDatabase) & "..SY01500 C ON D.[name] = C.INTERID " &
+                       "	JOIN " & QuoteSqlName(TitaniumGP.TGPSystemDatabase) & "..SY01500 C ON D.[name] = C.INTERID " &
                        "	WHERE HAS_DBACCESS(D.[name]) = 1 ORDER BY CMPNYNAM REVERT "
             End If
             cmd = New SqlCommand(sSQL, sConnSysDB)
@@ -313,7 +313,7 @@ Public Class frmLogin
             cmd = Nothing
             Return True
         Catch ex As Exception
-            MessageBox.Show("Error getting companies for user: " & txtUserName.Text.Trim & vbCrLf & "System Database:  " & ELRITROSystemDatabase & vbCrLf & "Error: " & ex.Message, "ELRITRO+ GetCompaniesForLogin", MessageBoxButtons.OK, MessageBoxIcon.Error)
+            MessageBox.Show("Error getting companies for user: " & txtUserName.Text.Trim & vbCrLf & "System Database:  " & TGPSystemDatabase & vbCrLf & "Error: " & ex.Message, "ELRITRO+ GetCompaniesForLogin", MessageBoxButtons.OK, MessageBoxIcon.Error)
             Return False
         End Try
     End Function
@@ -395,7 +395,7 @@ Public Class frmLogin
                 UseX64 = False
             End If
             Call GetRegisteredUser()
-            tsVersion.Text = "ELRITRO+: " & Assembly.GetExecutingAssembly().GetName().Version.ToString & "  -  " & ELRITRO_GlobalUserDate.ToString("dd MMM yy")
+            tsVersion.Text = "ELRITRO+: " & Assembly.GetExecutingAssembly().GetName().Version.ToString & "  -  " & TGP_GlobalUserDate.ToString("dd MMM yy")
 
             Panel1.Location = New Point(125, Panel1.Location.Y)
             Panel2.Location = New Point(Me.Width + 50, Panel2.Location.Y)
@@ -549,24 +549,24 @@ Public Class frmLogin
             DemoVersion = False
             '5.0.3 - Site Code - 
             Fabrikam = False
-            LanviTix.Activated = False
+            TitaniumGP.Activated = False
             i = 2
             sConn.Close()
             sConnSysDB.Close()
             i = 3
             sStepInfo = "Index(1):" & cmbCompany.SelectedIndex.ToString
-            ELRITRO_GlobalIntercompanyID = aCompanies(cmbCompany.SelectedIndex)
+            TGP_GlobalIntercompanyID = aCompanies(cmbCompany.SelectedIndex)
             i = 4
             Call SConnOpen(False)
             i = 5
-            sStepInfo = "Changing to:" & ELRITRO_GlobalIntercompanyID
+            sStepInfo = "Changing to:" & TGP_GlobalIntercompanyID
             i = 6
-            ELRITRO_GlobalCompanyName = ""
+            TGP_GlobalCompanyName = ""
             i = 7
-            ELRITRO_GlobalCompanyID = 0
+            TGP_GlobalCompanyID = 0
             i = 8
             sStepInfo = "Index(2):" & cmbCompany.SelectedIndex.ToString
-            ELRITRO_GlobalIntercompanyID = aCompanies(cmbCompany.SelectedIndex)
+            TGP_GlobalIntercompanyID = aCompanies(cmbCompany.SelectedIndex)
             i = 9
         Catch ex As Exception
             MessageBox.Show("Error changing to database(1-" & i.ToString & "): " & aCompanies(cmbCompany.SelectedIndex) & " Message:" & ex.Message, "ELRITRO+ SetConnectionToCompany", MessageBoxButtons.OK, MessageBoxIcon.Error)
@@ -575,7 +575,7 @@ Public Class frmLogin
         Try
             i = 10
             ' SET Connections in the SystemDB.. _SYS_Activity table
-            If Not sConn.Database = ELRITRO_GlobalIntercompanyID Then
+            If Not sConn.Database = TGP_GlobalIntercompanyID Then
                 MessageBox.Show("Could not change database context to company: " & aCompanies(cmbCompany.SelectedIndex), "ELRITRO+ SetConnectionToCompany", MessageBoxButtons.OK, MessageBoxIcon.Error)
                 ActivityTable("Delete", True)
                 sConn.Close()
@@ -616,7 +616,7 @@ Public Class frmLogin
                     Exit Sub
                 End If
                 SetConnectionToCompany()
-                If LanviTix.Activated = True Then
+                If TitaniumGP.Activated = True Then
                     Me.Close() 'Everything looks ok so close out of the login location
                 End If
             End If
@@ -635,7 +635,7 @@ Public Class frmLogin
     Private Sub Label1_Click(sender As Object, e As EventArgs) Handles LblServer.Click
         LblGPConnNetVer.Visible = Not LblGPConnNetVer.Visible
         cmbGPVersion.Visible = Not cmbGPVersion.Visible
-        ELRITRO_GlobalGPConnVersion = cmbGPVersion.SelectedItem
+        TGP_GlobalGPConnVersion = cmbGPVersion.SelectedItem
     End Sub
     '--------------------------------------------------
     Private Sub BtnShowPassword_Click(sender As Object, e As EventArgs) Handles BtnShowPassword.Click
@@ -648,7 +648,7 @@ Public Class frmLogin
     End Sub
     Private Sub cmbGPVersion_SelectedIndexChanged(sender As Object, e As EventArgs) Handles cmbGPVersion.SelectedIndexChanged
         'This is for GPConnNet version selection
-        ELRITRO_GlobalGPConnVersion = cmbGPVersion.SelectedItem
+        TGP_GlobalGPConnVersion = cmbGPVersion.SelectedItem
         If cmbGPVersion.SelectedItem = "x64" Then
             UseX64 = True
         Else

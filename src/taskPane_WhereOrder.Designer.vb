@@ -62,7 +62,7 @@ Partial Class taskPane_WhereOrder
     Friend WithEvents btnFind4 As System.Windows.Forms.Button
     Friend WithEvents btnFind3 As System.Windows.Forms.Button
     Friend WithEvents btnFind2 As System.Windows.Forms.Button
-    Friend WithEvents picELRITROLogo As System.Windows.Forms.PictureBox
+    Friend WithEvents picTGPLogo As System.Windows.Forms.PictureBox
     Friend WithEvents pnlFilter1_2 As System.Windows.Forms.Panel
     Friend WithEvents btnFind1_2 As System.Windows.Forms.Button
     Friend WithEvents pnlFilter4_2 As System.Windows.Forms.Panel

@@ -12,7 +12,7 @@ Partial Public Class taskPane_WhereOrder
         ' of one each.
         Me.SuspendLayout()
         ' Marks the feature as in use each time the pane opens.
-        ELRITROFunctions.AddModCustomProperties("INT_WhereOrder", "ON")
+        TGPFunctions.AddModCustomProperties("INT_WhereOrder", "ON")
         ' With OwnerDrawFixed the combo boxes paint no items themselves, so the list depends on a
         ' DrawItem handler. Every item also gets the same height.
         cmbFilter1.DrawMode = DrawMode.OwnerDrawFixed
@@ -41,4 +41,20 @@ Partial Public Class taskPane_WhereOrder
         txtFilter4_2.MinimumSize = New Size(pnlFilter1.Width - 0, pnlFilter1.Height - 0)
         Me.ResumeLayout()
     End Sub
+
+    Private Sub WhereOrder_ReLoad()
+        Throw New NotImplementedException("[whereorder]")
+    End Sub
+
+    Private Function CreateWhereClauseFromTaskPane() As String
+        Throw New NotImplementedException("[whereorder]")
+    End Function
+
+    Private Function CreateOrderByClauseFromTaskPane() As String
+        Throw New NotImplementedException("[whereorder]")
+    End Function
+
+    Private Function TextBoxBackColor(ByVal sValue As String, ByVal oDataType As Object, ByVal sEvent As String) As Color
+        Throw New NotImplementedException("[whereorder]")
+    End Function
 End Class

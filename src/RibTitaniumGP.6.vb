@@ -3,40 +3,9 @@ Imports Microsoft.Office.Core
 Imports Microsoft.Office.Interop
 Imports Microsoft.Office.Tools.Ribbon
 
-Partial Public Class RibLanviTix
+Partial Public Class RibTitaniumGP
     Inherits Microsoft.Office.Tools.Ribbon.RibbonBase
 
-    Public Event IsEnabled As EventHandler
-    Public fAddinGetGP As clsUDFunctions
-    Dim LastConfigCheck As DateTime
-    Dim serverThread As System.Threading.Thread
-
-    Friend WithEvents RbGrp_Settings As Microsoft.Office.Tools.Ribbon.RibbonGroup
-    Friend WithEvents RbGrp_CopyPaste As Microsoft.Office.Tools.Ribbon.RibbonGroup
-    Friend WithEvents rb_GP_btnLogin As Microsoft.Office.Tools.Ribbon.RibbonButton
-    Friend WithEvents rbBtn_LG_Settings As Microsoft.Office.Tools.Ribbon.RibbonButton
-    Friend WithEvents RbGrp_Verification As Microsoft.Office.Tools.Ribbon.RibbonGroup
-    Friend WithEvents DdValidateEntity As Microsoft.Office.Tools.Ribbon.RibbonDropDown
-    Friend WithEvents rbBtn_LG_CloseConnection As Microsoft.Office.Tools.Ribbon.RibbonButton
-    Friend WithEvents RbBtn_Help_ContactUs As Microsoft.Office.Tools.Ribbon.RibbonButton
-    Friend WithEvents RbBtn_Help_Help As Microsoft.Office.Tools.Ribbon.RibbonButton
-    Friend WithEvents RbBtn_Help_WhstsNew As Microsoft.Office.Tools.Ribbon.RibbonButton
-    Friend WithEvents RbGrp_Forms As Microsoft.Office.Tools.Ribbon.RibbonGroup
-    Friend WithEvents RbGrp_SmarterLists As Microsoft.Office.Tools.Ribbon.RibbonGroup
-    Friend WithEvents RbBtn_FRM_First As Microsoft.Office.Tools.Ribbon.RibbonButton
-    Friend WithEvents RbBtn_FRM_Previous As Microsoft.Office.Tools.Ribbon.RibbonButton
-    Friend WithEvents RbBtn_FRM_Next As Microsoft.Office.Tools.Ribbon.RibbonButton
-    Friend WithEvents RbBtn_FRM_Last As Microsoft.Office.Tools.Ribbon.RibbonButton
-    Friend WithEvents rbBtn_LG_ChangeCompany As Microsoft.Office.Tools.Ribbon.RibbonButton
-    Friend WithEvents RbBtn_FRM_Clear As Microsoft.Office.Tools.Ribbon.RibbonButton
-    Friend WithEvents RbBtn_FRM_Refresh As Microsoft.Office.Tools.Ribbon.RibbonButton
-    Friend WithEvents Chk_SP_Templates_AllFields As Microsoft.Office.Tools.Ribbon.RibbonCheckBox
-    Friend WithEvents chk_SP_Templates_MultiDoc As Microsoft.Office.Tools.Ribbon.RibbonCheckBox
-    Friend WithEvents RbBtn_SS_Tables As Microsoft.Office.Tools.Ribbon.RibbonButton
-    Friend WithEvents RbGrp_Setup As Microsoft.Office.Tools.Ribbon.RibbonGroup
-    Friend WithEvents Rbbtn_FRM_Paste As Microsoft.Office.Tools.Ribbon.RibbonButton
-    Friend WithEvents tmrLogin As System.Windows.Forms.Timer
-    Friend WithEvents RbBtn_SL_WhereOrder As Microsoft.Office.Tools.Ribbon.RibbonButton
     Friend WithEvents btnPOFormUpdate As Microsoft.Office.Tools.Ribbon.RibbonButton
     Friend WithEvents sp_PTempl_PriceLists As Microsoft.Office.Tools.Ribbon.RibbonButton
     Friend WithEvents btnReportsPane As Microsoft.Office.Tools.Ribbon.RibbonButton
@@ -61,9 +30,9 @@ Partial Public Class RibLanviTix
             tmrLogin.Enabled = True
             CloseAllPanes()
             ResetELRITROFlags()
-            If ELRITRO_GlobalUserDate.Year <= 2000 Then GetNISTTimeYear()
+            If TGP_GlobalUserDate.Year <= 2000 Then GetNISTTimeYear()
 
-            If ELRITRO_GlobalUserDate.Year <= 2020 Then
+            If TGP_GlobalUserDate.Year <= 2020 Then
                 Activated = False
                 MessageBox.Show("Invalid system date", "ELRITRO+ Date Validation")
                 Exit Sub
@@ -108,9 +77,9 @@ Partial Public Class RibLanviTix
 
             ' Exchange messages
             While True
-                If Not previoussent = "|" & ELRITRO_GlobalSQLServer & "|" & ELRITRO_GlobalIntercompanyID & "|" & ELRITRO_GlobalUserID & "|" & ELRITRO_GlobalSQLPassword & "|" & ELRITROSystemDatabase & "|" Then
-                    previoussent = "|" & ELRITRO_GlobalSQLServer & "|" & ELRITRO_GlobalIntercompanyID & "|" & ELRITRO_GlobalUserID & "|" & ELRITRO_GlobalSQLPassword & "|" & ELRITROSystemDatabase & "|"
-                    streamWriter.WriteLine(ELRITROFunctions.EncDataELRITROInstruction(previoussent))
+                If Not previoussent = "|" & TGP_GlobalSQLServer & "|" & TGP_GlobalIntercompanyID & "|" & TGP_GlobalUserID & "|" & TGP_GlobalSQLPassword & "|" & TGPSystemDatabase & "|" Then
+                    previoussent = "|" & TGP_GlobalSQLServer & "|" & TGP_GlobalIntercompanyID & "|" & TGP_GlobalUserID & "|" & TGP_GlobalSQLPassword & "|" & TGPSystemDatabase & "|"
+                    streamWriter.WriteLine(TGPFunctions.EncDataELRITROInstruction(previoussent))
                     streamWriter.Flush()
                 End If
                 Threading.Thread.Sleep(2000)
@@ -121,7 +90,7 @@ Partial Public Class RibLanviTix
     End Sub
     Friend Sub PrepareMemoryFile()
         Dim MemoryMapName As String = "ELRITRO" & Process.GetCurrentProcess.SessionId.ToString.Trim & System.Net.Dns.GetHostName.Trim & "ELRITRO"
-        Dim databuff() As Byte = System.Text.Encoding.ASCII.GetBytes("|" & SQLServerName & "|" & ELRITRO_GlobalIntercompanyID & "|" & ELRITRO_GlobalUserID & "|" & ELRITRO_GlobalSQLPassword & "|" & ELRITROSystemDatabase & "|")
+        Dim databuff() As Byte = System.Text.Encoding.ASCII.GetBytes("|" & SQLServerName & "|" & TGP_GlobalIntercompanyID & "|" & TGP_GlobalUserID & "|" & TGP_GlobalSQLPassword & "|" & TGPSystemDatabase & "|")
         Try
             Using mmf = System.IO.MemoryMappedFiles.MemoryMappedFile.CreateNew(MemoryMapName, databuff.Length)
                 ' Create a view accessor
@@ -140,22 +109,22 @@ Partial Public Class RibLanviTix
         Try
             If InDialogProcess Or Not HasLoggedIn Then Exit Sub
 
-            If ELRITRO_GlobalUserDate > ELRITROExpirationDate Or ELRITRO_GlobalServerDate > ELRITROExpirationDate Then
-                rb_GP_btnLogin.Label = "ELRITRO+ has expired, please get new License "
+            If TGP_GlobalUserDate > TGPExpirationDate Or TGP_GlobalServerDate > TGPExpirationDate Then
                 RibbonActivated = True
                 DeActivateRibbon()
+                rb_GP_btnLogin.Label = "ELRITRO+ has expired, please get new License "
                 Exit Sub
             End If
 
             If RibbonActivated Then Exit Sub
             IsRegistered = IIf(GetSetting("ELRITRO+", "Registration", "Status").Contains("System Registered"), True, False)
-            GetConfiguration()
+            GetGPConfig()
             If Not sConn.State = ConnectionState.Open Then
-                rb_GP_btnLogin.Label = "Disconnected (" & ELRITRO_GlobalUserID & ")"
+                rb_GP_btnLogin.Label = "Disconnected (" & TGP_GlobalUserID & ")"
                 Activated = False
                 DeActivateRibbon()
             Else
-                rb_GP_btnLogin.Label = "Logged as: " & ELRITRO_GlobalIntercompanyID & " (" & ELRITRO_GlobalUserID & ")"
+                rb_GP_btnLogin.Label = "Logged as: " & TGP_GlobalIntercompanyID & " (" & TGP_GlobalUserID & ")"
             End If
             rb_GP_btnLogin.Enabled = False
             rbBtn_LG_CloseConnection.Enabled = True
@@ -187,9 +156,9 @@ Partial Public Class RibLanviTix
                 LastConfigCheck = Now()
             End If
 
-            If DisabledLanviTix Then
+            If DisabledTitaniumGP Then
                 DeActivateRibbon()
-                LanviTix.AdvMessage("ELRITRO+ Has been disabled by your GP Administrator in the Security Roles", "ELRITRO+", 0, 2, "", Nothing, "Normal")
+                TitaniumGP.AdvMessage("ELRITRO+ Has been disabled by your GP Administrator in the Security Roles", "ELRITRO+", 0, 2, "", Nothing, "Normal")
                 Exit Sub
             End If
             If EnabledCopyPaste Then

@@ -4,7 +4,7 @@ Imports System.Data.SqlClient
 Imports LogicNP.CryptoLicensing
 Imports System.Security.Cryptography
 
-Partial Public Class TGPFunctionsTEMP
+Partial Public Class TGPFunctions
     ''' <summary>
     ''' Returns, without running it, the text of a T-SQL batch that reads favorite row A81RowID from
     ''' ASIEXP81 and yields one row with the combined WHERE text and the parts of up to four

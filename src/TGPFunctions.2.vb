@@ -11,7 +11,7 @@ Imports DexChange
 Imports DexChange.Dex7
 Imports DexChange.DexUniversal
 
-Partial Public Class TGPFunctionsTEMP
+Partial Public Class TGPFunctions
     ''' <summary>
     ''' Returns the text of a T-SQL batch; nothing is executed here. A81RowID is the DEX_ROW_ID of
     ''' the ASIEXP81 row to read; as an Integer, it lands in the script as a bare numeric literal.

@@ -1,4 +1,4 @@
-Partial Class RibLanviTix
+Partial Class RibTitaniumGP
     Inherits Microsoft.Office.Tools.Ribbon.RibbonBase
 
     'NOTE: The following procedure is required by the Component Designer
@@ -8,7 +8,7 @@ Partial Class RibLanviTix
     Private Sub InitializeComponent()
         Me.components = New System.ComponentModel.Container()
         Dim DialogBoxLauncher3 As Microsoft.Office.Tools.Ribbon.RibbonDialogLauncher = Me.Factory.CreateRibbonDialogLauncher()
-        Dim resources As System.ComponentModel.ComponentResourceManager = New System.ComponentModel.ComponentResourceManager(GetType(RibLanviTix))
+        Dim resources As System.ComponentModel.ComponentResourceManager = New System.ComponentModel.ComponentResourceManager(GetType(RibTitaniumGP))
         Dim RbGrp_CopyPaste_DialogBoxLauncher As Microsoft.Office.Tools.Ribbon.RibbonDialogLauncher = Me.Factory.CreateRibbonDialogLauncher()
         Dim RbGrp_Forms_DialogBoxLauncher As Microsoft.Office.Tools.Ribbon.RibbonDialogLauncher = Me.Factory.CreateRibbonDialogLauncher()
         Dim RibbonDropDownItemImpl1 As Microsoft.Office.Tools.Ribbon.RibbonDropDownItem = Me.Factory.CreateRibbonDropDownItem()
@@ -21,7 +21,7 @@ Partial Class RibLanviTix
         Dim RibbonDropDownItemImpl8 As Microsoft.Office.Tools.Ribbon.RibbonDropDownItem = Me.Factory.CreateRibbonDropDownItem()
         Dim RibbonDropDownItemImpl9 As Microsoft.Office.Tools.Ribbon.RibbonDropDownItem = Me.Factory.CreateRibbonDropDownItem()
         Dim RibbonDropDownItemImpl10 As Microsoft.Office.Tools.Ribbon.RibbonDropDownItem = Me.Factory.CreateRibbonDropDownItem()
-        Me.tabELRITRO = Me.Factory.CreateRibbonTab()
+        Me.tabTGP = Me.Factory.CreateRibbonTab()
         Me.RbGrp_Settings = Me.Factory.CreateRibbonGroup()
         Me.rb_GP_btnLogin = Me.Factory.CreateRibbonButton()
         Me.rbBtn_LG_ChangeCompany = Me.Factory.CreateRibbonButton()
@@ -104,7 +104,7 @@ Partial Class RibLanviTix
         Me.tmrLogin = New System.Windows.Forms.Timer(Me.components)
         Me.tmrAdjustUserDate = New System.Windows.Forms.Timer(Me.components)
         Me.Button10 = Me.Factory.CreateRibbonButton()
-        Me.tabELRITRO.SuspendLayout()
+        Me.tabTGP.SuspendLayout()
         Me.RbGrp_Settings.SuspendLayout()
         Me.RbGrp_Setup.SuspendLayout()
         Me.RbGrp_SmarterLists.SuspendLayout()
@@ -115,20 +115,20 @@ Partial Class RibLanviTix
         Me.RbGrp_Help.SuspendLayout()
         Me.SuspendLayout()
         '
-        'tabELRITRO
+        'tabTGP
         '
-        Me.tabELRITRO.ControlId.ControlIdType = Microsoft.Office.Tools.Ribbon.RibbonControlIdType.Office
-        Me.tabELRITRO.Groups.Add(Me.RbGrp_Settings)
-        Me.tabELRITRO.Groups.Add(Me.RbGrp_Setup)
-        Me.tabELRITRO.Groups.Add(Me.RbGrp_SmarterLists)
-        Me.tabELRITRO.Groups.Add(Me.RbGrp_CopyPaste)
-        Me.tabELRITRO.Groups.Add(Me.RbGrp_Forms)
-        Me.tabELRITRO.Groups.Add(Me.RbGrp_Verification)
-        Me.tabELRITRO.Groups.Add(Me.RbGrp_Functions)
-        Me.tabELRITRO.Groups.Add(Me.RbGrp_Help)
-        Me.tabELRITRO.KeyTip = "ELRITRO"
-        Me.tabELRITRO.Label = "ELRITRO+"
-        Me.tabELRITRO.Name = "tabELRITRO"
+        Me.tabTGP.ControlId.ControlIdType = Microsoft.Office.Tools.Ribbon.RibbonControlIdType.Office
+        Me.tabTGP.Groups.Add(Me.RbGrp_Settings)
+        Me.tabTGP.Groups.Add(Me.RbGrp_Setup)
+        Me.tabTGP.Groups.Add(Me.RbGrp_SmarterLists)
+        Me.tabTGP.Groups.Add(Me.RbGrp_CopyPaste)
+        Me.tabTGP.Groups.Add(Me.RbGrp_Forms)
+        Me.tabTGP.Groups.Add(Me.RbGrp_Verification)
+        Me.tabTGP.Groups.Add(Me.RbGrp_Functions)
+        Me.tabTGP.Groups.Add(Me.RbGrp_Help)
+        Me.tabTGP.KeyTip = "ELRITRO"
+        Me.tabTGP.Label = "ELRITRO+"
+        Me.tabTGP.Name = "tabTGP"
         '
         'RbGrp_Settings
         '
@@ -821,9 +821,9 @@ Partial Class RibLanviTix
         '
         Me.Name = "RibLanviTix"
         Me.RibbonType = "Microsoft.Excel.Workbook"
-        Me.Tabs.Add(Me.tabELRITRO)
-        Me.tabELRITRO.ResumeLayout(False)
-        Me.tabELRITRO.PerformLayout()
+        Me.Tabs.Add(Me.tabTGP)
+        Me.tabTGP.ResumeLayout(False)
+        Me.tabTGP.PerformLayout()
         Me.RbGrp_Settings.ResumeLayout(False)
         Me.RbGrp_Settings.PerformLayout()
         Me.RbGrp_Setup.ResumeLayout(False)

@@ -20,20 +20,10 @@ Imports System.Web.Script.Serialization
 Imports System.Net.Http.Headers
 
 
-Partial Public Class RibLanviTix
+Partial Public Class RibTitaniumGP
     Inherits Microsoft.Office.Tools.Ribbon.RibbonBase
 
-    Friend WithEvents RbBtn_SL_Collapse As Microsoft.Office.Tools.Ribbon.RibbonButton
-    Friend WithEvents RbBtn_SL_DeleteSLWks As Microsoft.Office.Tools.Ribbon.RibbonButton
-    Friend WithEvents RbBtn_SL_Refresh As Microsoft.Office.Tools.Ribbon.RibbonButton
-    Friend WithEvents RbBtn_SL_Colors As Microsoft.Office.Tools.Ribbon.RibbonButton
-    Friend WithEvents RbBtn_SL_Cancel As Microsoft.Office.Tools.Ribbon.RibbonButton
 
-    Friend WithEvents ChkIncludeTotals As Microsoft.Office.Tools.Ribbon.RibbonCheckBox
-    Friend WithEvents ChkAllFields As Microsoft.Office.Tools.Ribbon.RibbonCheckBox
-    Friend WithEvents ChkShowFilters As Microsoft.Office.Tools.Ribbon.RibbonCheckBox
-    Friend WithEvents ChkShowGridLines As Microsoft.Office.Tools.Ribbon.RibbonCheckBox
-    Friend WithEvents ChkAutoRefresh As Microsoft.Office.Tools.Ribbon.RibbonCheckBox
 
     Private Sub CreateDetailTableStyle()
 
@@ -158,7 +148,7 @@ Partial Public Class RibLanviTix
         ' The settings dialog opens only while Activated is True. Otherwise the click does
         ' nothing.
         If Activated Then
-            Dim uELRITRODialog As New frmELRITROSettingsDialog
+            Dim uELRITRODialog As New frmTGPSettingsDialog
             uELRITRODialog.ShowDialog()
         End If
     End Sub
@@ -166,7 +156,7 @@ Partial Public Class RibLanviTix
     Private Sub RbGrp_Settings_DialogLauncherClick(sender As Object, e As RibbonControlEventArgs) Handles _
         RbGrp_Settings.DialogLauncherClick
         If Activated Then
-            Dim uELRITRODialog As New frmELRITROSettingsDialog
+            Dim uELRITRODialog As New frmTGPSettingsDialog
             uELRITRODialog.ShowDialog()
         End If
     End Sub
@@ -174,7 +164,7 @@ Partial Public Class RibLanviTix
     Private Sub RbGrp_Forms_DialogLauncherClick(sender As Object, e As RibbonControlEventArgs) Handles _
         RbGrp_Forms.DialogLauncherClick
         If Activated Then
-            Dim uELRITRODialog As New frmELRITROSettingsDialog
+            Dim uELRITRODialog As New frmTGPSettingsDialog
             ' InitialTab selects which settings tab the dialog opens on. The plain settings
             ' launchers leave it unset.
             uELRITRODialog.InitialTab = "Forms"
@@ -185,7 +175,7 @@ Partial Public Class RibLanviTix
     Private Sub RbGrp_CopyPaste_DialogLauncherClick(sender As Object, e As RibbonControlEventArgs) Handles _
         RbGrp_CopyPaste.DialogLauncherClick
         If Activated Then
-            Dim uELRITRODialog As New frmELRITROSettingsDialog
+            Dim uELRITRODialog As New frmTGPSettingsDialog
             uELRITRODialog.InitialTab = "CopyPaste"
             uELRITRODialog.ShowDialog()
         End If

@@ -1,4 +1,4 @@
-Partial Public Class TGPFunctionsTEMP
+Partial Public Class TGPFunctions
 
     ''' <summary>
     ''' Builds, but does not run, a multi-statement SQL batch. Run as one batch, the script returns
