@@ -1,5 +1,8 @@
 Imports System.Data.SqlClient
 Imports Microsoft.Win32
+Imports System.Windows.Forms
+
+<Assembly: CollectionBehavior(DisableTestParallelization:=True)>
 
 ''' <summary>
 ''' What every test starts from: the add-in loaded once into an Excel stand-in, as Excel would, and
@@ -43,5 +46,30 @@ Public Module Host
         Using cmd As New SqlCommand(sql, conn)
             Return cmd.ExecuteScalar()
         End Using
+    End Function
+End Module
+
+''' <summary>Closes the dialogs that an action opens, as a user answering them would.</summary>
+Public Module Dialogs
+    ''' <summary>Runs the action; each modal dialog it opens is answered with the result given. Returns each dialog's caption and text.</summary>
+    Public Function Answering(answer As DialogResult, action As Action) As List(Of String)
+        Dim seen As New List(Of String)
+        Dim tmr As New Timer With {.Interval = 50}
+        AddHandler tmr.Tick, Sub()
+                                 For Each f As Form In Application.OpenForms.Cast(Of Form).ToList()
+                                     If Not f.Modal Then Continue For
+                                     Dim fText = f.GetType.GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
+                                     Dim sText As String = If(fText IsNot Nothing, CStr(fText.GetValue(f)), CStr(If(TryCast(f, frmInputMessage)?.Message, "")))
+                                     seen.Add(f.Text & ": " & sText)
+                                     f.DialogResult = answer
+                                 Next
+                             End Sub
+        tmr.Start()
+        Try
+            action()
+        Finally
+            tmr.Stop()
+        End Try
+        Return seen
     End Function
 End Module

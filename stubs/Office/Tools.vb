@@ -17,6 +17,15 @@ Namespace Microsoft.Office.Tools
         Public Sub OnShutdown()
             RaiseEvent Shutdown(Me, EventArgs.Empty)
         End Sub
+
+        ''' <summary>The ribbons the add-in shows; the host asks for them once, as Office does.</summary>
+        Protected Overridable Function CreateRibbonObjects() As Microsoft.Office.Tools.Ribbon.RibbonBase()
+            Return {}
+        End Function
+
+        Public Function GetRibbons() As Microsoft.Office.Tools.Ribbon.RibbonBase()
+            Return CreateRibbonObjects()
+        End Function
     End Class
 
     ''' <summary>A pane that shows a UserControl; showing or hiding it shows or hides the control and raises VisibleChanged.</summary>
@@ -93,6 +102,13 @@ Namespace Microsoft.Office.Tools.Excel
     ''' <summary>What VSTO hands the add-in: its ribbon factory and the VSTO view of a worksheet.</summary>
     Public Class ApplicationFactory
         Private ReadOnly _ribbons As New Microsoft.Office.Tools.Ribbon.RibbonFactory()
+
+        ''' <summary>The task panes of the add-in, which the host shows.</summary>
+        Public ReadOnly Property TaskPanes As New Microsoft.Office.Tools.CustomTaskPaneCollection
+
+        Public Function CreateCustomTaskPaneCollection() As Microsoft.Office.Tools.CustomTaskPaneCollection
+            Return TaskPanes
+        End Function
 
         ''' <summary>The one ribbon factory of the add-in; it holds the ribbons made with it.</summary>
         Public Function GetRibbonFactory() As Microsoft.Office.Tools.Ribbon.RibbonFactory
