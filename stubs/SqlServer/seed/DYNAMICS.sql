@@ -23,3 +23,24 @@ CREATE TABLE DB_Upgrade (
 )
 INSERT INTO DB_Upgrade (db_name, PRODID, db_verMajor, db_verMinor, db_verBuild) VALUES ('DYNAMICS', 0, 18, 6, 2105)
 INSERT INTO DB_Upgrade (db_name, PRODID, db_verMajor, db_verMinor, db_verBuild) VALUES ('TWO', 0, 18, 6, 2105)
+
+-- [templates]
+
+
+-- [smarter]
+
+
+-- [paste]
+
+
+-- [paste-ps]
+
+
+-- [forms]
+
+
+-- [verify]
+
+
+-- [web]
+
