@@ -260,6 +260,7 @@ Namespace Microsoft.Office.Interop.Excel
         Friend Sel As Range
         Friend ActiveC As Range
         Friend Gridlines As Boolean = True
+        Friend Changes As Integer
         Private _name As String
         Private ReadOnly _props As New CustomProperties()
         Private ReadOnly _protection As New Protection()
@@ -289,6 +290,22 @@ Namespace Microsoft.Office.Interop.Excel
         Public ReadOnly Property Cells As Range
             Get
                 Return New Range(Me, 1, 1, MaxRow, MaxCol)
+            End Get
+        End Property
+
+        ''' <summary>The box of the cells that hold something (A1 on an empty sheet).</summary>
+        Public ReadOnly Property UsedRange As Range
+            Get
+                If Data.Count = 0 Then Return New Range(Me, 1, 1, 1, 1)
+                Dim rs = Data.Keys.Select(Function(k) CInt(k >> 15)), cs = Data.Keys.Select(Function(k) CInt(k And &H7FFF))
+                Return New Range(Me, rs.Min(), cs.Min(), rs.Max(), cs.Max())
+            End Get
+        End Property
+
+        ''' <summary>Counts the changes of the cells (for the host, to know when to show the sheet again).</summary>
+        Public ReadOnly Property Version As Integer
+            Get
+                Return Changes
             End Get
         End Property
 
@@ -427,6 +444,7 @@ Namespace Microsoft.Office.Interop.Excel
 
         ''' <summary>Nothing, DBNull and "" empty the cell; a string that starts with "=" is also kept as its formula.</summary>
         Friend Sub SetCell(r As Integer, c As Integer, v As Object, Optional r1c1 As Boolean = False)
+            Changes += 1
             If v Is Nothing OrElse TypeOf v Is DBNull OrElse (TypeOf v Is String AndAlso CStr(v) = "") Then
                 Data.Remove(K(r, c))
                 Return
@@ -472,6 +490,7 @@ Namespace Microsoft.Office.Interop.Excel
             Next
             Data = d2
             Notes = n2
+            Changes += 1
             Dim areas As New List(Of Integer())
             areas.AddRange(Fmt.Select(Function(e) e.A))
             areas.AddRange(Conds.Select(Function(e) e.A))

@@ -94,10 +94,25 @@ Namespace Microsoft.Office.Interop.Excel
             Return New Range(Sheet, R1 + RowOffset, C1 + ColumnOffset, R2 + RowOffset, C2 + ColumnOffset)
         End Function
 
-        ''' <summary>"$A$1", "$A$1:$C$3", "$A:$A" or "$1:$1".</summary>
-        Public ReadOnly Property Address As String
+        Public ReadOnly Property Row As Integer
             Get
-                Return FormatAddress({R1, C1, R2, C2})
+                Return R1
+            End Get
+        End Property
+
+        Public ReadOnly Property Column As Integer
+            Get
+                Return C1
+            End Get
+        End Property
+
+        ''' <summary>"$A$1", "$A$1:$C$3", "$A:$A" or "$1:$1"; without the $ of rows or columns when asked.</summary>
+        Public ReadOnly Property Address(Optional RowAbsolute As Boolean = True, Optional ColumnAbsolute As Boolean = True) As String
+            Get
+                Dim s As String = FormatAddress({R1, C1, R2, C2})
+                If Not RowAbsolute Then s = Regex.Replace(s, "\$(?=[0-9])", "")
+                If Not ColumnAbsolute Then s = Regex.Replace(s, "\$(?=[A-Z])", "")
+                Return s
             End Get
         End Property
 
@@ -144,6 +159,16 @@ Namespace Microsoft.Office.Interop.Excel
             Set(value As Object)
                 SetValues(value, False)
             End Set
+        End Property
+
+        ''' <summary>The top-left cell's value as shown: "" when empty, dates as m/d/yyyy, TRUE/FALSE, numbers as General.</summary>
+        Public ReadOnly Property Text As String
+            Get
+                Dim v As Object = Sheet.GetCell(R1, C1)?.Value
+                If TypeOf v Is Date Then Return DirectCast(v, Date).ToString("M/d/yyyy", CultureInfo.InvariantCulture)
+                If TypeOf v Is Boolean Then Return If(CBool(v), "TRUE", "FALSE")
+                Return Convert.ToString(v, CultureInfo.InvariantCulture)
+            End Get
         End Property
 
         ''' <summary>The top-left cell's formula as given, else its value as text ("" when empty). Setting it sets every cell.</summary>
@@ -225,6 +250,7 @@ Namespace Microsoft.Office.Interop.Excel
                 Dim r As Integer = CInt(key >> 15), c As Integer = CInt(key And &H7FFF)
                 If r >= R1 AndAlso r <= R2 AndAlso c >= C1 AndAlso c <= C2 Then Sheet.Data.Remove(key)
             Next
+            Sheet.Changes += 1
             Return True
         End Function
 

@@ -143,6 +143,10 @@ Namespace Microsoft.Office.Tools.Ribbon
         Public Sub PerformLayout()
         End Sub
 
+        ''' <summary>A click on the control (the clickable controls raise Click).</summary>
+        Public Overridable Sub PerformClick()
+        End Sub
+
         Friend Function Clickable() As Boolean
             Return Enabled AndAlso Visible
         End Function
@@ -174,7 +178,7 @@ Namespace Microsoft.Office.Tools.Ribbon
         Inherits RibbonControl
         Public Event Click As RibbonControlEventHandler
 
-        Public Sub PerformClick()
+        Public Overrides Sub PerformClick()
             If Clickable() Then RaiseEvent Click(Me, New RibbonControlEventArgs(Me))
         End Sub
     End Class
@@ -185,7 +189,7 @@ Namespace Microsoft.Office.Tools.Ribbon
         Public Property ItemSize As RibbonControlSize = RibbonControlSize.RibbonControlSizeRegular
         Public Event Click As RibbonControlEventHandler
 
-        Public Sub PerformClick()
+        Public Overrides Sub PerformClick()
             If Clickable() Then RaiseEvent Click(Me, New RibbonControlEventArgs(Me))
         End Sub
     End Class
@@ -195,7 +199,7 @@ Namespace Microsoft.Office.Tools.Ribbon
         Public Property Checked As Boolean
         Public Event Click As RibbonControlEventHandler
 
-        Public Sub PerformClick()
+        Public Overrides Sub PerformClick()
             If Not Clickable() Then Return
             Checked = Not Checked
             RaiseEvent Click(Me, New RibbonControlEventArgs(Me))
@@ -207,7 +211,7 @@ Namespace Microsoft.Office.Tools.Ribbon
         Public Property Checked As Boolean
         Public Event Click As RibbonControlEventHandler
 
-        Public Sub PerformClick()
+        Public Overrides Sub PerformClick()
             If Not Clickable() Then Return
             Checked = Not Checked
             RaiseEvent Click(Me, New RibbonControlEventArgs(Me))
@@ -227,6 +231,15 @@ Namespace Microsoft.Office.Tools.Ribbon
             End Get
             Set(value As RibbonDropDownItem)
                 _selected = value
+            End Set
+        End Property
+
+        Public Property SelectedItemIndex As Integer
+            Get
+                Return Items.IndexOf(SelectedItem)
+            End Get
+            Set(value As Integer)
+                _selected = Items(value)
             End Set
         End Property
     End Class
