@@ -309,28 +309,80 @@ Partial Public Class TGPFunctions
         Return sDefault
     End Function
 
+    ''' <summary>The range as a table of text, one row per visible row (row 0 the header row), columns Column1…N.</summary>
     Public Shared Function Range2DataTable(ByVal rng As Object) As DataTable
-        Throw New NotImplementedException("[paste]")
+        Dim dt As New DataTable
+        For c As Integer = 1 To rng.Columns.Count
+            dt.Columns.Add()
+        Next
+        For r As Integer = 1 To rng.Rows.Count
+            If CBool(rng.Rows(r).Hidden) Then Continue For
+            Dim row As DataRow = dt.NewRow
+            For c As Integer = 1 To rng.Columns.Count
+                row(c - 1) = If(rng.Cells(r, c).Value, "").ToString
+            Next
+            dt.Rows.Add(row)
+        Next
+        Return dt
     End Function
 
+    ''' <summary>A picture of the selection: its cells' text in a grid.</summary>
     Public Shared Function GetRangeScreenshot() As Image
-        Throw New NotImplementedException("[paste]")
+        Dim rng As Excel.Range = Globals.ThisAddIn.Application.Selection
+        Dim nRows As Integer = Math.Min(rng.Rows.Count, 40), nCols As Integer = Math.Min(rng.Columns.Count, 20)
+        Dim bmp As New Bitmap(nCols * 80 + 1, nRows * 18 + 1)
+        Using g As Graphics = Graphics.FromImage(bmp), f As New Font("Arial", 7)
+            g.Clear(Color.White)
+            For r As Integer = 1 To nRows
+                For c As Integer = 1 To nCols
+                    Dim box As New Rectangle((c - 1) * 80, (r - 1) * 18, 80, 18)
+                    g.DrawRectangle(Pens.LightGray, box)
+                    g.DrawString(If(rng.Cells(r, c).Value, "").ToString, f, If(r = 1, Brushes.DarkBlue, Brushes.Black), box)
+                Next
+            Next
+        End Using
+        Return bmp
     End Function
 
+    ''' <summary>Marks the selection as the paste range (style "Neutral"), or gives the marked range its normal style back.</summary>
     Public Shared Sub HighlightRange(ByVal bHighlight As Boolean)
-        Throw New NotImplementedException("[paste]")
+        If selectedPasteRange IsNot Nothing Then selectedPasteRange.Style = "Normal"
+        selectedPasteRange = Nothing
+        If Not bHighlight Then Exit Sub
+        selectedPasteRange = Globals.ThisAddIn.Application.Selection
+        selectedPasteRange.Style = "Neutral"
     End Sub
 
+    ''' <summary>Draws a border round the selection, or takes it off the range that had it.</summary>
     Public Shared Sub BorderforRange(ByVal bBorder As Boolean)
-        Throw New NotImplementedException("[paste]")
+        If TGPLastRangeHighlighted IsNot Nothing Then SetEdges(TGPLastRangeHighlighted, Excel.XlLineStyle.xlLineStyleNone)
+        TGPLastRangeHighlighted = Nothing
+        If Not bBorder Then Exit Sub
+        TGPLastRangeHighlighted = Globals.ThisAddIn.Application.Selection
+        SetEdges(TGPLastRangeHighlighted, Excel.XlLineStyle.xlContinuous)
     End Sub
 
+    Private Shared Sub SetEdges(ByVal rng As Excel.Range, ByVal nStyle As Excel.XlLineStyle)
+        For Each i As Excel.XlBordersIndex In {Excel.XlBordersIndex.xlEdgeLeft, Excel.XlBordersIndex.xlEdgeTop, Excel.XlBordersIndex.xlEdgeBottom, Excel.XlBordersIndex.xlEdgeRight}
+            rng.Borders(i).LineStyle = nStyle
+        Next
+    End Sub
+
+    ''' <summary>Fills the pane's property object from the range: the function, the sheet, the address, its size and its headers.</summary>
     Public Shared Function LoadRangeProperties(ByVal oProperties As PasteProperties, ByVal rng As Object, ByVal sEntity As String) As Object
-        Throw New NotImplementedException("[paste]")
+        oProperties.Entity = sEntity
+        oProperties.Worksheet = Globals.ThisAddIn.Application.ActiveSheet.Name
+        oProperties.Address = rng.Address
+        oProperties.Rows = rng.Rows.Count - 1
+        oProperties.Columns = rng.Columns.Count
+        oProperties.Headers = String.Join(", ", Range2DataTable(rng.Rows(1)).Rows(0).ItemArray)
+        Return oProperties
     End Function
 
+    ''' <summary>Refreshes the Copy/Paste pane from the selection, opening it first when bVisible.</summary>
     Public Shared Sub RefreshCopyPastePane(ByVal bVisible As Boolean)
-        Throw New NotImplementedException("[paste]")
+        If bVisible Then SetupTaskPanes("TGPTASKPANE_COPYPASTE", "OPEN")
+        If uTaskPaneCopyPaste IsNot Nothing Then uTaskPaneCopyPaste.TaskPane_CopyPaste_Refresh("FULL")
     End Sub
 
     ''' <summary>The value of a sheet's custom property, or "" when the sheet has none of that name.</summary>

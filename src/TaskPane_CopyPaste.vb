@@ -66,23 +66,33 @@ Public Class TaskPane_CopyPaste
     End Sub
 
     Private Sub TaskPane_CopyPaste_Load(sender As Object, e As EventArgs)
-        Throw New NotImplementedException("[paste]")
+        ReloadComboBoxPasteOptions()
+        TaskPane_CopyPaste_Refresh("FULL")
     End Sub
 
     Private Sub TaskPane_CopyPaste_Leave(sender As Object, e As EventArgs)
-        Throw New NotImplementedException("[paste]")
+        HighlightRange(False)
+        BorderforRange(False)
     End Sub
 
     Private Sub TaskPane_CopyPaste_Disposed(sender As Object, e As EventArgs)
-        Throw New NotImplementedException("[paste]")
+        HighlightRange(False)
+        BorderforRange(False)
     End Sub
 
     Private Sub TaskPane_CopyPaste_HandleDestroyed(sender As Object, e As EventArgs)
-        Throw New NotImplementedException("[paste]")
+        HighlightRange(False)
+        BorderforRange(False)
     End Sub
 
     Private Sub TaskPane_CopyPaste_VisibleChanged(sender As Object, e As EventArgs)
-        Throw New NotImplementedException("[paste]")
+        If Me.Visible Then
+            ReloadComboBoxPasteOptions()
+            TaskPane_CopyPaste_Refresh("FULL")
+        Else
+            HighlightRange(False)
+            BorderforRange(False)
+        End If
     End Sub
 
     Private Sub ActiveWorksheet_SelectionChange(chRange As Excel.Range)
@@ -557,7 +567,7 @@ Public Class TaskPane_CopyPaste
         TaskPane_CopyPaste_Refresh("FULL")
     End Sub
 
-    Private Sub Button1_Click(sender As Object, e As EventArgs)
+    Private Sub Button1_Click(sender As Object, e As EventArgs) Handles btn_CP_Clear.Click
         ChkPasteConfirmation.Checked = False
         cmbPasteOptions.SelectedItem = Nothing
         picPasteRange.Image = Nothing

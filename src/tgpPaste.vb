@@ -1,3 +1,5 @@
+Imports System.Data.SqlClient
+
 ''' <summary>
 ''' The paste routines: each takes the rows of a template range (row 0 = header row) and writes them
 ''' to the GP tables of its entity, returning one result line per document or row, Chr(13)-separated.
@@ -5,43 +7,98 @@
 Public Class tgpPaste
 
     Public Shared Function ActMaintPaste(ByVal dt As DataTable) As String
-        Throw New NotImplementedException("[paste]")
+        Dim sb As New System.Text.StringBuilder
+        For Each r As DataRow In DataRows(dt)
+            Dim sAccount As String = Col(dt, r, "Account")
+            Try
+                If sAccount = "" Then Throw New Exception("Account is required")
+                Dim oIndex As Object = RunSQL("SELECT ACTINDX FROM GL00105 WHERE ACTNUMST = @p0", sAccount)
+                If oIndex Is Nothing Then
+                    oIndex = CInt(RunSQL("SELECT ISNULL(MAX(ACTINDX), 0) + 1 FROM GL00105"))
+                    RunSQL("INSERT INTO GL00105 (ACTINDX, ACTNUMST) VALUES (@p0, @p1)", oIndex, sAccount)
+                End If
+                Dim aSegments() As String = (sAccount & "--").Split("-"c)
+                SaveRow(dt, r, "GL00100", 1, "Account Alias=ACTALIAS|Account Type=#ACCTTYPE:1|Account Description=ACTDESCR|Posting Type=#PSTNGTYP|Active=#ACTIVE:1|Typical Balance=#TPCLBLNC|Decimal Places=#DECPLACS|User Defined 1=USERDEF1|User Defined 2=USERDEF2",
+                        "#ACTINDX", oIndex, "ACTNUMBR_1", aSegments(0), "ACTNUMBR_2", aSegments(1), "ACTNUMBR_3", aSegments(2))
+                sb.Append("Account: " & sAccount & Chr(13))
+            Catch ex As Exception
+                sb.Append("Error Account " & sAccount & ": " & ex.Message & Chr(13))
+            End Try
+        Next
+        Return sb.ToString
     End Function
 
+    ''' <summary>
+    ''' One journal entry per document (rows whose header columns are blank belong to the one above). A
+    ''' document is saved, with the next journal entry number unless the sheet gives one, only when its lines
+    ''' balance and every account exists; otherwise nothing of it is written.
+    ''' </summary>
     Public Shared Function JEntryPaste(ByVal dt As DataTable) As String
-        Throw New NotImplementedException("[paste]")
+        Dim sb As New System.Text.StringBuilder
+        For Each doc As List(Of DataRow) In Documents(dt, "Journal Entry Number", "Batch Number", "Reference", "Transaction Date")
+            Dim h As DataRow = doc(0)
+            Dim sRef As String = Col(dt, h, "Reference")
+            Try
+                Dim aIndex As New List(Of Object)
+                Dim nDebit, nCredit As Decimal
+                For Each r As DataRow In doc
+                    Dim oIndex As Object = RunSQL("SELECT ACTINDX FROM GL00105 WHERE ACTNUMST = @p0", Col(dt, r, "Account"))
+                    If oIndex Is Nothing Then Throw New Exception("account '" & Col(dt, r, "Account") & "' not found")
+                    aIndex.Add(oIndex)
+                    nDebit += Typed("#", Col(dt, r, "Debit")) : nCredit += Typed("#", Col(dt, r, "Credit"))
+                Next
+                If nDebit <> nCredit Then Throw New Exception("debits " & nDebit & " and credits " & nCredit & " do not balance")
+                Dim sJE As String = Col(dt, h, "Journal Entry Number")
+                If sJE = "" Then sJE = NextNumber("GL40000", "NJRNLENT")
+                RunSQL("INSERT INTO GL10000 (JRNENTRY, BACHNUMB, REFRENCE, TRXDATE, RVRSNGDT, SOURCDOC, CURNCYID) VALUES (@p0, @p1, @p2, @p3, @p4, @p5, @p6)",
+                       CInt(sJE), Col(dt, h, "Batch Number"), sRef, Typed("@", Col(dt, h, "Transaction Date")), Typed("@", Col(dt, h, "Reversing Date")), Col(dt, h, "Source Doc"), Col(dt, h, "Currency Id"))
+                For i As Integer = 0 To doc.Count - 1
+                    RunSQL("INSERT INTO GL10001 (JRNENTRY, SQNCLINE, ACTINDX, DEBITAMT, CRDTAMNT, DSCRIPTN) VALUES (@p0, @p1, @p2, @p3, @p4, @p5)",
+                           CInt(sJE), (i + 1) * 16384, aIndex(i), Typed("#", Col(dt, doc(i), "Debit")), Typed("#", Col(dt, doc(i), "Credit")), Col(dt, doc(i), "Distribution Reference"))
+                Next
+                sb.Append("Journal Entry: " & sJE & Chr(13))
+            Catch ex As Exception
+                sb.Append("Error Journal Entry " & sRef & ": " & ex.Message & Chr(13))
+            End Try
+        Next
+        Return sb.ToString
     End Function
 
     Public Shared Function ItemCurrencyPaste(ByVal dt As DataTable) As String
-        Throw New NotImplementedException("[paste]")
+        Return MasterPaste(dt, "Item Currency", "IV00105", 2, "Item Number=ITEMNMBR|Currency Id=CURNCYID|Decimal Places Currency=#DECPLCUR|List Price=#LISTPRCE",
+                           "Item Number=IV00101.ITEMNMBR|Currency Id=MC40200.CURNCYID")
     End Function
 
     Public Shared Function ItemMaintPaste(ByVal dt As DataTable) As String
-        Throw New NotImplementedException("[paste]")
+        Return MasterPaste(dt, "Item", "IV00101", 1, "Item Number=ITEMNMBR|Item Description=ITEMDESC|Short Description=ITEMSHNM|Generic Description=ITMGEDSC|Class Id=ITMCLSCD|Inactive=#INACTIVE|Item Type=#ITEMTYPE:1|Valuation Method=#VCTNMTHD:1|Tax Schedule Id=ITMTSHID|Unit Of Measure Schedule Id=UOMSCHDL|Shipping Weight=#ITEMSHWT|Standard Cost=#STNDCOST|Current Cost=#CURRCOST", "")
     End Function
 
     Public Shared Function ItemPriceListPaste(ByVal dt As DataTable) As String
-        Throw New NotImplementedException("[paste]")
+        Return MasterPaste(dt, "Item Price List", "IV00108", 4, "Item No=ITEMNMBR|Currency ID=CURNCYID|Price Level=PRCLEVEL|UofM=UOFM|End Quantity=#TOQTY:999999999999|Price=#UOMPRICE",
+                           "Item No=IV00101.ITEMNMBR|Currency ID=MC40200.CURNCYID|Price Level=IV40800.PRCLEVEL")
     End Function
 
     Public Shared Function ItemQuantitiesPaste(ByVal dt As DataTable) As String
-        Throw New NotImplementedException("[paste]")
+        Return MasterPaste(dt, "Item Quantities", "IV00102", 2, "Item Number=ITEMNMBR|Site ID=LOCNCODE|Bin=BINNMBR|Primary Vendor=PRIMVNDR|Order Point Qty=#ORDRPNTQTY|Order Up To Level=#ORDRUPTOLVL",
+                           "Item Number=IV00101.ITEMNMBR|Site ID=IV40700.LOCNCODE|Primary Vendor=PM00200.VENDORID")
     End Function
 
     Public Shared Function InvTransactionEntryPaste(ByVal dt As DataTable) As String
-        Throw New NotImplementedException("[paste]")
+        Return InvDocPaste(dt, False)
     End Function
 
     Public Shared Function InvTransferEntryPaste(ByVal dt As DataTable) As String
-        Throw New NotImplementedException("[paste]")
+        Return InvDocPaste(dt, True)
     End Function
 
     Public Shared Function ItemVendorPaste(ByVal dt As DataTable) As String
-        Throw New NotImplementedException("[paste]")
+        Return MasterPaste(dt, "Vendor Item", "IV00103", 2, "Item Number=ITEMNMBR|Vendor Id=VENDORID|Vendor Item Number=VNDITNUM|Vendor Item Description=VNDITDSC|Minimum Order Quantity=#MINORQTY|Maximum Order Quantity=#MAXORDQTY|Economic Order Quantity=#ECORDQTY|Last Originating Cost=#Last_Originating_Cost|Purchasing Unit Of Measure=PRCHSUOM",
+                           "Item Number=IV00101.ITEMNMBR|Vendor Id=PM00200.VENDORID")
     End Function
 
     Public Shared Function PriceSheetPaste(ByVal dt As DataTable) As String
-        Throw New NotImplementedException("[paste]")
+        Return MasterPaste(dt, "Price Sheet", "IV10401", 4, "Pricesheet=PRCSHID|Item No=ITEMNMBR|U Of M=UOFM|Start Qty=#QTYFROM|End Qty=#QTYTO:999999999999|Line Type=#EPITMTYP|Item Value=#PSITMVAL",
+                           "Pricesheet=IV10400.PRCSHID|Item No=IV00101.ITEMNMBR")
     End Function
 
     Public Shared Function PayablesPaste(ByVal dt As DataTable) As String
@@ -74,6 +131,143 @@ Public Class tgpPaste
 
     Public Shared Function SOPEntryPaste(ByVal dt As DataTable) As String
         Throw New NotImplementedException("[paste-ps]")
+    End Function
+
+
+    ''' <summary>
+    ''' An inventory transaction (adjustment) or transfer per document: every item and site must exist, then the
+    ''' header and its lines are saved under the sheet's document number or the next one.
+    ''' </summary>
+    Private Shared Function InvDocPaste(ByVal dt As DataTable, ByVal bTransfer As Boolean) As String
+        Dim sb As New System.Text.StringBuilder
+        For Each doc As List(Of DataRow) In Documents(dt, "Batch Number", "Document Number", "Document Date")
+            Dim h As DataRow = doc(0)
+            Dim sDoc As String = Col(dt, h, "Document Number")
+            Try
+                For Each r As DataRow In doc
+                    Check(dt, r, "ItemNo=IV00101.ITEMNMBR|Location Id=IV40700.LOCNCODE|From Location=IV40700.LOCNCODE|To Location=IV40700.LOCNCODE")
+                Next
+                If sDoc = "" Then sDoc = NextNumber("IV40100", If(bTransfer, "NXTIVXFR", "NXTIVNUM"))
+                Dim nType As Integer = If(bTransfer, 3, If(Col(dt, h, "Document Type") = "", 1, CInt(Col(dt, h, "Document Type"))))
+                RunSQL("INSERT INTO IV10000 (IVDOCNBR, IVDOCTYP, BACHNUMB, DOCDATE) VALUES (@p0, @p1, @p2, @p3)", sDoc, nType, Col(dt, h, "Batch Number"), Typed("@", Col(dt, h, "Document Date")))
+                For i As Integer = 0 To doc.Count - 1
+                    Dim r As DataRow = doc(i)
+                    RunSQL("INSERT INTO IV10001 (IVDOCNBR, IVDOCTYP, LNSEQNBR, ITEMNMBR, UOFM, TRXQTY, UNITCOST, TRXLOCTN, TRNSTLOC) VALUES (@p0, @p1, @p2, @p3, @p4, @p5, @p6, @p7, @p8)",
+                           sDoc, nType, (i + 1) * 16384, Col(dt, r, "ItemNo"), Col(dt, r, "Unit Of Measure"), Typed("#", Col(dt, r, If(bTransfer, "Quantity", "Transaction Quantity"))),
+                           Typed("#", Col(dt, r, "Unit Cost")), Col(dt, r, If(bTransfer, "From Location", "Location Id")), Col(dt, r, "To Location"))
+                Next
+                sb.Append(If(bTransfer, "Item Transfer: ", "Item Transaction: ") & sDoc & Chr(13))
+            Catch ex As Exception
+                sb.Append("Error " & If(bTransfer, "Item Transfer ", "Item Transaction ") & sDoc & ": " & ex.Message & Chr(13))
+            End Try
+        Next
+        Return sb.ToString
+    End Function
+
+    ''' <summary>
+    ''' A master record per row: sMap's "Header=COLUMN" pairs (# numeric, @ date, ":value" the default of a
+    ''' new record), the first nKeys its key, each required; sChecks' "Header=TABLE.COLUMN" pairs name the
+    ''' records a given value must exist as. Returns "sLabel: key" per row, or an Error line with the reason.
+    ''' </summary>
+    Private Shared Function MasterPaste(ByVal dt As DataTable, ByVal sLabel As String, ByVal sTable As String, ByVal nKeys As Integer, ByVal sMap As String, ByVal sChecks As String) As String
+        Dim sb As New System.Text.StringBuilder
+        For Each r As DataRow In DataRows(dt)
+            Dim sKey As String = String.Join(" ", sMap.Split("|"c).Take(nKeys).Select(Function(p) Col(dt, r, p.Split("="c)(0))))
+            Try
+                Check(dt, r, sChecks)
+                SaveRow(dt, r, sTable, nKeys, sMap)
+                sb.Append(sLabel & ": " & sKey & Chr(13))
+            Catch ex As Exception
+                sb.Append("Error " & sLabel & " " & sKey & ": " & ex.Message & Chr(13))
+            End Try
+        Next
+        Return sb.ToString
+    End Function
+
+    ''' <summary>Throws when a value the row gives for a "Header=TABLE.COLUMN" pair of sChecks is not in that table.</summary>
+    Private Shared Sub Check(ByVal dt As DataTable, ByVal r As DataRow, ByVal sChecks As String)
+        For Each sPair As String In sChecks.Split({"|"c}, StringSplitOptions.RemoveEmptyEntries)
+            Dim a() As String = sPair.Split("="c, "."c)
+            Dim sValue As String = Col(dt, r, a(0))
+            If sValue <> "" AndAlso CInt(RunSQL("SELECT COUNT(*) FROM " & a(1) & " WHERE " & a(2) & " = @p0", sValue)) = 0 Then
+                Throw New Exception(a(0) & " '" & sValue & "' not found")
+            End If
+        Next
+    End Sub
+
+    ''' <summary>
+    ''' Adds the row's record to sTable, or updates the one with its key (the first nKeys columns, the extra
+    ''' "COLUMN", value pairs first). An update writes only the values the row gives.
+    ''' </summary>
+    Private Shared Sub SaveRow(ByVal dt As DataTable, ByVal r As DataRow, ByVal sTable As String, ByVal nKeys As Integer, ByVal sMap As String, ParamArray extra() As Object)
+        Dim aCols As New List(Of String), aVals As New List(Of Object), aGiven As New List(Of Boolean)
+        For i As Integer = 0 To extra.Length - 1 Step 2
+            aCols.Add(extra(i).ToString.TrimStart("#"c, "@"c)) : aVals.Add(extra(i + 1)) : aGiven.Add(True)
+        Next
+        For Each sPair As String In sMap.Split("|"c)
+            Dim a() As String = sPair.Split("="c, ":"c)
+            Dim sValue As String = Col(dt, r, a(0))
+            If aCols.Count < nKeys And sValue = "" Then Throw New Exception(a(0) & " is required")
+            aCols.Add(a(1).TrimStart("#"c, "@"c)) : aVals.Add(Typed(a(1), If(sValue = "" And a.Length > 2, a(a.Length - 1), sValue))) : aGiven.Add(sValue <> "")
+        Next
+        Dim sWhere As String = String.Join(" AND ", aCols.Take(nKeys).Select(Function(c, i) c & " = @p" & i))
+        Dim aSet = Enumerable.Range(nKeys, aCols.Count - nKeys).Where(Function(i) aGiven(i)).Select(Function(i) aCols(i) & " = @p" & i).ToList
+        If CInt(RunSQL("SELECT COUNT(*) FROM " & sTable & " WHERE " & sWhere, aVals.ToArray)) = 0 Then
+            RunSQL("INSERT INTO " & sTable & " (" & String.Join(", ", aCols) & ") VALUES (" & String.Join(", ", aCols.Select(Function(c, i) "@p" & i)) & ")", aVals.ToArray)
+        ElseIf aSet.Count > 0 Then
+            RunSQL("UPDATE " & sTable & " SET " & String.Join(", ", aSet) & " WHERE " & sWhere, aVals.ToArray)
+        End If
+    End Sub
+
+    ''' <summary>The value of the row under the template header (row 0; "*" marks and case aside), or "" when the sheet has no such column.</summary>
+    Private Shared Function Col(ByVal dt As DataTable, ByVal r As DataRow, ByVal sHeader As String) As String
+        For i As Integer = 0 To dt.Columns.Count - 1
+            If String.Equals(dt.Rows(0)(i).ToString.Replace("*", "").Trim, sHeader, StringComparison.OrdinalIgnoreCase) Then Return r(i).ToString.Trim
+        Next
+        Return ""
+    End Function
+
+    ''' <summary>A cell's text as its column takes it: "#…" a number, "@…" a date (blank: 0 and 1900-01-01).</summary>
+    Private Shared Function Typed(ByVal sColumn As String, ByVal sValue As String) As Object
+        If sColumn.StartsWith("#") Then Return If(sValue = "", 0D, CDec(sValue))
+        If sColumn.StartsWith("@") Then Return If(sValue = "", New DateTime(1900, 1, 1), CDate(sValue))
+        Return sValue
+    End Function
+
+    ''' <summary>The rows under the header row that hold any value.</summary>
+    Private Shared Function DataRows(ByVal dt As DataTable) As List(Of DataRow)
+        Return dt.Rows.Cast(Of DataRow).Skip(1).Where(Function(r) r.ItemArray.Any(Function(v) v.ToString.Trim <> "")).ToList
+    End Function
+
+    ''' <summary>The data rows by document: a row starts a new one when it gives key values other than the document's; a row with none belongs to the one above.</summary>
+    Private Shared Function Documents(ByVal dt As DataTable, ParamArray keys() As String) As List(Of List(Of DataRow))
+        Dim docs As New List(Of List(Of DataRow))
+        Dim sLast As String = Nothing
+        For Each r As DataRow In DataRows(dt)
+            Dim sKey As String = String.Join("|", keys.Select(Function(k) Col(dt, r, k)))
+            If docs.Count = 0 OrElse (sKey.Replace("|", "") <> "" AndAlso sKey <> sLast) Then docs.Add(New List(Of DataRow)) : sLast = sKey
+            docs.Last.Add(r)
+        Next
+        Return docs
+    End Function
+
+    ''' <summary>The setup table's next number (optionally of the row where sWhere holds for @p1), moved on by one.</summary>
+    Private Shared Function NextNumber(ByVal sTable As String, ByVal sColumn As String, Optional ByVal sWhere As String = "1 = 1", Optional ByVal oKey As Object = "") As String
+        Dim sNumber As String = RunSQL("SELECT " & sColumn & " FROM " & sTable & " WHERE " & sWhere, "", oKey).ToString.Trim
+        Dim m As System.Text.RegularExpressions.Match = System.Text.RegularExpressions.Regex.Match(sNumber, "\d+$")
+        Dim sNext As String = sNumber.Substring(0, m.Index) & (CLng(m.Value) + 1).ToString.PadLeft(m.Length, "0"c)
+        RunSQL("UPDATE " & sTable & " SET " & sColumn & " = @p0 WHERE " & sWhere, sNext, oKey)
+        Return sNumber
+    End Function
+
+    ''' <summary>Runs the SQL on the company database with the values as @p0, @p1 …; returns the first value it selects.</summary>
+    Private Shared Function RunSQL(ByVal sSQL As String, ParamArray values() As Object) As Object
+        Using cmd As New SqlCommand(sSQL, TitaniumGP.sConn)
+            For i As Integer = 0 To values.Length - 1
+                cmd.Parameters.AddWithValue("@p" & i, values(i))
+            Next
+            Return cmd.ExecuteScalar()
+        End Using
     End Function
 
 End Class

@@ -1,0 +1,149 @@
+Imports System.Windows.Forms
+Imports Microsoft.Office.Interop.Excel
+Imports Microsoft.Office.Tools.Ribbon
+
+''' <summary>Paste to GP: the Copy/Paste pane and the paste routines, on sheets made from the ribbon's templates.</summary>
+Public Class PasteTests
+    Implements IDisposable
+
+    ''' <summary>Leaves the company connection closed, as a test found it.</summary>
+    Public Sub Dispose() Implements IDisposable.Dispose
+        TitaniumGP.sConn.Close()
+    End Sub
+
+    ''' <summary>Logged in to TWO as sa with the licence flags the pane needs, and a fresh workbook.</summary>
+    Friend Shared Sub Gates()
+        Connect()
+        TitaniumGP.Activated = True : TitaniumGP.GoodLicense = True : TitaniumGP.EnabledCopyPaste = True : TitaniumGP.TablesCreated = True
+        Globals.ThisAddIn.Application.Workbooks.Add()
+    End Sub
+
+    ''' <summary>
+    ''' The template of the button on a new sheet, with the rows written under its header row (values by
+    ''' header, "*" marks aside), and the header row and rows selected.
+    ''' </summary>
+    Friend Shared Function TemplateSheet(btn As RibbonButton, firstHeader As String, ParamArray rows As Dictionary(Of String, String)()) As Range
+        Answering(DialogResult.OK, Sub() btn.PerformClick())
+        Dim ws As Worksheet = Globals.ThisAddIn.Application.ActiveSheet
+        For r As Integer = 1 To 40
+            For c As Integer = 1 To 5
+                If Txt(ws.Cells(r, c).Value).Replace("*", "").Trim = firstHeader Then
+                    Dim n As Integer = 0
+                    While Txt(ws.Cells(r, c + n).Value) <> "" : n += 1 : End While
+                    For i As Integer = 0 To rows.Length - 1
+                        For k As Integer = 0 To n - 1
+                            Dim h As String = Txt(ws.Cells(r, c + k).Value).Replace("*", "").Trim
+                            If rows(i).ContainsKey(h) Then ws.Cells(r + 1 + i, c + k).Value = rows(i)(h)
+                        Next
+                    Next
+                    Dim rng As Range = ws.Range(ws.Cells(r, c), ws.Cells(r + rows.Length, c + n - 1))
+                    rng.Select()
+                    Return rng
+                End If
+            Next
+        Next
+        Throw New Exception("no header " & firstHeader)
+    End Function
+
+    Friend Shared Function Txt(o As Object) As String
+        Return If(o Is Nothing, "", o.ToString)
+    End Function
+
+    Friend Shared Function Row(ParamArray pairs() As String) As Dictionary(Of String, String)
+        Dim d As New Dictionary(Of String, String)
+        For i As Integer = 0 To pairs.Length - 1 Step 2
+            d(pairs(i)) = pairs(i + 1)
+        Next
+        Return d
+    End Function
+
+    ''' <summary>The Copy/Paste pane opened from the ribbon, refreshed, and the function chosen.</summary>
+    Friend Shared Function OpenPane(sFunction As String) As TaskPane_CopyPaste
+        TGPFunctions.SetupTaskPanes("", "CLOSEALL")
+        Answering(DialogResult.OK, Sub() Globals.Ribbons.Ribbon1.Rb_CP_PastePane.PerformClick())
+        Dim cp As TaskPane_CopyPaste = TitaniumGP.uTaskPaneCopyPaste
+        Answering(DialogResult.OK, Sub()
+                                       cp.btn_CP_Refresh.PerformClick()
+                                       cp.cmbPasteOptions.SelectedItem = cp.cmbPasteOptions.Items.Cast(Of String).First(Function(i) i.EndsWith(" " & sFunction))
+                                   End Sub)
+        Return cp
+    End Function
+
+    ''' <summary>The function chosen in the pane, confirmed, and Process Paste clicked.</summary>
+    Friend Shared Function PasteThroughPane(sFunction As String) As TaskPane_CopyPaste
+        Dim cp = OpenPane(sFunction)
+        Answering(DialogResult.OK, Sub()
+                                       cp.ChkPasteConfirmation.Checked = True
+                                       cp.btn_CP_proceed.PerformClick()
+                                   End Sub)
+        Return cp
+    End Function
+
+    <Fact>
+    Public Sub AccountsPastedThroughThePaneAppearInTheAccountMaster()
+        Gates()
+        TemplateSheet(Globals.Ribbons.Ribbon1.sp_PTempl_Accounts, "Account",
+                      Row("Account", "000-1300-00", "Account Description", "Accounts Receivable", "Typical Balance", "0"),
+                      Row("Account", "000-4100-00", "Account Description", "Sales - Renamed"))
+        Dim cp = PasteThroughPane("Account Maintenance")
+        Assert.Equal("Account: 000-1300-00" & vbNewLine & "Account: 000-4100-00" & vbNewLine, cp.txtResults.Text)
+        Assert.Equal("Accounts Receivable", Scalar(TitaniumGP.sConn, "SELECT RTRIM(ACTDESCR) FROM GL00100 a JOIN GL00105 n ON n.ACTINDX = a.ACTINDX WHERE ACTNUMST = '000-1300-00' AND ACTNUMBR_2 = '1300' AND ACTIVE = 1"))
+        Assert.Equal("Sales - Renamed", Scalar(TitaniumGP.sConn, "SELECT RTRIM(ACTDESCR) FROM GL00100 WHERE ACTINDX = 2 AND TPCLBLNC = 1"))
+    End Sub
+
+    <Fact>
+    Public Sub ABalancedJournalEntryIsSavedWithItsLinesAndNumber()
+        Gates()
+        Dim nNext As Integer = CInt(Scalar(TitaniumGP.sConn, "SELECT NJRNLENT FROM GL40000"))
+        TemplateSheet(Globals.Ribbons.Ribbon1.sp_PTempl_JournalEntries, "Batch Number",
+                      Row("Batch Number", "JE-BAL", "Reference", "Cash sale", "Transaction Date", "2025-01-31", "Account", "000-1100-00", "Debit", "150.25"),
+                      Row("Account", "000-4100-00", "Credit", "150.25"))
+        Dim cp = PasteThroughPane("Journal Entries")
+        Assert.Equal("Journal Entry: " & nNext & vbNewLine, cp.txtResults.Text)
+        Assert.Equal(nNext + 1, CInt(Scalar(TitaniumGP.sConn, "SELECT NJRNLENT FROM GL40000")))
+        Assert.Equal("JE-BAL", Scalar(TitaniumGP.sConn, "SELECT RTRIM(BACHNUMB) FROM GL10000 WHERE JRNENTRY = " & nNext))
+        Assert.Equal(300.5D, CDec(Scalar(TitaniumGP.sConn, "SELECT SUM(DEBITAMT + CRDTAMNT) FROM GL10001 WHERE JRNENTRY = " & nNext & " AND ACTINDX IN (1, 2)")))
+    End Sub
+
+    <Fact>
+    Public Sub AnUnbalancedJournalEntryOrOneWithAnUnknownAccountIsRefusedWhole()
+        Gates()
+        Dim rng = TemplateSheet(Globals.Ribbons.Ribbon1.sp_PTempl_JournalEntries, "Batch Number",
+                      Row("Batch Number", "JE-BAD", "Reference", "Unbalanced", "Transaction Date", "2025-01-31", "Account", "000-1100-00", "Debit", "10"),
+                      Row("Account", "000-4100-00", "Credit", "9"),
+                      Row("Batch Number", "JE-BAD", "Reference", "Unknown", "Transaction Date", "2025-01-31", "Account", "000-1100-00", "Debit", "10"),
+                      Row("Account", "999-9999-99", "Credit", "10"))
+        Dim lines = tgpPaste.JEntryPaste(TGPFunctions.Range2DataTable(rng)).Split(Chr(13))
+        Assert.StartsWith("Error Journal Entry Unbalanced", lines(0))
+        Assert.StartsWith("Error Journal Entry Unknown: account '999-9999-99'", lines(1))
+        Assert.Equal(0, CInt(Scalar(TitaniumGP.sConn, "SELECT COUNT(*) FROM GL10000 WHERE BACHNUMB = 'JE-BAD'")))
+    End Sub
+
+    <Fact>
+    Public Sub ItemQuantitiesForAnUnknownSiteAreRefused()
+        Gates()
+        Dim rng = TemplateSheet(Globals.Ribbons.Ribbon1.sp_PTempl_ItemQuantities, "Item Number",
+                      Row("Item Number", "128 SDRAM", "Site ID", "NORTH"),
+                      Row("Item Number", "128 SDRAM", "Site ID", "NOWHERE"))
+        Dim lines = tgpPaste.ItemQuantitiesPaste(TGPFunctions.Range2DataTable(rng)).Split(Chr(13))
+        Assert.Equal("Item Quantities: 128 SDRAM NORTH", lines(0))
+        Assert.Equal("Error Item Quantities 128 SDRAM NOWHERE: Site ID 'NOWHERE' not found", lines(1))
+        Assert.Equal("NORTH", Scalar(TitaniumGP.sConn, "SELECT RTRIM(LOCNCODE) FROM IV00102 WHERE ITEMNMBR = '128 SDRAM'"))
+    End Sub
+
+    <Fact>
+    Public Sub AddActionColumnAddsTheColumnAndItsList()
+        Gates()
+        Dim rng = TemplateSheet(Globals.Ribbons.Ribbon1.sp_PTempl_PurchaseOrders, "PO Type", Row("PO Number", "PO-1"), Row("PO Number", "PO-2"))
+        Dim ws As Worksheet = Globals.ThisAddIn.Application.ActiveSheet
+        ws.ListObjects.Add(XlListObjectSourceType.xlSrcRange, rng, , XlYesNoGuess.xlYes).Name = "frmTGP_PurchaseOrders"
+        ws.CustomProperties.Add("TGPSL_ExcelTableName", "frmTGP_PurchaseOrders")
+        Dim cp = OpenPane("Purchase Orders")
+        Answering(DialogResult.OK, Sub() cp.btn_CP_AddActionColumn.PerformClick())
+        Assert.Equal("Action", ws.ListObjects("frmTGP_PurchaseOrders").ListColumns(1).Name)
+        Assert.Equal("DeleteDoc,Ignore,UpdateHeader,VoidDoc", ws.Range("B12").Validation.Formula1)
+        Dim shown = Answering(DialogResult.OK, Sub() cp.btn_CP_AddActionColumn.PerformClick())
+        Assert.Contains(shown, Function(m) m.Contains("Action Column already exists"))
+    End Sub
+
+End Class
