@@ -101,38 +101,128 @@ Public Class tgpPaste
                            "Pricesheet=IV10400.PRCSHID|Item No=IV00101.ITEMNMBR")
     End Function
 
+    ''' <summary>A payables transaction per document, for a vendor that exists, under the next voucher number.</summary>
     Public Shared Function PayablesPaste(ByVal dt As DataTable) As String
-        Throw New NotImplementedException("[paste-ps]")
+        Dim sb As New System.Text.StringBuilder
+        For Each doc As List(Of DataRow) In Documents(dt, "Document Number", "Vendor Id")
+            Dim h As DataRow = doc(0)
+            Dim sDoc As String = Col(dt, h, "Document Number")
+            Try
+                If Col(dt, h, "Vendor Id") = "" Then Throw New Exception("Vendor Id is required")
+                Check(dt, h, "Vendor Id=PM00200.VENDORID")
+                Dim nPurchases As Decimal = Typed("#", Col(dt, h, "Purchases")), nTrade As Decimal = Typed("#", Col(dt, h, "Trade Discount")), nFreight As Decimal = Typed("#", Col(dt, h, "Freight")),
+                    nMisc As Decimal = Typed("#", Col(dt, h, "Miscellaneous")), nTax As Decimal = Typed("#", Col(dt, h, "Tax"))
+                Dim sVoucher As String = NextNumber("PM40100", "NTVCHNUM")
+                RunSQL("INSERT INTO PM10000 (VCHNUMWK, BACHNUMB, DOCTYPE, DOCDATE, TRXDSCRN, VENDORID, DOCNUMBR, PORDNMBR, PRCHAMNT, TRDISAMT, FRTAMNT, MSCCHAMT, TAXAMNT, DOCAMNT) VALUES (@p0, @p1, @p2, @p3, @p4, @p5, @p6, @p7, @p8, @p9, @p10, @p11, @p12, @p13)",
+                       sVoucher, Col(dt, h, "Batch Number"), Typed("#", If(Col(dt, h, "Document Type") = "", "1", Col(dt, h, "Document Type"))), Typed("@", Col(dt, h, "Doc. Date")), Col(dt, h, "Description"),
+                       Col(dt, h, "Vendor Id"), sDoc, Col(dt, h, "PO Number"), nPurchases, nTrade, nFreight, nMisc, nTax, nPurchases - nTrade + nFreight + nMisc + nTax)
+                sb.Append("Payables Transaction: " & sVoucher & Chr(13))
+            Catch ex As Exception
+                sb.Append("Error Payables Transaction " & sDoc & ": " & ex.Message & Chr(13))
+            End Try
+        Next
+        Return sb.ToString
     End Function
 
+    ''' <summary>
+    ''' A purchase order per document: "Purchase" (or no action) saves a new one with its lines under the sheet's
+    ''' number or the next; "UpdateLine" and "DeleteLine" change or remove the lines of the item given on an existing one.
+    ''' </summary>
     Public Shared Function POEntryPaste(ByVal dt As DataTable) As String
-        Throw New NotImplementedException("[paste-ps]")
+        Dim sb As New System.Text.StringBuilder
+        For Each doc As List(Of DataRow) In Documents(dt, "PO Number", "Vendor ID")
+            Dim h As DataRow = doc(0)
+            Dim sPO As String = Col(dt, h, "PO Number")
+            Dim sAction As String = Col(dt, h, "Action")
+            Try
+                If sAction = ProcessStyles.UpdateLine.ToString Or sAction = ProcessStyles.DeleteLine.ToString Then
+                    If CInt(RunSQL("SELECT COUNT(*) FROM POP10100 WHERE PONUMBER = @p0", sPO)) = 0 Then Throw New Exception("PO Number '" & sPO & "' not found")
+                    For Each r As DataRow In doc
+                        If sAction = ProcessStyles.DeleteLine.ToString Then
+                            RunSQL("DELETE FROM POP10110 WHERE PONUMBER = @p0 AND ITEMNMBR = @p1", sPO, Col(dt, r, "Item Number"))
+                        Else
+                            RunSQL("UPDATE POP10110 SET QTYORDER = @p2, UNITCOST = @p3, EXTDCOST = @p2 * @p3 WHERE PONUMBER = @p0 AND ITEMNMBR = @p1",
+                                   sPO, Col(dt, r, "Item Number"), Typed("#", Col(dt, r, "Quantity")), Typed("#", Col(dt, r, "Unit Cost")))
+                        End If
+                    Next
+                Else
+                    If Col(dt, h, "Vendor ID") = "" Then Throw New Exception("Vendor ID is required")
+                    For Each r As DataRow In doc
+                        Check(dt, r, "Vendor ID=PM00200.VENDORID|Item Number=IV00101.ITEMNMBR|Site ID=IV40700.LOCNCODE")
+                    Next
+                    If sPO = "" Then sPO = NextNumber("POP40100", "PONUMBER")
+                    Dim nTotal As Decimal = 0
+                    For i As Integer = 0 To doc.Count - 1
+                        Dim r As DataRow = doc(i)
+                        Dim nQty As Decimal = Typed("#", Col(dt, r, "Quantity")), nCost As Decimal = Typed("#", Col(dt, r, "Unit Cost"))
+                        RunSQL("INSERT INTO POP10110 (PONUMBER, ORD, ITEMNMBR, ITEMDESC, VNDITNUM, LOCNCODE, UOFM, QTYORDER, UNITCOST, EXTDCOST) VALUES (@p0, @p1, @p2, @p3, @p4, @p5, @p6, @p7, @p8, @p9)",
+                               sPO, (i + 1) * 16384, Col(dt, r, "Item Number"), Col(dt, r, "Item Description"), Col(dt, r, "Vendor Item Number"), Col(dt, r, "Site ID"), Col(dt, r, "Unit Of Measure"), nQty, nCost, nQty * nCost)
+                        nTotal += nQty * nCost
+                    Next
+                    RunSQL("INSERT INTO POP10100 (PONUMBER, POTYPE, POSTATUS, VENDORID, VENDNAME, DOCDATE, BUYERID, CURNCYID, SUBTOTAL) VALUES (@p0, @p1, 1, @p2, @p3, @p4, @p5, @p6, @p7)",
+                           sPO, Typed("#", If(Col(dt, h, "PO Type") = "", "1", Col(dt, h, "PO Type"))), Col(dt, h, "Vendor ID"), Col(dt, h, "Vendor Name"), Typed("@", Col(dt, h, "Document Date")), Col(dt, h, "Buyer ID"), Col(dt, h, "Currency Id"), nTotal)
+                End If
+                sb.Append("Purchase Order: " & sPO & Chr(13))
+            Catch ex As Exception
+                sb.Append("Error Purchase Order " & sPO & ": " & ex.Message & Chr(13))
+            End Try
+        Next
+        Return sb.ToString
     End Function
 
     Public Shared Function VendorAddressPaste(ByVal dt As DataTable) As String
-        Throw New NotImplementedException("[paste-ps]")
+        Return MasterPaste(dt, "Vendor Address", "PM00300", 2, "Vendor ID=VENDORID|Address Code=ADRSCODE|Vendor Contact=VNDCNTCT|Address 1=ADDRESS1|Address 2=ADDRESS2|Address 3=ADDRESS3|City=CITY|State=STATE|Zip Code=ZIPCODE|Country=COUNTRY|Phone Number 1=PHNUMBR1|Phone Number 2=PHNUMBR2|Phone 3=PHONE3|Fax Number=FAXNUMBR|Shipping Method=SHIPMTHD|Tax Schedule ID=TAXSCHID",
+                           "Vendor ID=PM00200.VENDORID")
     End Function
 
     Public Shared Function VendorPaste(ByVal dt As DataTable) As String
-        Throw New NotImplementedException("[paste-ps]")
+        Return MasterPaste(dt, "Vendor", "PM00200", 1, "Vendor Id=VENDORID|Vendor Name=VENDNAME|Vendor Short Name=VENDSHNM|Vendor Check Name=VNDCHKNM|Hold=#HOLD|Vendor Status=#VENDSTTS:1|Vendor Class Id=VNDCLSID|Primary Vendor Address Id=VADDCDPR|Vendor Contact=VNDCNTCT|Address 1=ADDRESS1|Address 2=ADDRESS2|Address 3=ADDRESS3|City=CITY|State=STATE|Zip Code=ZIPCODE|Country=COUNTRY|Phone 1=PHNUMBR1|Fax Number=FAXNUMBR|Currency Id=CURNCYID|Payment Terms Id=PYMTRMID", "")
     End Function
 
     Public Shared Function CustomerAddressPaste(ByVal dt As DataTable) As String
-        Throw New NotImplementedException("[paste-ps]")
+        Return MasterPaste(dt, "Customer Address", "RM00102", 2, "Customer Number=CUSTNMBR|Address Id=ADRSCODE|Salesperson Id=SLPRSNID|Ups Zone=UPSZONE|Shipping Method=SHIPMTHD|Tax Schedule=TAXSCHID|Contact Person=CNTCPRSN|Customer Address One=ADDRESS1|Customer Address Two=ADDRESS2|Customer Address Three=ADDRESS3|Customer Country=COUNTRY|Customer City=CITY|Customer State=STATE|Customer Zip=ZIP|Phone One=PHONE1|Phone Two=PHONE2|Phone Three=PHONE3|Fax=FAX",
+                           "Customer Number=RM00101.CUSTNMBR")
     End Function
 
     Public Shared Function CustomerItemPaste(ByVal dt As DataTable) As String
-        Throw New NotImplementedException("[paste-ps]")
+        Return MasterPaste(dt, "Customer Item", "SOP60300", 2, "Customer Id=CUSTNMBR|Item Number=ITEMNMBR|Customer Item=CUSTITEMNMBR|Customer Item Description=CUSTITEMDESC|Customer Item Short Name=CUSTITEMSHORTNAME|Customer Generic=CUSTITEMGENERICDESC",
+                           "Customer Id=RM00101.CUSTNMBR|Item Number=IV00101.ITEMNMBR")
     End Function
 
     Public Shared Function CustomerPaste(ByVal dt As DataTable) As String
-        Throw New NotImplementedException("[paste-ps]")
+        Return MasterPaste(dt, "Customer", "RM00101", 1, "Customer Number=CUSTNMBR|Hold Status=#HOLD|Inactive=#INACTIVE|Customer Name=CUSTNAME|Short Name=SHRTNAME|Statement Name=STMTNAME|Customer Class Id=CUSTCLAS|Primary Address Id=ADRSCODE|Contact Person=CNTCPRSN|Customer Address One=ADDRESS1|Customer Address Two=ADDRESS2|Customer Address Three=ADDRESS3|City=CITY|State=STATE|Zip Code=ZIP|Country=COUNTRY|Phone One=PHONE1|Fax=FAX|Price Level=PRCLEVEL|Payment Terms Id=PYMTRMID|Credit Limit Amount=#CRLMTAMT", "")
     End Function
 
+    ''' <summary>A sales transaction per document, for a customer and items that exist, under the sheet's number or the next of its type.</summary>
     Public Shared Function SOPEntryPaste(ByVal dt As DataTable) As String
-        Throw New NotImplementedException("[paste-ps]")
+        Dim sb As New System.Text.StringBuilder
+        For Each doc As List(Of DataRow) In Documents(dt, "Type", "Document No", "Customer No")
+            Dim h As DataRow = doc(0)
+            Dim sDoc As String = Col(dt, h, "Document No")
+            Try
+                If Col(dt, h, "Customer No") = "" Then Throw New Exception("Customer No is required")
+                For Each r As DataRow In doc
+                    Check(dt, r, "Customer No=RM00101.CUSTNMBR|ItemNo=IV00101.ITEMNMBR|Line Site ID=IV40700.LOCNCODE")
+                Next
+                Dim nType As Integer = CInt(Typed("#", If(Col(dt, h, "Type") = "", "2", Col(dt, h, "Type"))))
+                If sDoc = "" Then sDoc = NextNumber("SOP40200", "SOPNUMBE", "SOPTYPE = @p1", nType)
+                Dim nTotal As Decimal = 0
+                For i As Integer = 0 To doc.Count - 1
+                    Dim r As DataRow = doc(i)
+                    Dim nQty As Decimal = Typed("#", Col(dt, r, "Quantity")), nPrice As Decimal = Typed("#", Col(dt, r, "Unit Price"))
+                    RunSQL("INSERT INTO SOP10200 (SOPTYPE, SOPNUMBE, LNITMSEQ, ITEMNMBR, ITEMDESC, UOFM, LOCNCODE, QUANTITY, UNITPRCE, XTNDPRCE) VALUES (@p0, @p1, @p2, @p3, @p4, @p5, @p6, @p7, @p8, @p9)",
+                           nType, sDoc, (i + 1) * 16384, Col(dt, r, "ItemNo"), Col(dt, r, "Description"), Col(dt, r, "UofM"), Col(dt, r, "Line Site ID"), nQty, nPrice, nQty * nPrice)
+                    nTotal += nQty * nPrice
+                Next
+                RunSQL("INSERT INTO SOP10100 (SOPTYPE, SOPNUMBE, DOCID, CUSTNMBR, CUSTNAME, DOCDATE, BACHNUMB, LOCNCODE, CURNCYID, CSTPONBR, DOCAMNT) VALUES (@p0, @p1, @p2, @p3, @p4, @p5, @p6, @p7, @p8, @p9, @p10)",
+                       nType, sDoc, Col(dt, h, "TypeID"), Col(dt, h, "Customer No"), Col(dt, h, "Customer Name"), Typed("@", Col(dt, h, "Doc Date")), Col(dt, h, "Batch ID"), Col(dt, h, "Default Site Id"), Col(dt, h, "Currency ID"), Col(dt, h, "Customer PO"), nTotal)
+                sb.Append("Sales Transaction: " & sDoc & Chr(13))
+            Catch ex As Exception
+                sb.Append("Error Sales Transaction " & sDoc & ": " & ex.Message & Chr(13))
+            End Try
+        Next
+        Return sb.ToString
     End Function
-
 
     ''' <summary>
     ''' An inventory transaction (adjustment) or transfer per document: every item and site must exist, then the

@@ -146,4 +146,63 @@ Public Class PasteTests
         Assert.Contains(shown, Function(m) m.Contains("Action Column already exists"))
     End Sub
 
+    <Fact>
+    Public Sub AVendorAndItsAddressAreAddedThenUpdated()
+        Gates()
+        Dim rib As RibTitaniumGP = Globals.Ribbons.Ribbon1
+        Dim sID As String = "V" & DateTime.Now.Ticks Mod 10000000000L
+        For Each sCity In {"Perth", "Darwin"}
+            Assert.Equal("Vendor: " & sID & Chr(13), tgpPaste.VendorPaste(TGPFunctions.Range2DataTable(
+                TemplateSheet(rib.sp_PTempl_Vendors, "Vendor Id", Row("Vendor Id", sID, "Vendor Name", "Outback " & sCity, "City", sCity)))))
+            Assert.Equal("Vendor Address: " & sID & " REMIT" & Chr(13), tgpPaste.VendorAddressPaste(TGPFunctions.Range2DataTable(
+                TemplateSheet(rib.sp_PTempl_VendorAddresses, "Vendor ID", Row("Vendor ID", sID, "Address Code", "REMIT", "City", sCity)))))
+        Next
+        Assert.Equal("Outback Darwin|Darwin|1", Scalar(TitaniumGP.sConn, "SELECT RTRIM(VENDNAME) + '|' + RTRIM(CITY) + '|' + CAST(VENDSTTS AS varchar(5)) FROM PM00200 WHERE VENDORID = '" & sID & "'"))
+        Assert.Equal("Darwin", Scalar(TitaniumGP.sConn, "SELECT RTRIM(CITY) FROM PM00300 WHERE VENDORID = '" & sID & "' AND ADRSCODE = 'REMIT'"))
+        Assert.StartsWith("Error Vendor Address NOSUCHVENDOR REMIT: Vendor ID 'NOSUCHVENDOR' not found", tgpPaste.VendorAddressPaste(TGPFunctions.Range2DataTable(
+                TemplateSheet(rib.sp_PTempl_VendorAddresses, "Vendor ID", Row("Vendor ID", "NOSUCHVENDOR", "Address Code", "REMIT")))))
+    End Sub
+
+    <Fact>
+    Public Sub APurchaseOrderIsSavedWithItsNumberAndAnUpdateLineRowChangesItsLine()
+        Gates()
+        Dim rib As RibTitaniumGP = Globals.Ribbons.Ribbon1
+        Dim sNext As String = Scalar(TitaniumGP.sConn, "SELECT RTRIM(PONUMBER) FROM POP40100").ToString
+        Dim sResult = tgpPaste.POEntryPaste(TGPFunctions.Range2DataTable(TemplateSheet(rib.sp_PTempl_PurchaseOrders, "PO Type",
+                      Row("Vendor ID", "ACETRAVE0001", "Item Number", "128 SDRAM", "Site ID", "WAREHOUSE", "Quantity", "2", "Unit Cost", "20"),
+                      Row("Item Number", "ACCS-CRD-12WH", "Site ID", "NORTH", "Quantity", "5", "Unit Cost", "1.5"))))
+        Assert.Equal("Purchase Order: " & sNext & Chr(13), sResult)
+        Dim sPO As String = sResult.Substring(sResult.IndexOf(":") + 1, sResult.IndexOf(Chr(13)) - sResult.IndexOf(":") - 1).Trim
+        Assert.Equal(47.5D, CDec(Scalar(TitaniumGP.sConn, "SELECT SUBTOTAL FROM POP10100 WHERE PONUMBER = '" & sPO & "'")))
+
+        Dim dt = TGPFunctions.Range2DataTable(TemplateSheet(rib.sp_PTempl_PurchaseOrders, "PO Type",
+                      Row("PO Number", sPO, "Vendor ID", "ACETRAVE0001", "Item Number", "ACCS-CRD-12WH", "Quantity", "8", "Unit Cost", "1.5")))
+        dt.Columns.Add().DefaultValue = ""
+        dt.Rows(0)(dt.Columns.Count - 1) = "Action" : dt.Rows(1)(dt.Columns.Count - 1) = "UpdateLine"
+        Assert.Equal("Purchase Order: " & sPO & Chr(13), tgpPaste.POEntryPaste(dt))
+        Assert.Equal(12D, CDec(Scalar(TitaniumGP.sConn, "SELECT EXTDCOST FROM POP10110 WHERE PONUMBER = '" & sPO & "' AND ITEMNMBR = 'ACCS-CRD-12WH' AND QTYORDER = 8")))
+        Assert.Equal(2D, CDec(Scalar(TitaniumGP.sConn, "SELECT QTYORDER FROM POP10110 WHERE PONUMBER = '" & sPO & "' AND ITEMNMBR = '128 SDRAM'")))
+    End Sub
+
+    <Fact>
+    Public Sub ASalesOrderForAnUnknownCustomerIsRefused()
+        Gates()
+        Dim nBefore As Integer = CInt(Scalar(TitaniumGP.sConn, "SELECT COUNT(*) FROM SOP10200"))
+        Dim sResult = tgpPaste.SOPEntryPaste(TGPFunctions.Range2DataTable(TemplateSheet(Globals.Ribbons.Ribbon1.sp_PTempl_SalesTransactions, "Type",
+                      Row("Type", "2", "Customer No", "NOBODY0001", "Doc Date", "2025-02-01", "Batch ID", "SO-BAD", "ItemNo", "128 SDRAM", "Quantity", "1"))))
+        Assert.Equal("Error Sales Transaction : Customer No 'NOBODY0001' not found" & Chr(13), sResult)
+        Assert.Equal(0, CInt(Scalar(TitaniumGP.sConn, "SELECT COUNT(*) FROM SOP10100 WHERE BACHNUMB = 'SO-BAD'")))
+        Assert.Equal(nBefore, CInt(Scalar(TitaniumGP.sConn, "SELECT COUNT(*) FROM SOP10200")))
+    End Sub
+
+    <Fact>
+    Public Sub APayablesTransactionGetsItsVoucherNumber()
+        Gates()
+        Dim sNext As String = Scalar(TitaniumGP.sConn, "SELECT RTRIM(NTVCHNUM) FROM PM40100").ToString
+        Dim sResult = tgpPaste.PayablesPaste(TGPFunctions.Range2DataTable(TemplateSheet(Globals.Ribbons.Ribbon1.sp_PTempl_PayableTransactions, "Batch Number",
+                      Row("Batch Number", "PM-1", "Document Type", "1", "Doc. Date", "2025-02-01", "Vendor Id", "ACETRAVE0001", "Document Number", "INV-77", "Purchases", "100", "Freight", "5"))))
+        Assert.Equal("Payables Transaction: " & sNext & Chr(13), sResult)
+        Assert.Equal(105D, CDec(Scalar(TitaniumGP.sConn, "SELECT DOCAMNT FROM PM10000 WHERE VCHNUMWK = '" & sNext & "' AND DOCNUMBR = 'INV-77'")))
+    End Sub
+
 End Class
