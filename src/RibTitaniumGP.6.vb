@@ -311,8 +311,7 @@ Partial Public Class RibTitaniumGP
             If V Is Nothing Then V = "All"
             VerifyRange(r, If(V <> "All", DdValidateEntity.SelectedItem.ToString, ""))
             SetupTaskPanes("TGPTASKPANE_VERIFY", "OPEN")
-            Dim q As New taskPane_Verify
-            q.TaskPane_Verify_Refresh()
+            uTaskPaneVerify.TaskPane_Verify_Refresh()
         Catch ex As Exception
             MessageBox.Show("Error:" & ex.Message, "ELRITRO+ btnValidate_Click", MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try

@@ -245,7 +245,7 @@ Partial Public Class TGPFunctions
                     Case "TGPTASKPANE_SMARTLIST" : uTaskPaneSmarterList = New TaskPane_SmarterList : uc = uTaskPaneSmarterList
                     Case "TGPTASKPANE_COPYPASTE" : uTaskPaneCopyPaste = New TaskPane_CopyPaste : uc = uTaskPaneCopyPaste
                     Case "TGPTASKPANE_SCROLLRECORDS" : uTaskPaneScrollRecords = New TaskPane_ScrollRecords : uc = uTaskPaneScrollRecords
-                    Case "TGPTASKPANE_RECONCILIATION" : uTaskPaneReconciliation = New TaskPane_Reconciliation : uc = uTaskPaneReconciliation
+                    Case "TGPTASKPANE_RECONCILIATION" : uTaskPaneReconciliation = New TaskPane_Reconciliation : uc = uTaskPaneReconciliation : uTaskPaneReconciliation.TaskPane_Reconciliation_Refresh()
                     Case "TGPTASKPANE_WHEREORDER" : uTaskPaneWhereOrder = New taskPane_WhereOrder : uc = uTaskPaneWhereOrder
                     Case "TGPTASKPANE_VERIFY" : uTaskPaneVerify = New taskPane_Verify : uc = uTaskPaneVerify
                     Case "TGPTASKPANE_REPORTS" : uTaskPaneReports = New TaskPane_SSRS : uc = uTaskPaneReports
@@ -377,8 +377,55 @@ Partial Public Class TGPFunctions
         Throw New NotImplementedException("[forms]")
     End Sub
 
+    ''' <summary>
+    ''' Counts, column by column, the selection's values found and not found in the GP master table of
+    ''' the entity: the one chosen, or for "" (All) the one the column's header names. Headers and
+    ''' entities are compared without spaces or dashes and upper-cased, as the Verify pane's field help
+    ''' says; a first row that names an entity is the header, not a value. Fills TGPVerify_Table
+    ''' (ProcesName, Value1 = found, Value2 = not found), TGPVerify_Rows and TGPVerify_Cols.
+    ''' </summary>
     Public Shared Sub VerifyRange(ByVal rng As Object, ByVal sEntity As String)
-        Throw New NotImplementedException("[verify]")
+        ' Entity, master table, key field and the header names that choose it.
+        Dim aEntities(,) As String = {
+            {"Accounts", "GL00105", "ACTNUMST", "ACCOUNTS|ACCOUNT|ACCOUNTNUMBER|ACCOUNTNO|ACTNUMST"},
+            {"Items", "IV00101", "ITEMNMBR", "ITEMS|ITEM|ITEMNO|ITEMNMBR|ITEMNUMBER"},
+            {"Vendors", "PM00200", "VENDORID", "VENDORS|VENDOR|VENDORID"},
+            {"Customers", "RM00101", "CUSTNMBR", "CUSTOMERS|CUSTOMER|CUSTOMERNO|CUSTOMERNUMBER|CUSTNMBR"},
+            {"Fixed Assets", "FA00100", "ASSETID", "FIXEDASSETS|FIXEDASSET|ASSETINDEX|ASSET|ASSETID"},
+            {"Payment Terms", "SY03300", "PYMTRMID", "PAYMENTTERMS|PAYMENTTERM|PAYTERM|PAYTERMS|PYMTRMID"},
+            {"Employees", "UPR00100", "EMPLOYID", "EMPLOYEES|EMPLOYID|EMPLOYEE|EMPLOYEEID"},
+            {"Pay Codes", "UPR40600", "PAYRCORD", "PAYCODES|PAYCODE|PAYRCORD"},
+            {"Locations", "IV40700", "LOCNCODE", "LOCATIONS|LOCATION|TRXLOCATION|LOCNCODE|LOCATIONCODE|SITE|SITEID"}}
+        Dim EntityOf = Function(o As Object) As Integer
+                           Dim sName As String = Convert.ToString(o).Replace(" ", "").Replace("-", "").ToUpper
+                           For e As Integer = 0 To aEntities.GetUpperBound(0)
+                               If sName <> "" AndAlso aEntities(e, 3).Split("|"c).Contains(sName) Then Return e
+                           Next
+                           Return -1
+                       End Function
+        Dim dt As New DataTable
+        dt.Columns.Add("ProcesName", GetType(String))
+        dt.Columns.Add("Value1", GetType(Integer))
+        dt.Columns.Add("Value2", GetType(Integer))
+        For c As Integer = 1 To rng.Columns.Count
+            Dim iHeader As Integer = EntityOf(rng.Cells(1, c).Value)
+            Dim iEntity As Integer = If(sEntity <> "", EntityOf(sEntity), iHeader)
+            If iEntity < 0 Then Continue For
+            Dim iFound As Integer = 0, iNotFound As Integer = 0
+            Using cmd As New SqlCommand("SELECT COUNT(*) FROM " & aEntities(iEntity, 1) & " WHERE " & aEntities(iEntity, 2) & " = @Value", sConn)
+                cmd.Parameters.Add("@Value", SqlDbType.VarChar)
+                For r As Integer = If(iHeader >= 0, 2, 1) To rng.Rows.Count
+                    Dim sValue As String = Trim(Convert.ToString(rng.Cells(r, c).Value))
+                    If sValue = "" Then Continue For
+                    cmd.Parameters("@Value").Value = sValue
+                    If CInt(cmd.ExecuteScalar()) > 0 Then iFound += 1 Else iNotFound += 1
+                Next
+            End Using
+            dt.Rows.Add(aEntities(iEntity, 0), iFound, iNotFound)
+        Next
+        TGPVerify_Table = dt
+        TGPVerify_Rows = rng.Rows.Count
+        TGPVerify_Cols = rng.Columns.Count
     End Sub
 
     Public Shared Sub CreateSubscription()

@@ -12,9 +12,14 @@ Imports System.Runtime.InteropServices
 Public Class clsUDFunctions
 
     ''' <summary>
-    ''' Must be set and open before GetGP is called, because a transaction is begun on it directly.
+    ''' The add-in's company connection, which must be open before GetGP is called, because a
+    ''' transaction is begun on it directly.
     ''' </summary>
-    Public sConn As SqlClient.SqlConnection
+    Public ReadOnly Property sConn As SqlClient.SqlConnection
+        Get
+            Return TitaniumGP.sConn
+        End Get
+    End Property
 
 
     Public Function GetColumnValue() As Double
@@ -73,6 +78,7 @@ Public Class clsUDFunctions
         End Select
 
         trnGPCalc = sConn.BeginTransaction
+        sWk = 1
 
         Cmd2 = New SqlClient.SqlCommand
         Cmd2.Connection = sConn
