@@ -268,7 +268,8 @@ Partial Public Class TGPFunctions
 
     ''' <summary>
     ''' A sheet name made of the module, name and suffix given, without the characters Excel refuses,
-    ''' short enough for Excel, and made unique in the active workbook with " (2)", " (3)" ….
+    ''' short enough for Excel, and made unique in the active workbook with "_2", "_3" …, so that it
+    ''' also serves unquoted in name references and in the table names built from it.
     ''' </summary>
     Public Shared Function GetWorksheetName(ByVal sKind As String, ByVal sModule As String, ByVal sName As String, Optional ByVal sSuffix As String = "") As String
         Dim sBase As String = String.Join("_", {sModule, sName, sSuffix}.Where(Function(p) p <> ""))
@@ -284,7 +285,7 @@ Partial Public Class TGPFunctions
         Dim i As Integer = 1
         While aNames.Contains(sSheetName.ToUpper)
             i += 1
-            sSheetName = sBase & " (" & i.ToString & ")"
+            sSheetName = sBase & "_" & i.ToString
         End While
         Return sSheetName
     End Function

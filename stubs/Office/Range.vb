@@ -527,8 +527,8 @@ Namespace Microsoft.Office.Interop.Excel
 
         ''' <summary>
         ''' The fragment (between StartFragment and EndFragment when marked): each table row gives a row of cells
-        ''' (colspan leaves blank cells), and the text outside tables gives one row per line (each br ends a
-        ''' line, an empty one too).
+        ''' (colspan leaves blank cells; a cell outside a row opens one), and the text outside tables gives one
+        ''' row per line (each br ends a line, an empty one too).
         ''' </summary>
         Friend Function HtmlRows(html As String) As List(Of List(Of String))
             Dim a As Integer = html.IndexOf("<!--StartFragment-->", StringComparison.OrdinalIgnoreCase)
@@ -575,6 +575,7 @@ Namespace Microsoft.Office.Interop.Excel
                     Case "td", "th"
                         endCell()
                         If Not closing Then
+                            If row Is Nothing Then row = New List(Of String)
                             cell = New StringBuilder()
                             Dim sp As Match = Regex.Match(m.Groups(3).Value, "colspan\s*=\s*['""]?(\d+)", RegexOptions.IgnoreCase)
                             span = If(sp.Success, CInt(sp.Groups(1).Value), 1)
