@@ -52,11 +52,11 @@ Partial Public Class RibTitaniumGP
             If serverThread.IsAlive Or serverThread.ThreadState = Threading.ThreadState.Running Then
                 serverThread.Abort()
             End If
-            Do While serverThread.ThreadState = Threading.ThreadState.AbortRequested And StartTime.AddSeconds(3) > Now()
+            Do While serverThread.IsAlive And StartTime.AddSeconds(3) > Now()
             Loop
 
-            If serverThread.ThreadState = Threading.ThreadState.Stopped Or serverThread.ThreadState = Threading.ThreadState.Aborted Or serverThread.ThreadState = Threading.ThreadState.AbortRequested Then
-                serverThread = New Threading.Thread(AddressOf StartNamedPipe)
+            If Not serverThread.IsAlive Then
+                serverThread = New Threading.Thread(AddressOf StartNamedPipe) With {.IsBackground = True}
             End If
 
             If Not serverThread.ThreadState = 0 Then serverThread.Start()

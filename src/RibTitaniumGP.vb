@@ -37,10 +37,8 @@ Partial Public Class RibTitaniumGP
     '//////////////////////////////////////////////////////////////
     ' Calls to server that are non-sql need an app server listener
     Dim serverThread As New Thread(AddressOf StartNamedPipe)
-    'These variables are used to close the named pipe server thread when this instance
-    'of the add in closes. Note in my testing Outlook will have a shutdown event
-    'and close the thread during exit of the program, Excel will not and
-    'results in an app hang
+    'The pipe thread is started as a background thread, so it does not keep Excel
+    'from closing
     Dim CanCloseThreadNow As Boolean = False
     Dim frm1 As New Form()
     '//////////////////////////////////////////////////////////////

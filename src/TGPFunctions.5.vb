@@ -381,28 +381,82 @@ Partial Public Class TGPFunctions
         Throw New NotImplementedException("[verify]")
     End Sub
 
+    ''' <summary>The subscription pane, made on the first Purchase click.</summary>
+    Private Shared SubscribePane As Microsoft.Office.Tools.CustomTaskPane
+
+    ''' <summary>Opens the subscription pane (TaskPane_Subscribe); its subscribe step creates the subscription customer.</summary>
     Public Shared Sub CreateSubscription()
-        Throw New NotImplementedException("[web]")
+        If SubscribePane Is Nothing Then
+            SubscribePane = Globals.ThisAddIn.CustomTaskPanes.Add(New TaskPane_Subscribe, "ELRITRO+ Subscribe")
+            SubscribePane.DockPosition = Microsoft.Office.Core.MsoCTPDockPosition.msoCTPDockPositionRight
+            SubscribePane.Width = 350
+        End If
+        SubscribePane.Visible = True
     End Sub
 
+    ''' <summary>True when the subscription service answers.</summary>
     Public Shared Function CheckForInternetConnection() As Boolean
-        Throw New NotImplementedException("[web]")
+        Try
+            Using client As New Net.WebClient
+                Using client.OpenRead("https://subscription.lanvitix.com/subscriptions.asmx")
+                End Using
+            End Using
+            Return True
+        Catch ex As Exception
+            Return False
+        End Try
     End Function
 
+    ''' <summary>Saves a config code's value in the add-in's config table, for every user ("") or for one user.</summary>
     Public Shared Sub elritroSaveConfig(ByVal sCode As String, ByVal sSection As String, ByVal sUser As String, ByVal sValue As String, ByVal bShowMessage As Boolean)
-        Throw New NotImplementedException("[web]")
+        Try
+            Using cmd As New SqlCommand("DELETE FROM TGPadvSystemConfig WHERE CODE = @Code AND USERID = @UserID " &
+                "INSERT INTO TGPadvSystemConfig (CODE, USERID, VALUE) VALUES (@Code, @UserID, @Value)", sConnSysDB)
+                cmd.Parameters.AddWithValue("@Code", sCode)
+                cmd.Parameters.AddWithValue("@UserID", sUser)
+                cmd.Parameters.AddWithValue("@Value", sValue)
+                cmd.ExecuteNonQuery()
+            End Using
+        Catch ex As Exception
+            AdvLogging("Error", "elritroSaveConfig", sCode, ex.Message)
+            If bShowMessage Then MessageBox.Show("Error saving " & sSection & " " & sCode & ": " & ex.Message, "ELRITRO+ Config", MessageBoxButtons.OK, MessageBoxIcon.Error)
+        End Try
     End Sub
 
+    ''' <summary>Registers the user with the registration service; its answer, or "" when it gives none.</summary>
     Public Shared Function RegisterAtLanviTix(ByVal sUserName As String, ByVal sCompany As String, ByVal sEmail As String, ByVal sInstruction As String) As String
-        Throw New NotImplementedException("[web]")
+        Try
+            Return New ELRITROService().Upload("1121", sUserName, "", sEmail, TGP_GlobalSiteName, sInstruction, sCompany, "", "", TGP_GlobalCompanyCity, TGP_GlobalCompanyState, "", "", "")
+        Catch ex As Exception
+            AdvLogging("Error", "RegisterAtLanviTix", "", ex.Message)
+            Return ""
+        End Try
     End Function
 
+    ''' <summary>The XML instruction sent to the registration service: the operation, the user and site, and the value.</summary>
     Public Shared Function xmlELRITROInstruction(ByVal sOperation As String, ByVal sEmail As String, ByVal sValue As String) As String
-        Throw New NotImplementedException("[web]")
+        Dim docData As String = "<ELRITROInstruction>"
+        docData = docData & "<Operation>" & sOperation & "</Operation>"
+        docData = docData & "<UserID>" & TGP_GlobalUserID & "</UserID>"
+        docData = docData & "<SiteName>" & TGP_GlobalSiteName & "</SiteName>"
+        docData = docData & "<eMail>" & sEmail & "</eMail>"
+        docData = docData & "<Value>" & sValue & "</Value>"
+        docData = docData & "<Version>" & TGP_GlobalTGPVersion & "</Version>"
+        Return docData & "</ELRITROInstruction>"
     End Function
 
+    ''' <summary>The data encrypted with the instruction key (TripleDES, UTF-16 text), in Base64.</summary>
     Public Shared Function EncDataELRITROInstruction(ByVal sData As String) As String
-        Throw New NotImplementedException("[web]")
+        Dim mStream As New IO.MemoryStream
+        Try
+            Dim inData() As Byte = Text.Encoding.Unicode.GetBytes(sData)
+            Dim cStream As New Security.Cryptography.CryptoStream(mStream, TripleDesTGPInstruction.CreateEncryptor(), Security.Cryptography.CryptoStreamMode.Write)
+            cStream.Write(inData, 0, inData.Length)
+            cStream.FlushFinalBlock()
+        Catch ex As Exception
+            AdvLogging("Error", "EncDataELRITROInstruction", "", ex.Message)
+        End Try
+        Return Convert.ToBase64String(mStream.ToArray)
     End Function
 
 End Class

@@ -9,7 +9,7 @@ Public Class TaskPane_Subscribe
 
     End Sub
 
-    Private Sub BtnSubscribe_Click(sender As Object, e As EventArgs)
+    Private Sub BtnSubscribe_Click(sender As Object, e As EventArgs) Handles Btn.Click
 
         Dim ctl As New ELRITROSubscription
         ctl.CreateSubscriptionCustomer()
