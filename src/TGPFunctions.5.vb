@@ -365,16 +365,371 @@ Partial Public Class TGPFunctions
         Throw New NotImplementedException("[smarter]")
     End Sub
 
+    ''' <summary>
+    ''' Writes the module's lists of GP data ("FIN", "PUR", "INV") into the sheet "TGP_Lists" and names
+    ''' them (tbl_FIN_Accounts …) for the forms' formulas and validations; the form sheet stays active.
+    ''' </summary>
     Public Shared Sub CreateTGPListsWorksheet(ByVal sModule As String)
-        Throw New NotImplementedException("[forms]")
+        Dim wsForm As Excel.Worksheet = Globals.ThisAddIn.Application.ActiveSheet
+        Try
+            If TGP_GlobalCompanyName = "" Then GetGPConfig()
+            If TGPDateFormat = "" Then TGPDateFormat = Globalization.CultureInfo.CurrentCulture.DateTimeFormat.ShortDatePattern
+            Dim wb As Excel.Workbook = Globals.ThisAddIn.Application.ActiveWorkbook
+            Dim wsList As Excel.Worksheet = Nothing
+            For Each ws As Excel.Worksheet In wb.Worksheets
+                If ws.Name = "TGP_Lists" Then wsList = ws
+            Next
+            If wsList Is Nothing Then
+                wsList = wb.Worksheets.Add(After:=wb.Worksheets(wb.Worksheets.Count))
+                wsList.Name = "TGP_Lists"
+            End If
+            Select Case sModule
+                Case "FIN"
+                    TGPList(wb, wsList, 1, sConn, "SELECT RTRIM(b.ACTNUMST), RTRIM(a.ACTDESCR) FROM GL00100 a JOIN GL00105 b ON a.ACTINDX = b.ACTINDX ORDER BY 1", "tbl_FIN_AccountsID", "tbl_FIN_Accounts")
+                    TGPList(wb, wsList, 3, sConnSysDB, "SELECT RTRIM(CURNCYID) FROM MC40200 ORDER BY 1", "tbl_FIN_Currency", "")
+                    TGPList(wb, wsList, 4, sConn, "SELECT RTRIM(FUNLCURR) FROM MC40000", "tbl_FIN_FunctionalCurrency", "")
+                Case "PUR"
+                    TGPList(wb, wsList, 6, sConn, "SELECT RTRIM(VENDORID), RTRIM(VENDNAME) FROM PM00200 ORDER BY 1", "tbl_PUR_VendorsID", "tbl_PUR_Vendors")
+                Case "INV"
+                    TGPList(wb, wsList, 9, sConn, "SELECT DISTINCT RTRIM(BASEUOFM) FROM IV40201 ORDER BY 1", "tbl_INV_UofM", "")
+                    TGPList(wb, wsList, 10, sConn, "SELECT RTRIM(ITEMNMBR), RTRIM(ITEMDESC) FROM IV00101 ORDER BY 1", "tbl_INV_ItemsID", "tbl_INV_Items")
+            End Select
+        Catch ex As Exception
+            MessageBox.Show("Error creating the " & sModule & " lists: " & ex.Message, "ELRITRO+ Lists", MessageBoxButtons.OK, MessageBoxIcon.Error)
+        Finally
+            wsForm.Activate()
+        End Try
     End Sub
 
+    ''' <summary>The rows of sSQL from column iCol down (row 1 left blank), named sNameID (first column) and sName (all columns).</summary>
+    Private Shared Sub TGPList(wb As Excel.Workbook, wsList As Excel.Worksheet, iCol As Integer, conn As SqlConnection, sSQL As String, sNameID As String, sName As String)
+        Dim iRow As Integer = 1, iCols As Integer = 1
+        wsList.Range(wsList.Cells(1, iCol), wsList.Cells(1048576, iCol + 1)).ClearContents()
+        Using cmd As New SqlCommand(sSQL, conn)
+            Using rdr As SqlDataReader = cmd.ExecuteReader()
+                iCols = rdr.FieldCount
+                While rdr.Read()
+                    iRow += 1
+                    For i As Integer = 0 To iCols - 1
+                        wsList.Cells(iRow, iCol + i).Value = rdr(i).ToString
+                    Next
+                End While
+            End Using
+        End Using
+        iRow = Math.Max(iRow, 2)
+        wb.Names.Add(sNameID, wsList.Range(wsList.Cells(2, iCol), wsList.Cells(iRow, iCol)))
+        If sName <> "" Then wb.Names.Add(sName, wsList.Range(wsList.Cells(2, iCol), wsList.Cells(iRow, iCol + iCols - 1)))
+    End Sub
+
+    ''' <summary>
+    ''' Paste Excel Spreadsheet Journal Entry Detail into Dynamics GP
+    ''' </summary>
     Public Shared Sub UploadJE()
-        Throw New NotImplementedException("[forms]")
+        Dim myResults As String = ""
+        Try
+            Dim ActiveWorkSheet As Excel.Worksheet = Globals.ThisAddIn.Application.ActiveSheet
+            Dim ActiveWorkBook As Excel.Workbook = Globals.ThisAddIn.Application.ActiveWorkbook
+            Dim vActivesheet = Globals.Factory.GetVstoObject(ActiveWorkSheet)
+
+            Dim RowJETable As DataRow
+
+            Dim JETable As New DataTable
+            Dim RowDeleteCriteria As String = ""
+
+            'Find the named range that contains the journal entry detail: "TGP_JEDet"
+            For Each nm As Excel.Name In ActiveWorkSheet.Names
+
+                If nm.Name.Contains("TGP_JEDet") Then
+                    ' Double quotes are stripped from RefersTo before it is passed to Range.
+                    Dim rng As Excel.Range = ActiveWorkSheet.Range(nm.RefersTo.ToString.Replace("""", ""))
+                    JETable = TGPFunctions.Range2DataTable(rng)
+                    JETable.AcceptChanges()
+
+                    ' Walks rows from last to first so that RemoveAt does not shift rows that have
+                    ' not been checked yet. A row is dropped only when every cell trims to empty,
+                    ' because the trimmed cells are joined and compared with "".
+                    For x As Integer = JETable.Rows.Count - 1 To 0 Step -1
+                        RowDeleteCriteria = ""
+                        RowJETable = JETable.Rows(x)
+                        For i As Integer = 0 To JETable.Columns.Count - 1
+                            RowDeleteCriteria = RowDeleteCriteria & RowJETable.Item(i).ToString.Trim
+                        Next
+                        If RowDeleteCriteria = "" Then
+                            JETable.Rows.RemoveAt(x)
+                        End If
+                    Next
+                    JETable.AcceptChanges()
+
+                    ' Only the first name containing "TGP_JEDet" supplies the detail table. Any
+                    ' later matching names are ignored.
+                    Exit For
+                End If
+            Next
+
+            Dim HdrCount As Integer = 1
+            Dim JEHdrRng As Excel.Range
+
+            ' Each name containing "TGP_JEHdr_" adds one string column, HdrCol1, HdrCol2 and so
+            ' on, in the order Names returns them. Row 0 gets the header's name and row 1 gets its
+            ' value. This needs at least two detail rows left after blank rows are removed.
+            ' Otherwise Rows(1) throws and the catch below reports it.
+            For Each nm As Excel.Name In ActiveWorkSheet.Names
+
+                If nm.Name.Contains("TGP_JEHdr_") Then
+                    JETable.Columns.Add("HdrCol" & HdrCount.ToString.Trim, Type.GetType("System.String"))
+                    JEHdrRng = ActiveWorkSheet.Range(nm.RefersTo.ToString.Replace("""", ""))
+
+                    ' Only the first cell of a header range is read. An empty header still gets
+                    ' its column, but both rows stay blank for it.
+                    If JEHdrRng(1).Value IsNot Nothing Then
+                        JETable.Rows(0).SetField("HdrCol" & HdrCount.ToString.Trim, nm.Name.ToString.Replace(ActiveWorkSheet.Name.ToString.Trim & "!frmTGP_JEHdr_", ""))
+                        JETable.Rows(1).SetField("HdrCol" & HdrCount.ToString.Trim, JEHdrRng(1).Value.ToString)
+                    End If
+
+                    ' The counter advances even for empty headers, so column numbers always follow
+                    ' the order of the matching names.
+                    HdrCount = HdrCount + 1
+                End If
+
+            Next
+
+
+            'Save Journal Entry
+            myResults = tgpPaste.JEntryPaste(JETable)
+
+            ' Success is taken to be a reply with a colon after position 0, a carriage return, and
+            ' no "Error".
+            If myResults.IndexOf(":") > 0 And myResults.IndexOf(Chr(13)) > 0 And Not myResults.Contains("Error") Then
+                ' The journal number is the trimmed text between the first colon and the first
+                ' carriage return. For example, "Journal Entry: 1234" followed by Chr(13) gives
+                ' "1234". If a carriage return comes before the colon, the length goes negative,
+                ' Substring throws, and the catch below handles it.
+                Dim JENum As String = myResults.Substring(myResults.IndexOf(":") + 1, myResults.IndexOf(Chr(13)) - myResults.IndexOf(":") - 1).Trim
+
+                ' Excel rejects sheet names longer than 31 characters or names already used in the
+                ' workbook. In either case the rename throws and none of the header cells below
+                ' are updated.
+                ActiveWorkSheet.Name = "frmTGP_JE_" & JENum
+
+                For Each nm As Excel.Name In ActiveWorkSheet.Names
+
+                    If nm.Name.Contains("frmTGP_JEHdr_JournalEntryNumber") Then
+                        JEHdrRng = ActiveWorkSheet.Range(nm.RefersTo.ToString.Replace("""", ""))
+                        JEHdrRng.Value = JENum
+                    End If
+
+                    If nm.Name.Contains("frmTGP_JEHdr_UserWhoEntered") Then
+                        JEHdrRng = ActiveWorkSheet.Range(nm.RefersTo.ToString.Replace("""", ""))
+                        JEHdrRng.Value = TGP_GlobalUserID & " - " & TGP_GlobalUserName
+                    End If
+
+                    If nm.Name.Contains("frmTGP_JEHdr_Status") Then
+                        JEHdrRng = ActiveWorkSheet.Range(nm.RefersTo.ToString.Replace("""", ""))
+                        JEHdrRng.Value = "Saved to GP"
+                        JEHdrRng.Style = "Good"
+                    End If
+
+                    If nm.Name.Contains("frmTGP_JEHdr_BatchID") Then
+                        JEHdrRng = ActiveWorkSheet.Range(nm.RefersTo.ToString.Replace("""", ""))
+                        JEHdrRng.Value = JEHdrRng.Value.ToString.ToUpper
+                    End If
+
+                    If nm.Name.Contains("frmTGP_JEDet") Then
+                        JEHdrRng = ActiveWorkSheet.Range(nm.RefersTo.ToString.Replace("""", ""))
+                        JEHdrRng.Interior.Color = Drawing.Color.LightGray
+                    End If
+
+                Next
+            End If
+
+            ' The reply goes to the copy/paste pane when it is open. Otherwise it is shown in a
+            ' message box.
+            If uTaskPaneCopyPaste IsNot Nothing Then
+                If uTaskPaneCopyPaste.Visible Then
+                    RefreshCopyPastePane(True)
+                    uTaskPaneCopyPaste.txtResults.Text = myResults
+                Else
+                    MessageBox.Show("Upload message:" & myResults, "TGP+ JE Upload", MessageBoxButtons.OK, MessageBoxIcon.Information)
+                End If
+            Else
+                MessageBox.Show("Upload message:" & myResults, "TGP+ JE Upload", MessageBoxButtons.OK, MessageBoxIcon.Information)
+            End If
+
+            ' The sheet is protected after every upload attempt that reaches this line, whether
+            ' the reply signalled success or not.
+            ActiveWorkSheet.Protect(, True, True, True)
+
+        Catch ex As Exception
+            ' The server reply is appended so it is not lost when displaying it fails.
+            MessageBox.Show("Error display Journal Entry paste results: " & ex.Message & Chr(13) & Chr(13) & myResults, "TitaniumGP")
+        End Try
     End Sub
 
+    ''' <summary>
+    ''' Uploads the active purchase order sheet as one table and, on success, renames and marks the
+    ''' sheet. Row 0 of the table holds field labels, row 1 the header values, and any further rows
+    ''' the extra order lines.
+    ''' </summary>
     Public Shared Sub UploadPO()
-        Throw New NotImplementedException("[forms]")
+        Dim sResult As String = ""
+        Try
+            Dim activeSheet As Microsoft.Office.Interop.Excel.Worksheet
+            Dim thisWorkbook As Microsoft.Office.Interop.Excel.Workbook
+
+            activeSheet = Globals.ThisAddIn.Application.ActiveSheet
+            thisWorkbook = Globals.ThisAddIn.Application.ActiveWorkbook
+
+            Globals.Factory.GetVstoObject(activeSheet)
+
+            ' The Action column tells the paste routine each row's role: "Action" on the label
+            ' row, "UpdateLine" on the data rows.
+            Dim headerDT As New Data.DataTable
+            headerDT.Columns.Add("Action")
+            Dim nextRow As Data.DataRow = headerDT.Rows.Add()
+            nextRow.Item("Action") = "Action"
+            headerDT.Rows.Add()
+
+            Dim thisName As Microsoft.Office.Interop.Excel.Name
+            Dim xCtr As Integer = 1
+            Dim PONum As String = ""
+            Dim PONumCtr As Integer
+
+            ' Every matching name gets its own HdrColN column, even when its cell is empty. This
+            ' keeps the column of the PO number in step with PONumCtr.
+            For Each thisName In activeSheet.Names
+                If (thisName.Name.Contains("frmTGP_PurchaseOrderWork_PONumber")) Then
+                    PONum = activeSheet.Range(thisName.Value).Value.trim()
+                    PONumCtr = xCtr
+                End If
+
+                If (thisName.Name.Contains("frmTGP_PurchaseOrderWork_")) Then
+                    headerDT.Columns.Add("HdrCol" & xCtr.ToString.Trim(), System.Type.GetType("System.String"))
+                    Dim tempRng As Microsoft.Office.Interop.Excel.Range
+                    tempRng = activeSheet.Range(thisName.RefersTo.ToString.Replace("""", ""))
+
+                    If tempRng(1).Value IsNot Nothing Then
+                        headerDT.Rows(0).SetField(Of String)("HdrCol" & xCtr.ToString.Trim(), thisName.Name.ToString.Replace(activeSheet.Name.ToString.Trim() & "!" & "frmTGP_PurchaseOrderWork_", ""))
+                        ' The PO number column is always labelled "PONumber", whatever prefix its
+                        ' name carries.
+                        If (thisName.Name.Contains("PONumber")) Then
+                            headerDT.Rows(0).SetField(Of String)("HdrCol" & xCtr.ToString.Trim(), "PONumber")
+                        End If
+                        headerDT.Rows(1).SetField(Of String)("HdrCol" & xCtr.ToString.Trim(), tempRng(1).Value.ToString)
+                    End If
+                    xCtr = xCtr + 1
+                End If
+            Next
+
+            Dim curRng As Microsoft.Office.Interop.Excel.Range
+            curRng = activeSheet.Range("frmTGP_PODet")
+            ' Offset(-1) moves the whole block up one row, so the row above the named range is
+            ' read and the block's last row is left out.
+            curRng = activeSheet.Range(curRng.Address).Offset(-1)
+            Dim DetailDT1 As Data.DataTable = Range2DataTable(curRng)
+            curRng = activeSheet.Range("frmTGP_PODet2")
+            curRng = activeSheet.Range(curRng.Address).Offset(-1)
+            Dim DetailDT2 As Data.DataTable = Range2DataTable(curRng)
+
+            ' The prefixes keep the columns of the two detail blocks apart from each other and
+            ' from the HdrColN columns. For example, "Column2" of the first block becomes
+            ' "PODET1Column2".
+            For Each colCtr As Data.DataColumn In DetailDT1.Columns
+                headerDT.Columns.Add("PODET1" & colCtr.ColumnName.ToString)
+            Next
+            For Each colCtr As Data.DataColumn In DetailDT2.Columns
+                headerDT.Columns.Add("PODET2" & colCtr.ColumnName.ToString)
+            Next
+
+            ' Detail rows 0 and 1 are merged into the existing label and value rows, and later
+            ' rows are appended. The second detail block must have at least as many rows as the
+            ' first, or the row index throws.
+            For RowCtr As Integer = 0 To DetailDT1.Rows.Count - 1
+                ' nextRow is still row 0 here, so its Action is put back to "Action" after pass 0
+                ' set it to "UpdateLine".
+                If RowCtr = 1 Then
+                    nextRow.Item("Action") = "Action"
+                End If
+                If RowCtr > headerDT.Rows.Count - 1 Then
+                    nextRow = headerDT.Rows.Add()
+                    ' Appended rows get the PO number copied in, so every line carries it.
+                    nextRow.Item("HdrCol" & PONumCtr.ToString.Trim) = PONum
+                    nextRow.Item("Action") = "UpdateLine"
+                Else
+                    nextRow = headerDT.Rows(RowCtr)
+                    nextRow.Item("Action") = "UpdateLine"
+                End If
+                For Each colCtr As Data.DataColumn In headerDT.Columns
+                    If DetailDT1.Columns.Contains(colCtr.ColumnName.ToString.Replace("PODET1", "")) Then nextRow.Item(colCtr.ColumnName.ToString) = DetailDT1.Rows(RowCtr).Item(colCtr.ColumnName.ToString.Replace("PODET1", ""))
+                    If DetailDT2.Columns.Contains(colCtr.ColumnName.ToString.Replace("PODET2", "")) Then nextRow.Item(colCtr.ColumnName.ToString) = DetailDT2.Rows(RowCtr).Item(colCtr.ColumnName.ToString.Replace("PODET2", ""))
+                Next
+            Next
+
+            Dim deleteRows() As Data.DataRow
+            deleteRows = headerDT.Select("PODet1Column2 IS Null ")
+            For Each deleteRow As Data.DataRow In deleteRows
+                deleteRow.Delete()
+            Next
+            ' Delete only marks rows. AcceptChanges removes them before the table is passed on.
+            headerDT.AcceptChanges()
+
+            sResult = TGPPaste.POEntryPaste(headerDT)
+            ' A null result is replaced so the string checks below cannot fail on Nothing.
+            If sResult Is Nothing Then sResult = "No message Supplied"
+
+            ' Success means ": " and a carriage return both appear past the first character and
+            ' "Error" does not. The PO number is the text between the first ":" and the first CR.
+            ' For example, "PO Number: PO123" & vbCr gives "PO123".
+            If (sResult.IndexOf(": ") > 0 And sResult.IndexOf(ControlChars.Cr) > 0 And (Not sResult.Contains("Error"))) Then
+                PONum = sResult.Substring(sResult.IndexOf(":") + 1, sResult.IndexOf(ControlChars.Cr) - sResult.IndexOf(":") - 1).Trim
+
+                ' If Excel rejects this name, for example because it is longer than 31 characters,
+                ' the upload has already gone through, but the marking below and the pane update
+                ' are skipped.
+                activeSheet.Name = "frmTGP_PO_" & PONum
+
+                For Each thisName In activeSheet.Names
+                    If (thisName.Name.Contains("frmTGP_PurchaseOrderWork_PONumber")) Then
+                        Dim tempRng As Microsoft.Office.Interop.Excel.Range
+                        tempRng = activeSheet.Range(thisName.RefersTo.ToString.Replace("""", ""))
+                        tempRng.Value = PONum
+                    End If
+                    If (thisName.Name.Contains("frmTGP_PurchaseOrderWork_UserToEnter")) Then
+                        Dim tempRng As Microsoft.Office.Interop.Excel.Range
+                        tempRng = activeSheet.Range(thisName.RefersTo.ToString.Replace("""", ""))
+                        tempRng.Value = TGP_GlobalUserID & " - " & TGP_GlobalUserName
+                    End If
+                    If (thisName.Name.Contains("frmTGP_PurchaseOrderWork_POStatus")) Then
+                        Dim tempRng As Microsoft.Office.Interop.Excel.Range
+                        tempRng = activeSheet.Range(thisName.RefersTo.ToString.Replace("""", ""))
+                        tempRng.Value = "Saved to GP"
+                        tempRng.Style = "Good"
+                    End If
+                    If (thisName.Name.Contains("frmTGP_PurchaseOrderLine_")) Then
+                        Dim tempRng As Microsoft.Office.Interop.Excel.Range
+                        tempRng = activeSheet.Range(thisName.RefersTo.ToString.Replace("""", ""))
+                        tempRng.Interior.Color = Drawing.Color.LightGray
+                    End If
+                Next
+            End If
+
+            ' The result goes to the pane only when the pane exists and is visible. Otherwise it
+            ' is shown in a message box.
+            If uTaskPaneCopyPaste Is Nothing Then
+                MessageBox.Show("Upload message:" & sResult, "TGP+ PO Upload", MessageBoxButtons.OK, MessageBoxIcon.Information)
+            Else
+                If uTaskPaneCopyPaste.Visible Then
+                    RefreshCopyPastePane(True)
+                    uTaskPaneCopyPaste.txtResults.Text = sResult
+                Else
+                    MessageBox.Show("Upload message:" & sResult, "TGP+ PO Upload", MessageBoxButtons.OK, MessageBoxIcon.Information)
+                End If
+            End If
+
+        Catch ex As Exception
+            ' sResult is appended so the upload message is not lost when later steps fail.
+            MessageBox.Show("Error display Purchase Order paste results: " & ex.Message & vbCr & vbCr & sResult, "TitaniumGP")
+        End Try
+        Exit Sub
     End Sub
 
     Public Shared Sub VerifyRange(ByVal rng As Object, ByVal sEntity As String)

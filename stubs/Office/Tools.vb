@@ -50,6 +50,8 @@ Namespace Microsoft.Office.Tools
                 If value = _visible Then Return
                 _visible = value
                 Control.Visible = value
+                ' Office hosts the control in the pane's window when it is first shown: its Load runs then.
+                If value AndAlso Not Control.Created Then Control.CreateControl()
                 RaiseEvent VisibleChanged(Me, EventArgs.Empty)
             End Set
         End Property

@@ -130,6 +130,15 @@ Public Class Session
             Case TypeOf s Is UpdateStatement : Dml(&HC5, UpdateSql(CType(s, UpdateStatement).UpdateSpecification))
             Case TypeOf s Is DeleteStatement : Dml(&HC4, DeleteSql(CType(s, DeleteStatement).DeleteSpecification))
             Case TypeOf s Is CreateTableStatement : NonQuery(CreateTableSql(s))
+            Case TypeOf s Is AlterTableAddTableElementStatement
+                ' ALTER TABLE … ADD of plain columns (no constraint, default or identity).
+                Dim a = CType(s, AlterTableAddTableElementStatement)
+                If a.Definition.TableConstraints.Count > 0 OrElse a.Definition.Indexes.Count > 0 Then Throw Unsupported(s)
+                For Each d In a.Definition.ColumnDefinitions
+                    If d.Constraints.Count > 0 OrElse d.IdentityOptions IsNot Nothing OrElse d.DefaultConstraint IsNot Nothing OrElse d.ComputedColumnExpression IsNot Nothing Then Throw Unsupported(d)
+                    Dim t = TypeText(d.DataType), p1, p2 As Integer
+                    NonQuery("ALTER TABLE " & TableName(a.SchemaObjectName) & " ADD COLUMN " & Q(d.ColumnIdentifier.Value) & " " & t & If(IsTextType(BaseType(t, p1, p2)), " COLLATE NOCASE", ""))
+                Next
             Case TypeOf s Is DropTableStatement
                 Dim d = CType(s, DropTableStatement)
                 For Each o In d.Objects

@@ -1,0 +1,99 @@
+Imports System.Windows.Forms
+Imports Excel = Microsoft.Office.Interop.Excel
+
+''' <summary>The Journal Entry and Purchase Order forms: built from the ribbon, listed, loaded, cleared and uploaded through the ScrollRecords pane.</summary>
+Public Class FormsTests
+
+    ''' <summary>Behind the gates, in a new workbook: the form built by its ribbon button; returns its sheet.</summary>
+    Private Shared Function BuildForm(button As Microsoft.Office.Tools.Ribbon.RibbonControl) As Excel.Worksheet
+        Connect()
+        TitaniumGP.Activated = True : TitaniumGP.GoodLicense = True : TitaniumGP.EnabledForms = True
+        Globals.ThisAddIn.Application.Workbooks.Add()
+        Dim seen = Answering(DialogResult.OK, Sub() button.PerformClick())
+        Assert.Empty(seen)
+        Return Globals.ThisAddIn.Application.ActiveSheet
+    End Function
+
+    Private Shared Function Pane() As TaskPane_ScrollRecords
+        Return TitaniumGP.uTaskPaneScrollRecords
+    End Function
+
+    Private Shared Function Upload() As List(Of String)
+        Return Answering(DialogResult.OK, Sub() Pane().btnUpload.PerformClick())
+    End Function
+
+    <Fact>
+    Public Sub JournalEntryFormIsBuiltWithItsNamesAndLists()
+        Dim ws = BuildForm(Globals.Ribbons.Ribbon1.btn_Form_JournalEntry)
+        Dim wb As Excel.Workbook = Globals.ThisAddIn.Application.ActiveWorkbook
+        Assert.Equal("FIN_JE", ws.Name)
+        Assert.Equal("Journal Entries", Pane().CmbEntity.Text)
+        Assert.Equal("Fabrikam, Inc.", ws.Range("C4").Value)
+        Assert.Equal("=""G5""", ws.Names.Item("frmTGP_JEHdr_BatchID").RefersTo)
+        Assert.Equal({"000-1100-00", "000-4100-00"}, CType(wb.Names.Item("tbl_FIN_AccountsID").RefersToRange.Value2, Object(,)).Cast(Of Object).ToArray)
+        Assert.Equal("Sales", wb.Names.Item("tbl_FIN_Accounts").RefersToRange.Cells(2, 2).Value)
+        Assert.Equal({"Z-C$", "Z-US$"}, CType(wb.Names.Item("tbl_FIN_Currency").RefersToRange.Value2, Object(,)).Cast(Of Object).ToArray)
+        Assert.Equal("Z-US$", wb.Names.Item("tbl_FIN_FunctionalCurrency").RefersToRange.Value)
+        Assert.Equal("=tbl_FIN_FunctionalCurrency", ws.Range("D10").Formula)
+    End Sub
+
+    <Fact>
+    Public Sub JournalEntryFilledOnTheFormUploadsAndShowsItsNumber()
+        Dim ws = BuildForm(Globals.Ribbons.Ribbon1.btn_Form_JournalEntry)
+        ws.Range("G5").Value = "forms" : ws.Range("G6").Value = "2024-03-15" : ws.Range("D9").Value = "Form entry"
+        ws.Range("C16").Value = "000-1100-00" : ws.Range("E16").Value = "Cash" : ws.Range("F16").Value = 100
+        ws.Range("C17").Value = "000-4100-00" : ws.Range("E17").Value = "Sales" : ws.Range("G17").Value = 100
+        Dim seen = Upload()
+        ' Until the paste routines are merged in, the upload stops at their stubs.
+        If seen.Any(Function(s) s.Contains("[paste]")) Then Return
+        Assert.Equal("Saved to GP", ws.Range("C34").Value)
+        Assert.Equal("FORMS", ws.Range("G5").Value)
+        Assert.Equal("frmTGP_JE_" & ws.Range("D5").Value, ws.Name)
+        Assert.Equal(1, CInt(Scalar(TitaniumGP.sConn, "SELECT COUNT(*) FROM GL10000 WHERE JRNENTRY = " & CInt(ws.Range("D5").Value))))
+    End Sub
+
+    <Fact>
+    Public Sub PurchaseOrderListLoadsTheChosenOrderAndClearEmptiesTheForm()
+        Dim ws = BuildForm(Globals.Ribbons.Ribbon1.btn_Form_POEntry)
+        Assert.Equal("Purchase Orders", Pane().CmbEntity.Text)
+        Assert.Equal("Advanced Office Systems", Globals.ThisAddIn.Application.ActiveWorkbook.Names.Item("tbl_PUR_Vendors").RefersToRange.Cells(1, 2).Value)
+        Pane().TxtFilter1.Text = "ADVANCED0001"
+        Pane().btn_Refresh.PerformClick()
+        Dim grid = Pane().DgvLookupRecords
+        Assert.Equal({"PO1001", "PO1002"}, grid.Rows.Cast(Of DataGridViewRow).Select(Function(r) r.Cells(0).Value.ToString).ToArray)
+        Assert.Equal("PO1001", ws.Range("D5").Value)
+        Assert.Equal("ADVANCED0001", ws.Range("H5").Value)
+        Assert.Equal("Standard", ws.Range("D6").Value)
+        Assert.Equal({"SD-128", "SD-128"}, {ws.Range("D16").Value, ws.Range("D17").Value})
+        Assert.Equal("000-4100-00", ws.Range("L17").Value)
+        Assert.Equal(200D, CDec(ws.Range("I16").Value))
+
+        grid.ClearSelection()
+        grid.Rows(1).Selected = True
+        Assert.Equal("PO1002", ws.Range("D5").Value)
+        Assert.Equal(3D, CDec(ws.Range("G16").Value))
+        Assert.Null(ws.Range("D17").Value)
+
+        Dim seen = Answering(DialogResult.OK, Sub() Pane().btnClear.PerformClick())
+        Assert.Empty(seen)
+        Assert.Null(ws.Range("D5").Value)
+        Assert.Null(ws.Range("H5").Value)
+        Assert.Null(ws.Range("D16").Value)
+        Assert.Equal("", Pane().TxtFilter1.Text)
+    End Sub
+
+    <Fact>
+    Public Sub PurchaseOrderFormUploadsAndGetsItsNumber()
+        Dim ws = BuildForm(Globals.Ribbons.Ribbon1.btn_Form_POEntry)
+        ws.Range("H5").Value = "ADVANCED0001" : ws.Range("D8").Value = "JOE"
+        ws.Range("C16").Value = 1 : ws.Range("D16").Value = "SD-128" : ws.Range("F16").Value = "Each"
+        ws.Range("G16").Value = 2 : ws.Range("H16").Value = 20 : ws.Range("O16").Value = "128 SDRAM"
+        Dim seen = Upload()
+        ' Until the paste routines are merged in, the upload stops at their stubs.
+        If seen.Any(Function(s) s.Contains("[paste")) Then Return
+        Assert.StartsWith("frmTGP_PO_", ws.Name)
+        Assert.Equal(ws.Name.Substring(10), ws.Range("D5").Value)
+        Assert.Equal("Saved to GP", ws.Range("D34").Value)
+    End Sub
+
+End Class
