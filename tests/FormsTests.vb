@@ -56,13 +56,13 @@ Public Class FormsTests
     Public Sub PurchaseOrderListLoadsTheChosenOrderAndClearEmptiesTheForm()
         Dim ws = BuildForm(Globals.Ribbons.Ribbon1.btn_Form_POEntry)
         Assert.Equal("Purchase Orders", Pane().CmbEntity.Text)
-        Assert.Equal("Advanced Office Systems", Globals.ThisAddIn.Application.ActiveWorkbook.Names.Item("tbl_PUR_Vendors").RefersToRange.Cells(1, 2).Value)
-        Pane().TxtFilter1.Text = "ADVANCED0001"
+        Assert.Equal("Aaron Fitz Electrical", Globals.ThisAddIn.Application.ActiveWorkbook.Names.Item("tbl_PUR_Vendors").RefersToRange.Cells(1, 2).Value)
+        Pane().TxtFilter1.Text = "AARONFIT0001"
         Pane().btn_Refresh.PerformClick()
         Dim grid = Pane().DgvLookupRecords
         Assert.Equal({"PO1001", "PO1002"}, grid.Rows.Cast(Of DataGridViewRow).Select(Function(r) r.Cells(0).Value.ToString).ToArray)
         Assert.Equal("PO1001", ws.Range("D5").Value)
-        Assert.Equal("ADVANCED0001", ws.Range("H5").Value)
+        Assert.Equal("AARONFIT0001", ws.Range("H5").Value)
         Assert.Equal("Standard", ws.Range("D6").Value)
         Assert.Equal({"SD-128", "SD-128"}, {ws.Range("D16").Value, ws.Range("D17").Value})
         Assert.Equal("000-4100-00", ws.Range("L17").Value)
@@ -85,7 +85,7 @@ Public Class FormsTests
     <Fact>
     Public Sub PurchaseOrderFormUploadsAndGetsItsNumber()
         Dim ws = BuildForm(Globals.Ribbons.Ribbon1.btn_Form_POEntry)
-        ws.Range("H5").Value = "ADVANCED0001" : ws.Range("D8").Value = "JOE"
+        ws.Range("H5").Value = "AARONFIT0001" : ws.Range("D8").Value = "JOE"
         ws.Range("C16").Value = 1 : ws.Range("D16").Value = "SD-128" : ws.Range("F16").Value = "Each"
         ws.Range("G16").Value = 2 : ws.Range("H16").Value = 20 : ws.Range("O16").Value = "128 SDRAM"
         Dim seen = Upload()
