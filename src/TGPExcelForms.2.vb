@@ -800,7 +800,7 @@ Partial Public Class TGPExcelForms
             objSheet.Names.Add("frmTGP_JEHdr_SourceDoc", "D8")
             objSheet.Names.Add("frmTGP_JEHdr_Reference", "D9")
             objSheet.Names.Add("frmTGP_JEHdr_CurrencyID", "D10")
-            objSheet.Names.Add("frmTGP_JEHdr_BatchID", "G5")
+            objSheet.Names.Add("frmTGP_JEHdr_BatchNumber", "G5")
             objSheet.Names.Add("frmTGP_JEHdr_TransactionDate", "G6")
             objSheet.Names.Add("frmTGP_JEHdr_ReversingDate", "G7")
             objSheet.Names.Add("frmTGP_JEHdr_UserDefined1", "G8")
@@ -813,7 +813,7 @@ Partial Public Class TGPExcelForms
             Dim i As Integer = 1
             Do Until i > x
                 'changing comment
-                If objSheet.Names.Item(i).Name.ToString.Contains("frmTGP_JEHdr_BatchID") Then
+                If objSheet.Names.Item(i).Name.ToString.Contains("frmTGP_JEHdr_BatchNumber") Then
                     objSheet.Names.Item(i).Comment = "BatchID, it does not exist, it will be created"
                 End If
                 i = i + 1

@@ -582,7 +582,7 @@ Partial Public Class TGPFunctions
                         JEHdrRng.Style = "Good"
                     End If
 
-                    If nm.Name.Contains("frmTGP_JEHdr_BatchID") Then
+                    If nm.Name.Contains("frmTGP_JEHdr_BatchNumber") Then
                         JEHdrRng = ActiveWorkSheet.Range(nm.RefersTo.ToString.Replace("""", ""))
                         JEHdrRng.Value = JEHdrRng.Value.ToString.ToUpper
                     End If

@@ -6,6 +6,9 @@ Imports System.Data.SqlClient
 ''' </summary>
 Public Class tgpPaste
 
+    ''' <summary>The number the forms show for a document that is not in GP yet: it gets the next number.</summary>
+    Private Const NewDocument As String = "*new"
+
     Public Shared Function ActMaintPaste(ByVal dt As DataTable) As String
         Dim sb As New System.Text.StringBuilder
         For Each r As DataRow In DataRows(dt)
@@ -49,7 +52,7 @@ Public Class tgpPaste
                 Next
                 If nDebit <> nCredit Then Throw New Exception("debits " & nDebit & " and credits " & nCredit & " do not balance")
                 Dim sJE As String = Col(dt, h, "Journal Entry Number")
-                If sJE = "" Then sJE = NextNumber("GL40000", "NJRNLENT")
+                If sJE = "" Or sJE = NewDocument Then sJE = NextNumber("GL40000", "NJRNLENT")
                 RunSQL("INSERT INTO GL10000 (JRNENTRY, BACHNUMB, REFRENCE, TRXDATE, RVRSNGDT, SOURCDOC, CURNCYID) VALUES (@p0, @p1, @p2, @p3, @p4, @p5, @p6)",
                        CInt(sJE), Col(dt, h, "Batch Number"), sRef, Typed("@", Col(dt, h, "Transaction Date")), Typed("@", Col(dt, h, "Reversing Date")), Col(dt, h, "Source Doc"), Col(dt, h, "Currency Id"))
                 For i As Integer = 0 To doc.Count - 1
@@ -126,7 +129,8 @@ Public Class tgpPaste
 
     ''' <summary>
     ''' A purchase order per document: "Purchase" (or no action) saves a new one with its lines under the sheet's
-    ''' number or the next; "UpdateLine" and "DeleteLine" change or remove the lines of the item given on an existing one.
+    ''' number or the next; "UpdateLine" and "DeleteLine" change or remove the lines of the item given on an existing one
+    ''' ("UpdateLine" on a number not in GP yet, as the PO form sends, saves it as new).
     ''' </summary>
     Public Shared Function POEntryPaste(ByVal dt As DataTable) As String
         Dim sb As New System.Text.StringBuilder
@@ -134,8 +138,9 @@ Public Class tgpPaste
             Dim h As DataRow = doc(0)
             Dim sPO As String = Col(dt, h, "PO Number")
             Dim sAction As String = Col(dt, h, "Action")
+            If sPO = NewDocument Then sPO = ""
             Try
-                If sAction = ProcessStyles.UpdateLine.ToString Or sAction = ProcessStyles.DeleteLine.ToString Then
+                If sAction = ProcessStyles.DeleteLine.ToString Or (sAction = ProcessStyles.UpdateLine.ToString And CInt(RunSQL("SELECT COUNT(*) FROM POP10100 WHERE PONUMBER = @p0", sPO)) > 0) Then
                     If CInt(RunSQL("SELECT COUNT(*) FROM POP10100 WHERE PONUMBER = @p0", sPO)) = 0 Then Throw New Exception("PO Number '" & sPO & "' not found")
                     For Each r As DataRow In doc
                         If sAction = ProcessStyles.DeleteLine.ToString Then
@@ -160,7 +165,7 @@ Public Class tgpPaste
                         nTotal += nQty * nCost
                     Next
                     RunSQL("INSERT INTO POP10100 (PONUMBER, POTYPE, POSTATUS, VENDORID, VENDNAME, DOCDATE, BUYERID, CURNCYID, SUBTOTAL) VALUES (@p0, @p1, 1, @p2, @p3, @p4, @p5, @p6, @p7)",
-                           sPO, Typed("#", If(Col(dt, h, "PO Type") = "", "1", Col(dt, h, "PO Type"))), Col(dt, h, "Vendor ID"), Col(dt, h, "Vendor Name"), Typed("@", Col(dt, h, "Document Date")), Col(dt, h, "Buyer ID"), Col(dt, h, "Currency Id"), nTotal)
+                           sPO, POType(Col(dt, h, "PO Type")), Col(dt, h, "Vendor ID"), Col(dt, h, "Vendor Name"), Typed("@", Col(dt, h, "Document Date")), Col(dt, h, "Buyer ID"), Col(dt, h, "Currency Id"), nTotal)
                 End If
                 sb.Append("Purchase Order: " & sPO & Chr(13))
             Catch ex As Exception
@@ -168,6 +173,12 @@ Public Class tgpPaste
             End Try
         Next
         Return sb.ToString
+    End Function
+
+    ''' <summary>The PO type as a number (1 to 4), from the number the template takes or the name the PO form shows.</summary>
+    Private Shared Function POType(ByVal sType As String) As Decimal
+        Dim nType As Integer = Array.IndexOf({"Standard", "Drop-Ship", "Blanket", "Drop-Ship Blanket"}, sType) + 1
+        Return If(nType > 0, nType, Typed("#", If(sType = "", "1", sType)))
     End Function
 
     Public Shared Function VendorAddressPaste(ByVal dt As DataTable) As String
@@ -309,10 +320,10 @@ Public Class tgpPaste
         End If
     End Sub
 
-    ''' <summary>The value of the row under the template header (row 0; "*" marks and case aside), or "" when the sheet has no such column.</summary>
+    ''' <summary>The value of the row under the template header (row 0; "*" marks, spaces and case aside), or "" when the sheet has no such column.</summary>
     Private Shared Function Col(ByVal dt As DataTable, ByVal r As DataRow, ByVal sHeader As String) As String
         For i As Integer = 0 To dt.Columns.Count - 1
-            If String.Equals(dt.Rows(0)(i).ToString.Replace("*", "").Trim, sHeader, StringComparison.OrdinalIgnoreCase) Then Return r(i).ToString.Trim
+            If String.Equals(dt.Rows(0)(i).ToString.Replace("*", "").Replace(" ", ""), sHeader.Replace(" ", ""), StringComparison.OrdinalIgnoreCase) Then Return r(i).ToString.Trim
         Next
         Return ""
     End Function
@@ -329,13 +340,13 @@ Public Class tgpPaste
         Return dt.Rows.Cast(Of DataRow).Skip(1).Where(Function(r) r.ItemArray.Any(Function(v) v.ToString.Trim <> "")).ToList
     End Function
 
-    ''' <summary>The data rows by document: a row starts a new one when it gives key values other than the document's; a row with none belongs to the one above.</summary>
+    ''' <summary>The data rows by document: a row starts a new one when a key value it gives differs from the document's; a blank key value is the one above.</summary>
     Private Shared Function Documents(ByVal dt As DataTable, ParamArray keys() As String) As List(Of List(Of DataRow))
         Dim docs As New List(Of List(Of DataRow))
-        Dim sLast As String = Nothing
+        Dim aLast() As String = Nothing
         For Each r As DataRow In DataRows(dt)
-            Dim sKey As String = String.Join("|", keys.Select(Function(k) Col(dt, r, k)))
-            If docs.Count = 0 OrElse (sKey.Replace("|", "") <> "" AndAlso sKey <> sLast) Then docs.Add(New List(Of DataRow)) : sLast = sKey
+            Dim aKey() As String = keys.Select(Function(k) Col(dt, r, k)).ToArray
+            If docs.Count = 0 OrElse aKey.Where(Function(v, i) v <> "" AndAlso v <> aLast(i)).Any Then docs.Add(New List(Of DataRow)) : aLast = aKey
             docs.Last.Add(r)
         Next
         Return docs

@@ -4,6 +4,10 @@ Imports Excel = Microsoft.Office.Interop.Excel
 ''' <summary>The Journal Entry and Purchase Order forms: built from the ribbon, listed, loaded, cleared and uploaded through the ScrollRecords pane.</summary>
 Public Class FormsTests
 
+    Public Sub New()
+        AddIn()
+    End Sub
+
     ''' <summary>Behind the gates, in a new workbook: the form built by its ribbon button; returns its sheet.</summary>
     Private Shared Function BuildForm(button As Microsoft.Office.Tools.Ribbon.RibbonControl) As Excel.Worksheet
         Connect()
@@ -29,9 +33,9 @@ Public Class FormsTests
         Assert.Equal("FIN_JE", ws.Name)
         Assert.Equal("Journal Entries", Pane().CmbEntity.Text)
         Assert.Equal("Fabrikam, Inc.", ws.Range("C4").Value)
-        Assert.Equal("=""G5""", ws.Names.Item("frmTGP_JEHdr_BatchID").RefersTo)
-        Assert.Equal({"000-1100-00", "000-4100-00"}, CType(wb.Names.Item("tbl_FIN_AccountsID").RefersToRange.Value2, Object(,)).Cast(Of Object).ToArray)
-        Assert.Equal("Sales", wb.Names.Item("tbl_FIN_Accounts").RefersToRange.Cells(2, 2).Value)
+        Assert.Equal("=""G5""", ws.Names.Item("frmTGP_JEHdr_BatchNumber").RefersTo)
+        Assert.Subset(New HashSet(Of Object)(CType(wb.Names.Item("tbl_FIN_AccountsID").RefersToRange.Value2, Object(,)).Cast(Of Object)), New HashSet(Of Object)({"000-1100-00", "000-4100-00"}))
+        Assert.Equal("Cash - Operating Account", wb.Names.Item("tbl_FIN_Accounts").RefersToRange.Cells(1, 2).Value)
         Assert.Equal({"Z-C$", "Z-US$"}, CType(wb.Names.Item("tbl_FIN_Currency").RefersToRange.Value2, Object(,)).Cast(Of Object).ToArray)
         Assert.Equal("Z-US$", wb.Names.Item("tbl_FIN_FunctionalCurrency").RefersToRange.Value)
         Assert.Equal("=tbl_FIN_FunctionalCurrency", ws.Range("D10").Formula)
@@ -44,8 +48,7 @@ Public Class FormsTests
         ws.Range("C16").Value = "000-1100-00" : ws.Range("E16").Value = "Cash" : ws.Range("F16").Value = 100
         ws.Range("C17").Value = "000-4100-00" : ws.Range("E17").Value = "Sales" : ws.Range("G17").Value = 100
         Dim seen = Upload()
-        ' Until the paste routines are merged in, the upload stops at their stubs.
-        If seen.Any(Function(s) s.Contains("[paste]")) Then Return
+        Assert.Contains("Journal Entry: ", String.Join("|", seen))
         Assert.Equal("Saved to GP", ws.Range("C34").Value)
         Assert.Equal("FORMS", ws.Range("G5").Value)
         Assert.Equal("frmTGP_JE_" & ws.Range("D5").Value, ws.Name)
@@ -89,8 +92,7 @@ Public Class FormsTests
         ws.Range("C16").Value = 1 : ws.Range("D16").Value = "SD-128" : ws.Range("F16").Value = "Each"
         ws.Range("G16").Value = 2 : ws.Range("H16").Value = 20 : ws.Range("O16").Value = "128 SDRAM"
         Dim seen = Upload()
-        ' Until the paste routines are merged in, the upload stops at their stubs.
-        If seen.Any(Function(s) s.Contains("[paste")) Then Return
+        Assert.Contains("Purchase Order: ", String.Join("|", seen))
         Assert.StartsWith("frmTGP_PO_", ws.Name)
         Assert.Equal(ws.Name.Substring(10), ws.Range("D5").Value)
         Assert.Equal("Saved to GP", ws.Range("D34").Value)

@@ -442,7 +442,7 @@ Namespace Microsoft.Office.Interop.Excel
             Return x
         End Function
 
-        ''' <summary>Nothing, DBNull and "" empty the cell; a string that starts with "=" is also kept as its formula.</summary>
+        ''' <summary>Nothing, DBNull and "" empty the cell; a string that starts with "=" is kept as its formula, with no value (nothing is calculated).</summary>
         Friend Sub SetCell(r As Integer, c As Integer, v As Object, Optional r1c1 As Boolean = False)
             Changes += 1
             If v Is Nothing OrElse TypeOf v Is DBNull OrElse (TypeOf v Is String AndAlso CStr(v) = "") Then
@@ -450,7 +450,8 @@ Namespace Microsoft.Office.Interop.Excel
                 Return
             End If
             Dim s As String = TryCast(v, String)
-            Data(K(r, c)) = New Cell With {.Value = v, .Formula = If(s IsNot Nothing AndAlso s.StartsWith("="), s, Nothing), .R1C1 = r1c1}
+            Dim f As String = If(s IsNot Nothing AndAlso s.StartsWith("="), s, Nothing)
+            Data(K(r, c)) = New Cell With {.Value = If(f Is Nothing, v, Nothing), .Formula = f, .R1C1 = r1c1}
         End Sub
 
         ''' <summary>The last format set on an area that holds (r, c) under this key; a key ending in * clears a group.</summary>

@@ -121,7 +121,7 @@ Namespace Microsoft.Office.Interop.Excel
         ''' <summary>
         ''' One cell: its value (Nothing when empty). More cells: a 1-based Object(rows, columns) array. Setting a
         ''' single value fills every cell; a 2-D array fills cell by cell and a 1-D array fills each row (#N/A
-        ''' where the array is short). A string that starts with "=" is kept as the formula too.
+        ''' where the array is short). A string that starts with "=" is kept as the formula, with no value.
         ''' </summary>
         Public Property Value As Object
             Get
