@@ -357,12 +357,108 @@ Partial Public Class TGPFunctions
         ws.CustomProperties.Add(sName, oValue)
     End Sub
 
+    ''' <summary>Shows the active sheet's custom properties in the Worksheet properties pane, when it is open.</summary>
     Public Shared Sub ShowTGPWorksheetProperties()
-        Throw New NotImplementedException("[smarter]")
+        If uTaskPaneWKSProperties Is Nothing Then Exit Sub
+        Dim ws As Object = Globals.ThisAddIn.Application.ActiveSheet
+        Dim oProperties As New WksProperties
+        For i As Integer = 1 To ws.CustomProperties.Count
+            oProperties.Values(ws.CustomProperties.Item(i).Name) = ws.CustomProperties.Item(i).Value
+        Next
+        uTaskPaneWKSProperties.ProGrid_WKSProperties.SelectedObject = oProperties
     End Sub
 
+    ''' <summary>
+    ''' Runs the active sheet's SmartList favourite again: its columns and saved search from the
+    ''' GetFromGP_* builders, with the sheet's INT_SL_Where and INT_SL_OrderBy, into a table on the sheet.
+    ''' </summary>
     Public Shared Sub RefreshSmartlist(ByVal bFromWhereOrder As Boolean)
-        Throw New NotImplementedException("[smarter]")
+        Dim ws As Object = Globals.ThisAddIn.Application.ActiveSheet
+        Dim nRowID As Integer = Val(GetCustomProperty(ws, "TGPSL_A81RowID"))
+        If SmarterListInProcess Then Exit Sub
+        If nRowID = 0 Then
+            MessageBox.Show("The active worksheet holds no Smarter list", "TitaniumGP")
+            Exit Sub
+        End If
+        Dim GetValue = Function(sSQL As String) As String
+                           Using cmd As New SqlCommand(sSQL, sConn), r As SqlDataReader = cmd.ExecuteReader()
+                               Return If(r.Read(), r(0).ToString.Trim, "")
+                           End Using
+                       End Function
+        SmarterListInProcess = True
+        SmarterCancelProcess = False
+        Try
+            SConnOpen(False)
+            Dim sType As String = GetCustomProperty(ws, "TGPSL_SmartListType")
+            Dim sAll As String = If(TGPChkAllFieldsChecked, "1", "0")
+            Dim sColumns As String = GetValue(If(sType = "SLD", GetFromGP_ColumnsSLD(nRowID, sAll), GetFromGP_ColumnsGP(nRowID, sAll))).TrimEnd(","c)
+            Dim sFilter As String = GetValue(If(sType = "SLD", GetFromGP_WhereSLD(nRowID), If(sType = "SLB", GetFromGP_WhereSLB(nRowID), GetFromGP_WhereGP(nRowID))))
+            Dim aWhere As New List(Of String)
+            If sFilter <> "" Then aWhere.Add("(" & sFilter & ")")
+            If GetCustomProperty(ws, "INT_SL_Where").Trim <> "" Then aWhere.Add("(" & GetCustomProperty(ws, "INT_SL_Where").Trim & ")")
+            Dim sOrderBy As String = GetCustomProperty(ws, "INT_SL_OrderBy").Trim
+            Dim sSQL As String = "SELECT " & sColumns & " FROM [" & GetCustomProperty(ws, "TGPSL_Smartlist") & "]" &
+                If(aWhere.Count > 0, " WHERE " & String.Join(" AND ", aWhere), "") & If(sOrderBy <> "", " ORDER BY " & sOrderBy, "")
+
+            Globals.ThisAddIn.Application.ScreenUpdating = TGPChkAutoRefreshChecked
+            For i As Integer = ws.ListObjects.Count To 1 Step -1
+                ws.ListObjects(i).Delete()
+            Next
+            ws.Cells.ClearContents()
+            Dim nRow As Integer = 1
+            If TGPChkShowFiltersChecked AndAlso aWhere.Count > 0 Then
+                ws.Cells(1, 1).Value = "Filter: " & String.Join(" AND ", aWhere)
+                nRow = 3
+            End If
+            Dim nRecords As Integer = 0, nCols As Integer
+            Using cmd As New SqlCommand(sSQL, sConn), r As SqlDataReader = cmd.ExecuteReader()
+                nCols = r.FieldCount
+                For c As Integer = 0 To nCols - 1
+                    ws.Cells(nRow, c + 1).Value = r.GetName(c)
+                Next
+                Dim aChunk As New List(Of Object())
+                Dim bMore As Boolean = True
+                While bMore
+                    bMore = r.Read() AndAlso Not SmarterCancelProcess
+                    If bMore Then
+                        Dim aValues(nCols - 1) As Object
+                        r.GetValues(aValues)
+                        aChunk.Add(aValues.Select(Function(v) If(IsDBNull(v), "", If(TypeOf v Is String, v.ToString.TrimEnd, v))).ToArray)
+                    End If
+                    If aChunk.Count > 0 AndAlso (aChunk.Count = RowsChunk OrElse Not bMore) Then
+                        Dim aBlock(aChunk.Count - 1, nCols - 1) As Object
+                        For i As Integer = 0 To aChunk.Count - 1
+                            For c As Integer = 0 To nCols - 1
+                                aBlock(i, c) = aChunk(i)(c)
+                            Next
+                        Next
+                        ws.Range(ws.Cells(nRow + nRecords + 1, 1), ws.Cells(nRow + nRecords + aChunk.Count, nCols)).Value = aBlock
+                        nRecords += aChunk.Count
+                        aChunk.Clear()
+                        Globals.ThisAddIn.Application.StatusBar = "Records: " & nRecords.ToString
+                        Application.DoEvents()
+                    End If
+                End While
+            End Using
+            Dim oTable As Object = ws.ListObjects.Add(Excel.XlListObjectSourceType.xlSrcRange, ws.Range(ws.Cells(nRow, 1), ws.Cells(nRow + nRecords, nCols)), , Excel.XlYesNoGuess.xlYes)
+            oTable.ShowTotals = TGPChkIncludeTotalsChecked
+            Globals.ThisAddIn.Application.ActiveWindow.DisplayGridlines = TGPChkShowGridLinesChecked
+            AddModCustomProperties("TGPSL_Records", nRecords)
+            AddModCustomProperties("TGPSL_ColumnList", sColumns)
+            AddModCustomProperties("TGPSL_Tables", GetCustomProperty(ws, "TGPSL_Smartlist"))
+            AddModCustomProperties("TGPSL_Filter", sFilter)
+            AddModCustomProperties("TGPSL_OrderBy", sOrderBy)
+            AddModCustomProperties("TGPSL_TimeStamp", Now.ToString("yyyy/MM/dd HH:mm:ss"))
+            AddModCustomProperties("TGPSL_User", Environment.UserName)
+            AddModCustomProperties("TGPSL_Workstation", Environment.MachineName)
+            AddModCustomProperties("TGPSL_Server", TGP_GlobalSQLServer)
+            Globals.ThisAddIn.Application.StatusBar = If(SmarterCancelProcess, "Cancelled after ", "Records: ") & nRecords.ToString
+        Catch ex As Exception
+            MessageBox.Show("Error refreshing the Smarter list: " & ex.Message, "TitaniumGP")
+        Finally
+            Globals.ThisAddIn.Application.ScreenUpdating = True
+            SmarterListInProcess = False
+        End Try
     End Sub
 
     Public Shared Sub CreateTGPListsWorksheet(ByVal sModule As String)

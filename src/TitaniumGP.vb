@@ -431,6 +431,20 @@ Public Class TitaniumGP
     Friend Shared Sub Initialize()
 
         DynamicsGPVersion = TGPFunctions.GetGPVersion()
+        ' The company's account format: the segments it uses, their sizes and the separator.
+        Try
+            Using cmd As New SqlClient.SqlCommand("SELECT SGMTNUMB, LNGTH FROM SY00300 WHERE SGMTNUMB BETWEEN 1 AND 9", sConn), r = cmd.ExecuteReader()
+                While r.Read()
+                    GetType(TitaniumGP).GetField("AccountSegment" & r(0).ToString & "Exist", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Static).SetValue(Nothing, True)
+                    GetType(TitaniumGP).GetField("AccountSegment" & r(0).ToString & "Size", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Static).SetValue(Nothing, CInt(r(1)))
+                End While
+            End Using
+            Using cmd As New SqlClient.SqlCommand("SELECT ACSEGSEP FROM SY01500 WHERE INTERID = @InterID", sConnSysDB)
+                cmd.Parameters.AddWithValue("@InterID", TGP_GlobalIntercompanyID)
+                aAccountSeparator = If(cmd.ExecuteScalar(), aAccountSeparator).ToString
+            End Using
+        Catch ex As Exception
+        End Try
         sWNCompanySetup = "Company Setup"
         sWNAccountMaintenance = "Account Maintenance"
         sWNQuickJournal = "Quick Journal Setup"

@@ -53,6 +53,7 @@ Namespace Microsoft.Office.Interop.Excel
 
         Public Property DisplayAlerts As Boolean = True
         Public Property StatusBar As Object = False
+        Public Property ScreenUpdating As Boolean = True
 
         ''' <summary>xlCopy while a Range.Copy waits to be pasted; setting it to False (0) forgets the copy.</summary>
         Public Property CutCopyMode As XlCutCopyMode
@@ -779,6 +780,26 @@ Namespace Microsoft.Office.Interop.Excel
         End Property
 
         Public Property ShowAutoFilter As Boolean = True
+
+        ''' <summary>Showing the totals row adds a row under the table with "Total" in its first cell; hiding it removes that row.</summary>
+        Public Property ShowTotals As Boolean
+            Get
+                Return _totals
+            End Get
+            Set(value As Boolean)
+                If value = _totals Then Return
+                _totals = value
+                A(2) += If(value, 1, -1)
+                If value Then Sheet.SetCell(A(2), A(1), "Total") Else Sheet.Range(Sheet.Cells(A(2) + 1, A(1)), Sheet.Cells(A(2) + 1, A(3))).ClearContents()
+            End Set
+        End Property
+        Private _totals As Boolean
+
+        ''' <summary>Removes the table and the contents of its cells.</summary>
+        Public Sub Delete()
+            Range.ClearContents()
+            Sheet.Lists.Remove(Me)
+        End Sub
 
         Public ReadOnly Property Range As Range
             Get

@@ -130,6 +130,9 @@ Public Class Session
             Case TypeOf s Is UpdateStatement : Dml(&HC5, UpdateSql(CType(s, UpdateStatement).UpdateSpecification))
             Case TypeOf s Is DeleteStatement : Dml(&HC4, DeleteSql(CType(s, DeleteStatement).DeleteSpecification))
             Case TypeOf s Is CreateTableStatement : NonQuery(CreateTableSql(s))
+            Case TypeOf s Is CreateViewStatement
+                Dim v = CType(s, CreateViewStatement)
+                NonQuery("CREATE VIEW " & TableName(v.SchemaObjectName) & " AS " & Query(v.SelectStatement.QueryExpression))
             Case TypeOf s Is DropTableStatement
                 Dim d = CType(s, DropTableStatement)
                 For Each o In d.Objects
@@ -455,7 +458,8 @@ Public Class Session
             Case ".syscolumns", "dbo.syscolumns", "sys.syscolumns"
                 Return "SELECT o.rowid AS id, c.name AS name, c.cid + 1 AS colid" & cols
             Case "sys.columns", "sys.all_columns"
-                Return "SELECT o.rowid AS object_id, c.name AS name, c.cid + 1 AS column_id, 1 - c.""notnull"" AS is_nullable" & cols
+                Return "SELECT o.rowid AS object_id, c.name AS name, c.cid + 1 AS column_id, 1 - c.""notnull"" AS is_nullable, " &
+                    "CASE WHEN c.type LIKE '%date%' THEN 61 WHEN c.type LIKE '%int%' OR c.type LIKE 'numeric%' OR c.type LIKE '%money%' THEN 56 ELSE 175 END AS system_type_id" & cols
             Case "sys.databases", ".sysdatabases", "dbo.sysdatabases", "sys.sysdatabases"
                 Return String.Join(" UNION ALL ", Server.Names().Select(Function(n, i) "SELECT " & Lit(n) & " AS name, " & (i + 1) & " AS database_id"))
         End Select
