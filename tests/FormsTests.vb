@@ -13,6 +13,7 @@ Public Class FormsTests
         Connect()
         TitaniumGP.Activated = True : TitaniumGP.GoodLicense = True : TitaniumGP.EnabledForms = True
         Globals.ThisAddIn.Application.Workbooks.Add()
+        TGPFunctions.CloseAllPanes()
         Dim seen = Answering(DialogResult.OK, Sub() button.PerformClick())
         Assert.Empty(seen)
         Return Globals.ThisAddIn.Application.ActiveSheet

@@ -35,9 +35,13 @@ Public Module Host
         TitaniumGP.TGP_GlobalIntercompanyID = company
     End Sub
 
-    ''' <summary>Opens the company connection as the login does.</summary>
+    ''' <summary>
+    ''' Opens the company connection as the login does. The ribbon's login timer is stopped first: past the
+    ''' expiry date its next tick closes the connection, and the tests start behind that gate.
+    ''' </summary>
     Public Sub Connect(Optional company As String = "TWO")
         PointAtStandIn(company)
+        Globals.Ribbons.Ribbon1.tmrLogin.Enabled = False
         TitaniumGP.SConnOpen(True)
         TitaniumGP.SConnOpen(False)
     End Sub
