@@ -70,11 +70,11 @@ Partial Public Class TGPFunctions
     ''' <summary>
     ''' The session table in the system database: "Check" is True when the user has a session there,
     ''' "Add" records this session (replacing the user's others), "Delete" removes the user's
-    ''' sessions. Before the add-in's tables are set up there is no session to find.
+    ''' sessions. Without a connection, or before the add-in's tables are set up, there is no session to find.
     ''' </summary>
     Public Shared Function ActivityTable(ByVal sAction As String, ByVal bShowMessage As Boolean) As Boolean
         Try
-            If Not TableExists(sConnSysDB, "_SYS_Activity") Then Return sAction <> "Check"
+            If sConnSysDB.State <> ConnectionState.Open OrElse Not TableExists(sConnSysDB, "_SYS_Activity") Then Return sAction <> "Check"
             Dim cmd As New SqlCommand("", sConnSysDB)
             cmd.Parameters.AddWithValue("@UserID", TGP_GlobalUserID)
             Select Case sAction

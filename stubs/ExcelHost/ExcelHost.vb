@@ -21,6 +21,9 @@ Public Module ExcelHost
     <STAThread>
     Public Sub Main(args As String())
         Application.EnableVisualStyles()
+        ' As Excel does, an error in the add-in's windows is reported and the host goes on.
+        Dim shownErrors As New HashSet(Of String)
+        AddHandler Application.ThreadException, Sub(s, e) If shownErrors.Add(e.Exception.Message) Then Console.Error.WriteLine(e.Exception.ToString)
         ' The ODBC entry that the login reads its server from, pointed at the SQL Server stand-in.
         Dim sPort As String = Environment.GetEnvironmentVariable("MIBELOR_SQL_PORT")
         If sPort IsNot Nothing Then
