@@ -13,7 +13,7 @@ Partial Public Class taskPane_WhereOrder
                     ' earlier items kept.
                     sSegment = arOrder(i).Substring(0, arOrder(i).Length - 5).Replace("[", "").Replace("]", "").Trim
                     lbOrderBy.Items.Add(sSegment & If(arOrder(i).Trim.EndsWith("DESC"), "  (↓)", "  (↑)"))
-                    If lbOrderFields.FindStringExact(sSegment) > 0 Then
+                    If lbOrderFields.FindStringExact(sSegment) >= 0 Then
                         lbOrderFields.Items.RemoveAt(lbOrderFields.FindStringExact(sSegment))
                     End If
                 End If

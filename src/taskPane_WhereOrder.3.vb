@@ -323,9 +323,9 @@ Partial Public Class taskPane_WhereOrder
 
 #End Region
     ''' <summary>
-    ''' Reloads the filter layout.
+    ''' Reloads the filter layout; also when Show All Columns changes.
     ''' </summary>
-    Private Sub Button1_Click(sender As System.Object, e As System.EventArgs) Handles Button1.Click
+    Private Sub Button1_Click(sender As System.Object, e As System.EventArgs) Handles Button1.Click, chkAllColumns.CheckedChanged
         WhereOrder_ReLoad()
     End Sub
 
