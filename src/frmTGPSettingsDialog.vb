@@ -79,8 +79,7 @@ Public Class frmTGPSettingsDialog
 
     ''' <summary>Saves a config code's value, for every user ("") or for one user.</summary>
     Friend Sub SaveConfig(sCode As String, sUserID As String, sValue As String)
-        Execute(sConnSysDB, "DELETE FROM TGPadvSystemConfig WHERE CODE = @Code AND USERID = @UserID " &
-            "INSERT INTO TGPadvSystemConfig (CODE, USERID, VALUE) VALUES (@Code, @UserID, @Value)", "@Code", sCode, "@UserID", sUserID, "@Value", sValue)
+        elritroSaveConfig(sCode, "Settings", sUserID, sValue, True)
         GetGPConfig()
     End Sub
 
