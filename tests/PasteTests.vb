@@ -4,12 +4,6 @@ Imports Microsoft.Office.Tools.Ribbon
 
 ''' <summary>Paste to GP: the Copy/Paste pane and the paste routines, on sheets made from the ribbon's templates.</summary>
 Public Class PasteTests
-    Implements IDisposable
-
-    ''' <summary>Leaves the company connection closed, as a test found it.</summary>
-    Public Sub Dispose() Implements IDisposable.Dispose
-        TitaniumGP.sConn.Close()
-    End Sub
 
     ''' <summary>Logged in to TWO as sa with the licence flags the pane needs, and a fresh workbook.</summary>
     Friend Shared Sub Gates()

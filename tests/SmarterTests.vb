@@ -2,12 +2,6 @@ Imports System.Windows.Forms
 
 ''' <summary>The Smarter pane and the Smarter ribbon group: GP SmartList favourites run into sheets.</summary>
 Public Class SmarterTests
-    Implements IDisposable
-
-    ''' <summary>Leaves the company connection closed, as the other tests find it.</summary>
-    Public Sub Dispose() Implements IDisposable.Dispose
-        TitaniumGP.sConn?.Close()
-    End Sub
 
     ''' <summary>Opens the Smarter pane from the ribbon on the company, with the run options given.</summary>
     Friend Shared Function OpenPane() As TaskPane_SmarterList

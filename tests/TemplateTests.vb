@@ -3,12 +3,6 @@ Imports Excel = Microsoft.Office.Interop.Excel
 
 ''' <summary>The paste templates: the Templates split button's buttons, its two option check boxes and the target toggle.</summary>
 Public Class TemplateTests
-    Implements IDisposable
-
-    ''' <summary>The JE and Sales templates open the company connection; it is closed again after each test.</summary>
-    Public Sub Dispose() Implements IDisposable.Dispose
-        TitaniumGP.sConn.Close()
-    End Sub
 
     ''' <summary>The ribbon behind its gates, with the copy/paste group enabled and a fresh workbook active.</summary>
     Private Shared Function Ribbon() As RibTitaniumGP

@@ -3,12 +3,6 @@ Imports Excel = Microsoft.Office.Interop.Excel
 
 ''' <summary>The Verify and Reconcile buttons and the GetGP worksheet function.</summary>
 Public Class VerifyTests
-    Implements IDisposable
-
-    ''' <summary>Closes the company connection that the tests opened.</summary>
-    Public Sub Dispose() Implements IDisposable.Dispose
-        TitaniumGP.sConn.Close()
-    End Sub
 
     ''' <summary>A new active sheet holding the rows given, from A1.</summary>
     Private Shared Function NewSheet(ParamArray rows As String()()) As Excel.Worksheet

@@ -6,12 +6,6 @@ Imports System.Windows.Forms
 ''' ribbon's handlers, with the web addresses sent to the stand-ins (stubs/Web) by the web proxy setting.
 ''' </summary>
 Public Class WebTests
-    Implements IDisposable
-
-    ''' <summary>Leaves the company connection closed, as the other tests find it.</summary>
-    Public Sub Dispose() Implements IDisposable.Dispose
-        TitaniumGP.sConn?.Close()
-    End Sub
 
     ''' <summary>Runs the action with the process's web proxy settings set to the web stand-in.</summary>
     Private Shared Sub OnStandIns(action As Action(Of WebStandIn))

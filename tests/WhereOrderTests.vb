@@ -2,12 +2,6 @@ Imports System.Windows.Forms
 
 ''' <summary>The Where/Order pane on a Smarter sheet, and the list lookup dialog.</summary>
 Public Class WhereOrderTests
-    Implements IDisposable
-
-    ''' <summary>Leaves the company connection closed, as the other tests find it.</summary>
-    Public Sub Dispose() Implements IDisposable.Dispose
-        TitaniumGP.sConn?.Close()
-    End Sub
 
     ''' <summary>The Customers favourite run into a new sheet, and the pane opened on it from the ribbon and reset.</summary>
     Private Shared Function OpenPane(Optional sOrderBy As String = " ") As taskPane_WhereOrder
