@@ -814,7 +814,8 @@ Partial Public Class TGPFunctions
             Next
 
             Dim deleteRows() As Data.DataRow
-            deleteRows = headerDT.Select("PODet1Column2 IS Null ")
+            ' A form line is blank when it has neither a vendor item nor an item (the cells hold "", not Null).
+            deleteRows = headerDT.Select("ISNULL(PODet1Column2, '') = '' AND ISNULL(PODet2Column4, '') = ''")
             For Each deleteRow As Data.DataRow In deleteRows
                 deleteRow.Delete()
             Next

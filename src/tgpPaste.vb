@@ -129,8 +129,10 @@ Public Class tgpPaste
 
     ''' <summary>
     ''' A purchase order per document: "Purchase" (or no action) saves a new one with its lines under the sheet's
-    ''' number or the next; "UpdateLine" and "DeleteLine" change or remove the lines of the item given on an existing one
-    ''' ("UpdateLine" on a number not in GP yet, as the PO form sends, saves it as new).
+    ''' number or the next; "UpdateLine" and "DeleteLine" change (or add) or remove the lines the rows name on an existing one
+    ''' ("UpdateLine" on a number not in GP yet, as the PO form sends, saves it as new). Every vendor, item and site must
+    ''' exist before anything is written; the subtotal is the sum of the PO's lines after each change. The line columns
+    ''' go by the template's names or the PO form's.
     ''' </summary>
     Public Shared Function POEntryPaste(ByVal dt As DataTable) As String
         Dim sb As New System.Text.StringBuilder
@@ -140,33 +142,31 @@ Public Class tgpPaste
             Dim sAction As String = Col(dt, h, "Action")
             If sPO = NewDocument Then sPO = ""
             Try
-                If sAction = ProcessStyles.DeleteLine.ToString Or (sAction = ProcessStyles.UpdateLine.ToString And CInt(RunSQL("SELECT COUNT(*) FROM POP10100 WHERE PONUMBER = @p0", sPO)) > 0) Then
-                    If CInt(RunSQL("SELECT COUNT(*) FROM POP10100 WHERE PONUMBER = @p0", sPO)) = 0 Then Throw New Exception("PO Number '" & sPO & "' not found")
+                For Each r As DataRow In doc
+                    Check(dt, r, "Vendor ID=PM00200.VENDORID|Item Number;Item No=IV00101.ITEMNMBR|Site ID=IV40700.LOCNCODE")
+                Next
+                Dim bExists As Boolean = CInt(RunSQL("SELECT COUNT(*) FROM POP10100 WHERE PONUMBER = @p0", sPO)) > 0
+                If sAction = ProcessStyles.DeleteLine.ToString Or (sAction = ProcessStyles.UpdateLine.ToString And bExists) Then
+                    If Not bExists Then Throw New Exception("PO Number '" & sPO & "' not found")
                     For Each r As DataRow In doc
+                        Dim nOrd As Object = RunSQL("SELECT ORD FROM POP10110 WHERE PONUMBER = @p0 AND (LineNumber = @p1 OR @p1 = 0 AND ITEMNMBR = @p2)",
+                                                    sPO, Typed("#", Col(dt, r, "Line Number")), Col(dt, r, "Item Number;Item No"))
                         If sAction = ProcessStyles.DeleteLine.ToString Then
-                            RunSQL("DELETE FROM POP10110 WHERE PONUMBER = @p0 AND ITEMNMBR = @p1", sPO, Col(dt, r, "Item Number"))
+                            RunSQL("DELETE FROM POP10110 WHERE PONUMBER = @p0 AND ORD = @p1", sPO, If(nOrd, 0))
                         Else
-                            RunSQL("UPDATE POP10110 SET QTYORDER = @p2, UNITCOST = @p3, EXTDCOST = @p2 * @p3 WHERE PONUMBER = @p0 AND ITEMNMBR = @p1",
-                                   sPO, Col(dt, r, "Item Number"), Typed("#", Col(dt, r, "Quantity")), Typed("#", Col(dt, r, "Unit Cost")))
+                            SavePOLine(dt, r, sPO, nOrd)
                         End If
                     Next
                 Else
                     If Col(dt, h, "Vendor ID") = "" Then Throw New Exception("Vendor ID is required")
-                    For Each r As DataRow In doc
-                        Check(dt, r, "Vendor ID=PM00200.VENDORID|Item Number=IV00101.ITEMNMBR|Site ID=IV40700.LOCNCODE")
-                    Next
                     If sPO = "" Then sPO = NextNumber("POP40100", "PONUMBER")
-                    Dim nTotal As Decimal = 0
-                    For i As Integer = 0 To doc.Count - 1
-                        Dim r As DataRow = doc(i)
-                        Dim nQty As Decimal = Typed("#", Col(dt, r, "Quantity")), nCost As Decimal = Typed("#", Col(dt, r, "Unit Cost"))
-                        RunSQL("INSERT INTO POP10110 (PONUMBER, ORD, ITEMNMBR, ITEMDESC, VNDITNUM, LOCNCODE, UOFM, QTYORDER, UNITCOST, EXTDCOST) VALUES (@p0, @p1, @p2, @p3, @p4, @p5, @p6, @p7, @p8, @p9)",
-                               sPO, (i + 1) * 16384, Col(dt, r, "Item Number"), Col(dt, r, "Item Description"), Col(dt, r, "Vendor Item Number"), Col(dt, r, "Site ID"), Col(dt, r, "Unit Of Measure"), nQty, nCost, nQty * nCost)
-                        nTotal += nQty * nCost
+                    For Each r As DataRow In doc
+                        SavePOLine(dt, r, sPO, Nothing)
                     Next
-                    RunSQL("INSERT INTO POP10100 (PONUMBER, POTYPE, POSTATUS, VENDORID, VENDNAME, DOCDATE, BUYERID, CURNCYID, SUBTOTAL) VALUES (@p0, @p1, 1, @p2, @p3, @p4, @p5, @p6, @p7)",
-                           sPO, POType(Col(dt, h, "PO Type")), Col(dt, h, "Vendor ID"), Col(dt, h, "Vendor Name"), Typed("@", Col(dt, h, "Document Date")), Col(dt, h, "Buyer ID"), Col(dt, h, "Currency Id"), nTotal)
+                    RunSQL("INSERT INTO POP10100 (PONUMBER, POTYPE, POSTATUS, VENDORID, VENDNAME, DOCDATE, BUYERID, CURNCYID) VALUES (@p0, @p1, 1, @p2, @p3, @p4, @p5, @p6)",
+                           sPO, POType(Col(dt, h, "PO Type")), Col(dt, h, "Vendor ID"), Col(dt, h, "Vendor Name"), Typed("@", Col(dt, h, "Document Date")), Col(dt, h, "Buyer ID"), Col(dt, h, "Currency Id"))
                 End If
+                RunSQL("UPDATE POP10100 SET SUBTOTAL = (SELECT ISNULL(SUM(EXTDCOST), 0) FROM POP10110 WHERE PONUMBER = @p0) WHERE PONUMBER = @p0", sPO)
                 sb.Append("Purchase Order: " & sPO & Chr(13))
             Catch ex As Exception
                 sb.Append("Error Purchase Order " & sPO & ": " & ex.Message & Chr(13))
@@ -174,6 +174,14 @@ Public Class tgpPaste
         Next
         Return sb.ToString
     End Function
+
+    ''' <summary>Saves the row's line of the PO: the line at ORD nOrd, or a new last line when nOrd is Nothing; its extended cost follows.</summary>
+    Private Shared Sub SavePOLine(ByVal dt As DataTable, ByVal r As DataRow, ByVal sPO As String, ByVal nOrd As Object)
+        If nOrd Is Nothing Then nOrd = CInt(RunSQL("SELECT ISNULL(MAX(ORD), 0) + 16384 FROM POP10110 WHERE PONUMBER = @p0", sPO))
+        SaveRow(dt, r, "POP10110", 2, "Item Number;Item No=ITEMNMBR|Item Description=ITEMDESC|Vendor Item Number;Vendor Item=VNDITNUM|Vendor Item Description=VNDITDSC|Site ID=LOCNCODE|Unit Of Measure;UofM=UOFM|Quantity;Quantity Ordered=#QTYORDER|Unit Cost=#UNITCOST",
+                "PONUMBER", sPO, "#ORD", nOrd, "#LineNumber", CInt(nOrd) \ 16384)
+        RunSQL("UPDATE POP10110 SET EXTDCOST = QTYORDER * UNITCOST WHERE PONUMBER = @p0 AND ORD = @p1", sPO, nOrd)
+    End Sub
 
     ''' <summary>The PO type as a number (1 to 4), from the number the template takes or the name the PO form shows.</summary>
     Private Shared Function POType(ByVal sType As String) As Decimal
@@ -291,7 +299,7 @@ Public Class tgpPaste
             Dim a() As String = sPair.Split("="c, "."c)
             Dim sValue As String = Col(dt, r, a(0))
             If sValue <> "" AndAlso CInt(RunSQL("SELECT COUNT(*) FROM " & a(1) & " WHERE " & a(2) & " = @p0", sValue)) = 0 Then
-                Throw New Exception(a(0) & " '" & sValue & "' not found")
+                Throw New Exception(a(0).Split(";"c)(0) & " '" & sValue & "' not found")
             End If
         Next
     End Sub
@@ -320,10 +328,10 @@ Public Class tgpPaste
         End If
     End Sub
 
-    ''' <summary>The value of the row under the template header (row 0; "*" marks, spaces and case aside), or "" when the sheet has no such column.</summary>
+    ''' <summary>The value of the row under the template header (row 0; "*" marks, spaces and case aside; "A;B" either name), or "" when the sheet has no such column.</summary>
     Private Shared Function Col(ByVal dt As DataTable, ByVal r As DataRow, ByVal sHeader As String) As String
         For i As Integer = 0 To dt.Columns.Count - 1
-            If String.Equals(dt.Rows(0)(i).ToString.Replace("*", "").Replace(" ", ""), sHeader.Replace(" ", ""), StringComparison.OrdinalIgnoreCase) Then Return r(i).ToString.Trim
+            If sHeader.Split(";"c).Any(Function(n) String.Equals(dt.Rows(0)(i).ToString.Replace("*", "").Replace(" ", ""), n.Replace(" ", ""), StringComparison.OrdinalIgnoreCase)) Then Return r(i).ToString.Trim
         Next
         Return ""
     End Function

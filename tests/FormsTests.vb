@@ -87,16 +87,58 @@ Public Class FormsTests
     End Sub
 
     <Fact>
-    Public Sub PurchaseOrderFormUploadsAndGetsItsNumber()
+    Public Sub PurchaseOrderFormUploadsItsLinesAndAnEditedQuantity()
         Dim ws = BuildForm(Globals.Ribbons.Ribbon1.btn_Form_POEntry)
         ws.Range("H5").Value = "AARONFIT0001" : ws.Range("D8").Value = "JOE"
-        ws.Range("C16").Value = 1 : ws.Range("D16").Value = "SD-128" : ws.Range("F16").Value = "Each"
-        ws.Range("G16").Value = 2 : ws.Range("H16").Value = 20 : ws.Range("O16").Value = "128 SDRAM"
+        ws.Range("O16").Value = "128 SDRAM" : ws.Range("F16").Value = "Each" : ws.Range("G16").Value = 12 : ws.Range("H16").Value = 2.5
+        ws.Range("O17").Value = "ACCS-CRD-12WH" : ws.Range("F17").Value = "Each" : ws.Range("G17").Value = 4 : ws.Range("H17").Value = 31.75
         Dim seen = Upload()
         Assert.Contains("Purchase Order: ", String.Join("|", seen))
         Assert.StartsWith("frmTGP_PO_", ws.Name)
-        Assert.Equal(ws.Name.Substring(10), ws.Range("D5").Value)
+        Dim sPO As String = ws.Range("D5").Value
+        Assert.Equal(ws.Name.Substring(10), sPO)
         Assert.Equal("Saved to GP", ws.Range("D34").Value)
+        Assert.Equal("128 SDRAM|Each|12|2.5;ACCS-CRD-12WH|Each|4|31.75", POLines(sPO))
+        Assert.Equal(157D, CDec(Scalar(TitaniumGP.sConn, "SELECT SUBTOTAL FROM POP10100 WHERE PONUMBER = '" & sPO & "'")))
+
+        ' Loaded back through the pane's list, a quantity changed and uploaded again.
+        Pane().TxtFilter1.Text = "AARONFIT0001"
+        Pane().btn_Refresh.PerformClick()
+        Dim grid = Pane().DgvLookupRecords
+        grid.ClearSelection()
+        grid.Rows.Cast(Of DataGridViewRow).First(Function(r) r.Cells(0).Value.ToString.Trim = sPO).Selected = True
+        Assert.Equal("ACCS-CRD-12WH", ws.Range("O17").Value)
+        Assert.Equal(4D, CDec(ws.Range("G17").Value))
+        ws.Range("G17").Value = 5
+        Upload()
+        Assert.Equal("128 SDRAM|Each|12|2.5;ACCS-CRD-12WH|Each|5|31.75", POLines(sPO))
+        Assert.Equal(188.75D, CDec(Scalar(TitaniumGP.sConn, "SELECT SUBTOTAL FROM POP10100 WHERE PONUMBER = '" & sPO & "'")))
     End Sub
+
+    <Fact>
+    Public Sub PurchaseOrderFormWithAnUnknownItemIsRefusedAndNothingIsWritten()
+        Dim ws = BuildForm(Globals.Ribbons.Ribbon1.btn_Form_POEntry)
+        Dim nBefore As Integer = CInt(Scalar(TitaniumGP.sConn, "SELECT COUNT(*) FROM POP10110"))
+        ws.Range("H5").Value = "AARONFIT0001" : ws.Range("D8").Value = "JOE"
+        ws.Range("O16").Value = "128 SDRAM" : ws.Range("G16").Value = 1 : ws.Range("H16").Value = 20
+        ws.Range("O17").Value = "NO-SUCH-ITEM" : ws.Range("G17").Value = 1 : ws.Range("H17").Value = 20
+        Dim seen = Upload()
+        Assert.Contains("Error Purchase Order : Item Number 'NO-SUCH-ITEM' not found", String.Join("|", seen))
+        Assert.Equal(nBefore, CInt(Scalar(TitaniumGP.sConn, "SELECT COUNT(*) FROM POP10110")))
+    End Sub
+
+    ''' <summary>The PO's lines in order: item|unit|quantity|unit cost, ";"-separated.</summary>
+    Private Shared Function POLines(sPO As String) As String
+        Dim a As New List(Of String)
+        Using cmd As New SqlClient.SqlCommand("SELECT ITEMNMBR, UOFM, QTYORDER, UNITCOST FROM POP10110 WHERE PONUMBER = @p ORDER BY ORD", TitaniumGP.sConn)
+            cmd.Parameters.AddWithValue("@p", sPO)
+            Using rdr = cmd.ExecuteReader()
+                While rdr.Read()
+                    a.Add(String.Join("|", rdr(0).ToString.Trim, rdr(1).ToString.Trim, CDec(rdr(2)).ToString("0.##"), CDec(rdr(3)).ToString("0.##")))
+                End While
+            End Using
+        End Using
+        Return String.Join(";", a)
+    End Function
 
 End Class
