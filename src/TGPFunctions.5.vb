@@ -187,18 +187,8 @@ Partial Public Class TGPFunctions
         Activated = (GoodLicense Or TrialLicense Or Fabrikam) And sConn.State = ConnectionState.Open
         Try
             If sConnSysDB.State <> ConnectionState.Open Then Exit Sub
-            Dim flags As New List(Of String)
+            Dim flags As List(Of String) = GetUserSecurity(TGP_GlobalUserID)
             IsSysAdmin = {"SA", "DYNSA"}.Contains(TGP_GlobalUserID.ToUpper)
-            If TableExists(sConnSysDB, "TGPadvSecurity") Then
-                Using cmd As New SqlCommand("SELECT RTRIM(SECURITYID) FROM TGPadvSecurity WHERE USERID = @UserID", sConnSysDB)
-                    cmd.Parameters.AddWithValue("@UserID", TGP_GlobalUserID)
-                    Using rdr As SqlDataReader = cmd.ExecuteReader()
-                        While rdr.Read()
-                            flags.Add(rdr(0).ToString.ToUpper)
-                        End While
-                    End Using
-                End Using
-            End If
             IsPowerUser = flags.Contains("POWERUSER")
             IsSAUser = flags.Contains("ADMIN")
             If flags.Contains("DISABLED") Then DisabledTitaniumGP = True
@@ -211,6 +201,22 @@ Partial Public Class TGPFunctions
             AdvLogging("Error", "GetGPSecurity", "", ex.Message)
         End Try
     End Sub
+
+    ''' <summary>A user's rows in the add-in's security table, upper-cased; none while the table is missing.</summary>
+    Public Shared Function GetUserSecurity(ByVal sUserID As String) As List(Of String)
+        Dim flags As New List(Of String)
+        If TableExists(sConnSysDB, "TGPadvSecurity") Then
+            Using cmd As New SqlCommand("SELECT RTRIM(SECURITYID) FROM TGPadvSecurity WHERE USERID = @UserID", sConnSysDB)
+                cmd.Parameters.AddWithValue("@UserID", sUserID)
+                Using rdr As SqlDataReader = cmd.ExecuteReader()
+                    While rdr.Read()
+                        flags.Add(rdr(0).ToString.ToUpper)
+                    End While
+                End Using
+            End Using
+        End If
+        Return flags
+    End Function
 
     ''' <summary>The registered user's name and e-mail, as the activation form saves them.</summary>
     Public Shared Sub GetRegisteredUser()
@@ -229,7 +235,8 @@ Partial Public Class TGPFunctions
     ''' <summary>
     ''' The add-in's task panes by key. "OPEN" shows the pane, "OPENCLOSE" shows or hides it, and
     ''' "CLOSEALL" hides every pane but the one named (all of them for ""). A pane is made on first
-    ''' use and kept in its TitaniumGP field; sGPForm is the ScrollRecords pane's GP form.
+    ''' use and kept in its TitaniumGP field; sGPForm is the ScrollRecords pane's GP form. Once shown,
+    ''' the Worksheet Properties pane shows the active sheet's and the Where/Order pane loads ws's Smarter list.
     ''' </summary>
     Public Shared Sub SetupTaskPanes(ByVal ws As Object, ByVal sPaneKey As String, ByVal sAction As String, ByVal sGPForm As String)
         Try
@@ -261,6 +268,8 @@ Partial Public Class TGPFunctions
             End If
             If sPaneKey = "TGPTASKPANE_SCROLLRECORDS" Then uTaskPaneScrollRecords.GPForm = sGPForm
             TaskPanes(sPaneKey).Visible = sAction = "OPEN" OrElse Not TaskPanes(sPaneKey).Visible
+            If TaskPanes(sPaneKey).Visible AndAlso sPaneKey = "ELRITROTaskPane_WksProperties" Then ShowTGPWorksheetProperties()
+            If TaskPanes(sPaneKey).Visible AndAlso sPaneKey = "TGPTASKPANE_WHEREORDER" AndAlso Val(GetCustomProperty(ws, "TGPSL_A81RowID")) <> 0 Then uTaskPaneWhereOrder.WhereOrder_ReLoad()
         Catch ex As Exception
             MessageBox.Show("Error opening the task pane " & sPaneKey & ": " & ex.Message, "ELRITRO+ SetupTaskPanes", MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
@@ -424,6 +433,8 @@ Partial Public Class TGPFunctions
     ''' <summary>
     ''' Runs the active sheet's SmartList favourite again: its columns and saved search from the
     ''' GetFromGP_* builders, with the sheet's INT_SL_Where and INT_SL_OrderBy, into a table on the sheet.
+    ''' Once the Where/Order pane has applied its rows (INT_SL_WhereRows), they stand in place of the
+    ''' saved search. Records the WHERE in force (TGPSL_Filter) and the table's name (TGPSL_ExcelTableName).
     ''' </summary>
     Public Shared Sub RefreshSmartlist(ByVal bFromWhereOrder As Boolean)
         Dim ws As Object = Globals.ThisAddIn.Application.ActiveSheet
@@ -445,7 +456,7 @@ Partial Public Class TGPFunctions
             Dim sType As String = GetCustomProperty(ws, "TGPSL_SmartListType")
             Dim sAll As String = If(TGPChkAllFieldsChecked, "1", "0")
             Dim sColumns As String = GetValue(If(sType = "SLD", GetFromGP_ColumnsSLD(nRowID, sAll), GetFromGP_ColumnsGP(nRowID, sAll))).TrimEnd(","c)
-            Dim sFilter As String = GetValue(If(sType = "SLD", GetFromGP_WhereSLD(nRowID), If(sType = "SLB", GetFromGP_WhereSLB(nRowID), GetFromGP_WhereGP(nRowID))))
+            Dim sFilter As String = If(GetCustomProperty(ws, "INT_SL_WhereRows") <> "", "", GetValue(If(sType = "SLD", GetFromGP_WhereSLD(nRowID), If(sType = "SLB", GetFromGP_WhereSLB(nRowID), GetFromGP_WhereGP(nRowID)))))
             Dim aWhere As New List(Of String)
             If sFilter <> "" Then aWhere.Add("(" & sFilter & ")")
             If GetCustomProperty(ws, "INT_SL_Where").Trim <> "" Then aWhere.Add("(" & GetCustomProperty(ws, "INT_SL_Where").Trim & ")")
@@ -499,7 +510,8 @@ Partial Public Class TGPFunctions
             AddModCustomProperties("TGPSL_Records", nRecords)
             AddModCustomProperties("TGPSL_ColumnList", sColumns)
             AddModCustomProperties("TGPSL_Tables", GetCustomProperty(ws, "TGPSL_Smartlist"))
-            AddModCustomProperties("TGPSL_Filter", sFilter)
+            AddModCustomProperties("TGPSL_Filter", String.Join(" AND ", aWhere))
+            AddModCustomProperties("TGPSL_ExcelTableName", oTable.Name)
             AddModCustomProperties("TGPSL_OrderBy", sOrderBy)
             AddModCustomProperties("TGPSL_TimeStamp", Now.ToString("yyyy/MM/dd HH:mm:ss"))
             AddModCustomProperties("TGPSL_User", Environment.UserName)

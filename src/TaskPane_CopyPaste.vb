@@ -57,7 +57,7 @@ Public Class TaskPane_CopyPaste
         End If
     End Sub
 
-    Private Sub ChkBorderinRange_CheckedChanged(sender As Object, e As EventArgs)
+    Private Sub ChkBorderinRange_CheckedChanged(sender As Object, e As EventArgs) Handles Chk_CP_BorderinRange.CheckedChanged
         BorderforRange(Chk_CP_BorderinRange.Checked)
     End Sub
 

@@ -10,9 +10,8 @@ Public Class frmTGPSettingsDialog
 
     Public InitialTab As String = "Setup"
     Private ReadOnly tabs As New TabControl With {.Dock = DockStyle.Fill}
-    Private ReadOnly lblSetup As New Label With {.Dock = DockStyle.Fill}
     Private ReadOnly txtSecurityUser As New TextBox With {.Dock = DockStyle.Top}
-    Private ReadOnly lstSecurity As New CheckedListBox With {.Dock = DockStyle.Fill, .CheckOnClick = True}
+    Friend ReadOnly lstSecurity As New CheckedListBox With {.Dock = DockStyle.Fill, .CheckOnClick = True}
     Private ReadOnly chkForms As New CheckBox With {.Text = "Forms and Reports enabled", .Dock = DockStyle.Top}
     Private ReadOnly chkCopyPaste As New CheckBox With {.Text = "Add / Update GP (paste) enabled", .Dock = DockStyle.Top}
 
@@ -20,7 +19,7 @@ Public Class frmTGPSettingsDialog
         Text = "ELRITRO+ Settings"
         Size = New Size(480, 420)
         StartPosition = FormStartPosition.CenterScreen
-        AddTab("Setup", lblSetup, NewButton("Create tables", Sub() CreateTables()))
+        AddTab("Setup", NewButton("Create tables", Sub() CreateTables()))
         AddTab("SecurityRoles", lstSecurity, txtSecurityUser, NewButton("Save", Sub() SaveSecurity(txtSecurityUser.Text.Trim, lstSecurity.CheckedItems.Cast(Of String))))
         AddTab("Forms", chkForms, NewButton("Save", Sub() SaveConfig("FORMS", "", If(chkForms.Checked, "TRUE", "FALSE"))))
         AddTab("CopyPaste", chkCopyPaste, NewButton("Save", Sub() SaveConfig("PASTE", "", If(chkCopyPaste.Checked, "TRUE", "FALSE"))))
@@ -30,13 +29,13 @@ Public Class frmTGPSettingsDialog
         Next
         lstSecurity.Items.AddRange({"POWERUSER", "ADMIN", "DISABLED"})
         txtSecurityUser.Text = TGP_GlobalUserID
+        AddHandler txtSecurityUser.TextChanged, Sub() ShowSecurity()
     End Sub
 
     Private Sub AddTab(sName As String, ParamArray aControls() As Control)
         Dim page As New TabPage(sName) With {.Name = sName}
-        For Each c As Control In aControls.Reverse
-            page.Controls.Add(c)
-        Next
+        page.Controls.AddRange(aControls)
+        page.Controls.Add(New Label With {.Name = "lblDone", .Dock = DockStyle.Bottom})
         tabs.TabPages.Add(page)
     End Sub
 
@@ -45,7 +44,7 @@ Public Class frmTGPSettingsDialog
         AddHandler btn.Click, Sub()
                                   Try
                                       onClick()
-                                      lblSetup.Text = sText & ": done"
+                                      btn.Parent.Controls("lblDone").Text = sText & ": done"
                                   Catch ex As Exception
                                       MessageBox.Show(ex.Message, "ELRITRO+ Settings", MessageBoxButtons.OK, MessageBoxIcon.Error)
                                   End Try
@@ -57,6 +56,19 @@ Public Class frmTGPSettingsDialog
         If tabs.TabPages.ContainsKey(InitialTab) Then tabs.SelectedTab = tabs.TabPages(InitialTab)
         chkForms.Checked = EnabledForms
         chkCopyPaste.Checked = EnabledCopyPaste
+        ShowSecurity()
+    End Sub
+
+    ''' <summary>Checks the roles saved for the user in the user box.</summary>
+    Private Sub ShowSecurity()
+        Try
+            Dim aSaved As List(Of String) = GetUserSecurity(txtSecurityUser.Text.Trim)
+            For i As Integer = 0 To lstSecurity.Items.Count - 1
+                lstSecurity.SetItemChecked(i, aSaved.Contains(lstSecurity.Items(i).ToString.ToUpper))
+            Next
+        Catch ex As Exception
+            MessageBox.Show(ex.Message, "ELRITRO+ Settings", MessageBoxButtons.OK, MessageBoxIcon.Error)
+        End Try
     End Sub
 
     ''' <summary>

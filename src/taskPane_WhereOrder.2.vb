@@ -87,8 +87,10 @@ Partial Public Class taskPane_WhereOrder
         ' If the where clause is Nothing, neither setting is saved and nothing is refreshed.
         If sWhere IsNot Nothing Then
             AddModCustomProperties("INT_SL_Where", sWhere)
+            AddModCustomProperties("INT_SL_WhereRows", CreateWhereRowsFromTaskPane())
             AddModCustomProperties("INT_SL_OrderBy", sOrder)
             RefreshSmartlist(True)
+            rtbWhere.Text = GetCustomProperty(Globals.ThisAddIn.Application.ActiveSheet, "TGPSL_Filter")
         End If
     End Sub
 End Class

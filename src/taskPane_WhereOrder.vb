@@ -43,10 +43,12 @@ Partial Public Class taskPane_WhereOrder
     End Sub
 
     ''' <summary>
-    ''' Fills the field combos (left blank), lbOrderFields and SLDataTypes with the columns of the active
-    ''' sheet's Smarter list (all of its view's columns with chkAllColumns), and lbOrderBy from its INT_SL_OrderBy.
+    ''' Fills the field combos, lbOrderFields and SLDataTypes with the columns of the active sheet's
+    ''' Smarter list (all of its view's columns with chkAllColumns), and lbOrderBy from its INT_SL_OrderBy.
+    ''' The filter rows show the conditions in force: the rows the pane applied last (INT_SL_WhereRows),
+    ''' else the favourite's saved search; rtbWhere shows the WHERE the list was run with.
     ''' </summary>
-    Private Sub WhereOrder_ReLoad()
+    Friend Sub WhereOrder_ReLoad()
         Try
             Dim ws As Object = Globals.ThisAddIn.Application.ActiveSheet
             Dim nRowID As Integer = Val(GetCustomProperty(ws, "TGPSL_A81RowID"))
@@ -77,10 +79,45 @@ Partial Public Class taskPane_WhereOrder
             lbOrderFields.Items.AddRange(sDisplayNamesArray)
             lbOrderBy.Items.Clear()
             WhereOrder_ShowOrderList(GetCustomProperty(ws, "INT_SL_OrderBy"))
+            Dim aRows As String() = GetCustomProperty(ws, "INT_SL_WhereRows").Split(vbLf)
+            If aRows.Length < 4 Then
+                Dim sType As String = GetCustomProperty(ws, "TGPSL_SmartListType")
+                Using cmd As New SqlClient.SqlCommand(If(sType = "SLD", GetFromGP_WhereSLD(nRowID), If(sType = "SLB", GetFromGP_WhereSLB(nRowID), GetFromGP_WhereGP(nRowID))), sConn), r As SqlClient.SqlDataReader = cmd.ExecuteReader()
+                    r.Read()
+                    aRows = (From n In {1, 2, 3, 4} Select String.Join("|", r("TGPW" & n & "_Field1"), Where_CodeToOperator(r("SearchType" & n).ToString), r("TGPW" & n & "_Value1"), r("TGPW" & n & "_Value2"), r("FieldComparison" & n), r("TGPW" & n & "_Field2"))).ToArray
+                End Using
+            End If
+            For n As Integer = 1 To 4
+                WhereOrder_ShowRow(n, aRows(n - 1).Split("|"c))
+            Next
+            rtbWhere.Text = GetCustomProperty(ws, "TGPSL_Filter")
         Catch ex As Exception
             MessageBox.Show("Error loading the Smarter list's columns: " & ex.Message, "TitaniumGP")
         End Try
     End Sub
+
+    ''' <summary>Shows a condition in filter row n: field, operator, value, second value, field comparison (1) and second field.</summary>
+    Private Sub WhereOrder_ShowRow(ByVal n As Integer, ByVal aRow As String())
+        GroupBox1.Controls("cmbWO_Field" & n).Text = aRow(0)
+        GroupBox1.Controls("cmbFilter" & n).Text = aRow(1)
+        For i As Integer = 0 To 1
+            Controls.Find("txtFilter" & n & {"", "_2"}(i), True)(0).Text = aRow(2 + i)
+            If GroupBox1.Controls("cmbWO_Field" & n).Tag = "3" AndAlso IsDate(aRow(2 + i)) Then CType(Controls.Find("dtPicker" & n & {"", "_2"}(i), True)(0), DateTimePicker).Value = CDate(aRow(2 + i))
+        Next
+        CType(GroupBox1.Controls("chkFieldComp" & n), CheckBox).Checked = aRow(4) = "1"
+        GroupBox1.Controls("cmbWO_Field" & n & "_2").Text = aRow(5)
+    End Sub
+
+    ''' <summary>The filter rows as WhereOrder_ShowRow reads them, one line each, for INT_SL_WhereRows.</summary>
+    Private Function CreateWhereRowsFromTaskPane() As String
+        Return String.Join(vbLf, From n In {1, 2, 3, 4} Select String.Join("|", GroupBox1.Controls("cmbWO_Field" & n).Text.Trim, GroupBox1.Controls("cmbFilter" & n).Text,
+                                                                             RowValue(n, ""), RowValue(n, "_2"), If(CType(GroupBox1.Controls("chkFieldComp" & n), CheckBox).Checked, "1", "0"), GroupBox1.Controls("cmbWO_Field" & n & "_2").Text.Trim))
+    End Function
+
+    ''' <summary>A value of filter row n (sBox "" or "_2"): its date picker's date for a date field, else its box's text.</summary>
+    Private Function RowValue(ByVal n As Integer, ByVal sBox As String) As String
+        Return If(GroupBox1.Controls("cmbWO_Field" & n).Tag = "3", CType(Controls.Find("dtPicker" & n & sBox, True)(0), DateTimePicker).Value.ToString("yyyy-MM-dd"), Controls.Find("txtFilter" & n & sBox, True)(0).Text.Trim)
+    End Function
 
     ''' <summary>
     ''' The WHERE of the filter rows that have a field, joined with AND: "[Field] op value", the value
@@ -94,9 +131,7 @@ Partial Public Class taskPane_WhereOrder
                 Dim cmbField As ComboBox = GroupBox1.Controls("cmbWO_Field" & n)
                 Dim sOperator As String = GroupBox1.Controls("cmbFilter" & n).Text
                 If cmbField.Text.Trim = "" OrElse sOperator = "" Then Continue For
-                Dim aValues As String() = (From sBox In {"", "_2"}
-                                           Select If(cmbField.Tag = "3", CType(Controls.Find("dtPicker" & n & sBox, True)(0), DateTimePicker).Value.ToString("yyyy-MM-dd"),
-                                                     Controls.Find("txtFilter" & n & sBox, True)(0).Text.Trim.Replace("'", "''"))).ToArray
+                Dim aValues As String() = (From sBox In {"", "_2"} Select RowValue(n, sBox).Replace("'", "''")).ToArray
                 If TextBoxBackColor(aValues(0), cmbField.Tag, "LostFocus") = Color.Red Then Throw New Exception("The value '" & aValues(0) & "' does not fit the field " & cmbField.Text)
                 Dim sValue As String = "'" & aValues(0) & "'"
                 Select Case sOperator

@@ -42,6 +42,19 @@ Public Class SettingsTests
     End Sub
 
     <Fact>
+    Public Sub TheDialogOpensWithTheSavedRolesOfItsUserChecked()
+        Connect()
+        Dim dlg As New frmTGPSettingsDialog
+        dlg.CreateTables()
+        dlg.SaveSecurity("LESSONUSER2", {"VendorMaintenance", "ADMIN"})
+        TitaniumGP.TGP_GlobalUserID = "LESSONUSER2"
+        Using f As New frmTGPSettingsDialog
+            f.Show()
+            Assert.Equal({"VendorMaintenance", "ADMIN"}, f.lstSecurity.CheckedItems.Cast(Of String))
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub SetupTablesIsRefusedToAUserWhoIsNeitherSysadminNorPowerUser()
         Connect()
         DropAddInTables()

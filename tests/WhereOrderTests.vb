@@ -3,16 +3,15 @@ Imports System.Windows.Forms
 ''' <summary>The Where/Order pane on a Smarter sheet, and the list lookup dialog.</summary>
 Public Class WhereOrderTests
 
-    ''' <summary>The Customers favourite run into a new sheet, and the pane opened on it from the ribbon and reset.</summary>
-    Private Shared Function OpenPane(Optional sOrderBy As String = " ") As taskPane_WhereOrder
-        Dim ws = SmarterTests.RunFavorite("Customers")
+    ''' <summary>The favourite run into a new sheet, and the pane opened on it from the ribbon.</summary>
+    Private Shared Function OpenPane(Optional sOrderBy As String = " ", Optional sFavorite As String = "Customers") As taskPane_WhereOrder
+        Dim ws = SmarterTests.RunFavorite(sFavorite)
         TGPFunctions.AddModCustomProperties("INT_SL_OrderBy", sOrderBy)
         TitaniumGP.GoodLicense = True
         Dim rib As RibTitaniumGP = Globals.Ribbons.Ribbon1
         rib.RbBtn_SL_WhereOrder.Enabled = TitaniumGP.GoodLicense
         TGPFunctions.CloseAllPanes()
         rib.RbBtn_SL_WhereOrder.PerformClick()
-        TitaniumGP.uTaskPaneWhereOrder.Button1.PerformClick()
         Return TitaniumGP.uTaskPaneWhereOrder
     End Function
 
@@ -82,6 +81,21 @@ Public Class WhereOrderTests
         Assert.Equal("[Created Date] BETWEEN '2017-04-13' AND '2017-05-10'", Prop(ws, "INT_SL_Where"))
         Assert.Equal({"ADAMPARK0001", "ADVANCED0001"}, {ws.Cells(2, 1).Value, ws.Cells(3, 1).Value})
         Assert.Equal("2", Prop(ws, "TGPSL_Records"))
+    End Sub
+
+    <Fact>
+    Public Sub OpenedOnAFavouriteTheRowsShowItsSavedSearchAndApplyKeepsItsRows()
+        Dim p = OpenPane(, "Chicago Customers")
+        Assert.Equal({"City", "=", "Chicago"}, {p.cmbWO_Field1.Text, p.cmbFilter1.Text, p.txtFilter1.Text})
+        Assert.Contains("[City]", p.rtbWhere.Text)
+        Dim ws = Apply(p)
+        Assert.Equal("[City] = 'Chicago'", Prop(ws, "INT_SL_Where"))
+        Assert.Equal("2", Prop(ws, "TGPSL_Records"))
+        Assert.Equal({"Chicago", "Chicago"}, {ws.Cells(2, 3).Value, ws.Cells(3, 3).Value})
+
+        p.cmbWO_Field1.SelectedIndex = 0
+        Apply(p)
+        Assert.Equal("4", Prop(ws, "TGPSL_Records"))
     End Sub
 
     <Fact>
