@@ -751,7 +751,8 @@ Partial Public Class TGPFunctions
                     PONumCtr = xCtr
                 End If
 
-                If (thisName.Name.Contains("frmTGP_PurchaseOrderWork_")) Then
+                ' The status cell shows the last upload's outcome ("Saved to GP"), not a PO status to save, so it is not sent.
+                If (thisName.Name.Contains("frmTGP_PurchaseOrderWork_")) And Not thisName.Name.Contains("POStatus") Then
                     headerDT.Columns.Add("HdrCol" & xCtr.ToString.Trim(), System.Type.GetType("System.String"))
                     Dim tempRng As Microsoft.Office.Interop.Excel.Range
                     tempRng = activeSheet.Range(thisName.RefersTo.ToString.Replace("""", ""))

@@ -128,60 +128,136 @@ Public Class tgpPaste
     End Function
 
     ''' <summary>
-    ''' A purchase order per document: "Purchase" (or no action) saves a new one with its lines under the sheet's
-    ''' number or the next; "UpdateLine" and "DeleteLine" change (or add) or remove the lines the rows name on an existing one
-    ''' ("UpdateLine" on a number not in GP yet, as the PO form sends, saves it as new). Every vendor, item and site must
-    ''' exist before anything is written; the subtotal is the sum of the PO's lines after each change. The line columns
-    ''' go by the template's names or the PO form's.
+    ''' A purchase order per document, each row by its Action: none or "Purchase" saves a new PO under the sheet's number
+    ''' or the next; "UpdateLine" changes (or adds) the line the row names by ORD, Line Number or item ("UpdateLine" on a
+    ''' number not in GP yet, as the PO form sends, saves it as new); "DeleteLine" removes that line, "RemoveSOPLink" its
+    ''' links to sales lines (all, or the one the SOP columns name); "UpdateHeader" changes only the header; "VoidDoc"
+    ''' marks the PO cancelled and "DeleteDoc" removes it with its lines; "Ignore" skips the row. A row that saves a line
+    ''' or the header writes the columns it gives. Every action, vendor, item, site and account must be valid, and the
+    ''' PO must exist for an action on one, before anything of it is written; the subtotal is the sum of its lines after.
+    ''' The columns go by the template's names or the PO form's.
     ''' </summary>
     Public Shared Function POEntryPaste(ByVal dt As DataTable) As String
         Dim sb As New System.Text.StringBuilder
         For Each doc As List(Of DataRow) In Documents(dt, "PO Number", "Vendor ID")
+            doc = doc.Where(Function(r) Not Col(dt, r, "Action").Equals(ProcessStyles.Ignore.ToString, StringComparison.OrdinalIgnoreCase)).ToList
+            If doc.Count = 0 Then Continue For
             Dim h As DataRow = doc(0)
             Dim sPO As String = Col(dt, h, "PO Number")
-            Dim sAction As String = Col(dt, h, "Action")
             If sPO = NewDocument Then sPO = ""
+            Dim sName As String = DocName(dt, h, sPO, "vendor", "Vendor ID")
             Try
+                Dim aActions As List(Of String) = RowActions(dt, doc, ProcessStyles.Purchase, ProcessStyles.UpdateLine, ProcessStyles.DeleteLine, ProcessStyles.RemoveSOPLink,
+                                                             ProcessStyles.UpdateHeader, ProcessStyles.VoidDoc, ProcessStyles.DeleteDoc)
                 For Each r As DataRow In doc
                     Check(dt, r, "Vendor ID=PM00200.VENDORID|Item Number;Item No=IV00101.ITEMNMBR|Site ID=IV40700.LOCNCODE")
+                    AccountIndexes(dt, r, POAccount)
                 Next
-                Dim bExists As Boolean = CInt(RunSQL("SELECT COUNT(*) FROM POP10100 WHERE PONUMBER = @p0", sPO)) > 0
-                If sAction = ProcessStyles.DeleteLine.ToString Or (sAction = ProcessStyles.UpdateLine.ToString And bExists) Then
-                    If Not bExists Then Throw New Exception("PO Number '" & sPO & "' not found")
-                    For Each r As DataRow In doc
-                        Dim nOrd As Object = RunSQL("SELECT ORD FROM POP10110 WHERE PONUMBER = @p0 AND (LineNumber = @p1 OR @p1 = 0 AND ITEMNMBR = @p2)",
-                                                    sPO, Typed("#", Col(dt, r, "Line Number")), Col(dt, r, "Item Number;Item No"))
-                        If sAction = ProcessStyles.DeleteLine.ToString Then
+                Dim bExisted As Boolean = CInt(RunSQL("SELECT COUNT(*) FROM POP10100 WHERE PONUMBER = @p0", sPO)) > 0, bExists As Boolean = bExisted
+                If Not bExisted And aActions.Any(Function(a) a <> "" And a <> "Purchase" And a <> "UpdateLine") Then Throw New Exception("PO Number '" & sPO & "' not found")
+                If bExisted And aActions.Any(Function(a) a = "" Or a = "Purchase") Then Throw New Exception("PO Number '" & sPO & "' already exists")
+                If Not bExisted And Col(dt, h, "Vendor ID") = "" Then Throw New Exception("Vendor ID is required")
+                If sPO = "" Then sPO = NextNumber("POP40100", "PONUMBER")
+                For i As Integer = 0 To doc.Count - 1
+                    Dim r As DataRow = doc(i)
+                    Dim nOrd As Object = If(bExisted, RunSQL("SELECT ORD FROM POP10110 WHERE PONUMBER = @p0 AND (ORD = @p1 OR @p1 = 0 AND (LineNumber = @p2 OR @p2 = 0 AND ITEMNMBR = @p3))",
+                                                             sPO, Typed("#", Col(dt, r, "ORD")), Typed("#", Col(dt, r, "Line Number")), Col(dt, r, "Item Number;Item No")), Nothing)
+                    Select Case aActions(i)
+                        Case "DeleteDoc"
+                            RunSQL("DELETE FROM POP10110 WHERE PONUMBER = @p0 DELETE FROM POP10100 WHERE PONUMBER = @p0", sPO)
+                        Case "VoidDoc"
+                            RunSQL("UPDATE POP10100 SET POSTATUS = 6 WHERE PONUMBER = @p0", sPO)
+                        Case "DeleteLine"
                             RunSQL("DELETE FROM POP10110 WHERE PONUMBER = @p0 AND ORD = @p1", sPO, If(nOrd, 0))
-                        Else
-                            SavePOLine(dt, r, sPO, nOrd)
-                        End If
-                    Next
-                Else
-                    If Col(dt, h, "Vendor ID") = "" Then Throw New Exception("Vendor ID is required")
-                    If sPO = "" Then sPO = NextNumber("POP40100", "PONUMBER")
-                    For Each r As DataRow In doc
-                        SavePOLine(dt, r, sPO, Nothing)
-                    Next
-                    RunSQL("INSERT INTO POP10100 (PONUMBER, POTYPE, POSTATUS, VENDORID, VENDNAME, DOCDATE, BUYERID, CURNCYID) VALUES (@p0, @p1, 1, @p2, @p3, @p4, @p5, @p6)",
-                           sPO, POType(Col(dt, h, "PO Type")), Col(dt, h, "Vendor ID"), Col(dt, h, "Vendor Name"), Typed("@", Col(dt, h, "Document Date")), Col(dt, h, "Buyer ID"), Col(dt, h, "Currency Id"))
-                End If
+                        Case "RemoveSOPLink"
+                            RunSQL("DELETE FROM SOP60100 WHERE PONUMBER = @p0 AND ORD = @p1 AND (@p2 = 1 OR @p3 = '' OR SOPNUMBE = @p3 AND SOPTYPE = @p4 AND (@p5 = 0 OR LNITMSEQ = @p5) AND CMPNTSEQ = @p6)",
+                                   sPO, If(nOrd, 0), Typed("#", Col(dt, r, "Remove All Links")), Col(dt, r, "Sop Number"), Typed("#", Col(dt, r, "Sop Type")),
+                                   Typed("#", Col(dt, r, "Line Item Sequence Number")), Typed("#", Col(dt, r, "Component Sequence Number")))
+                        Case Else
+                            Dim aType() As Object = If(bExists And Col(dt, r, "PO Type") = "", {}, {"#POTYPE", POType(Col(dt, r, "PO Type"))})
+                            SaveRow(dt, r, "POP10100", 1, POHeader, New Object() {"PONUMBER", sPO}.Concat(aType).ToArray)
+                            bExists = True
+                            If aActions(i) <> "UpdateHeader" Then SavePOLine(dt, r, sPO, nOrd)
+                    End Select
+                Next
                 RunSQL("UPDATE POP10100 SET SUBTOTAL = (SELECT ISNULL(SUM(EXTDCOST), 0) FROM POP10110 WHERE PONUMBER = @p0) WHERE PONUMBER = @p0", sPO)
                 sb.Append("Purchase Order: " & sPO & Chr(13))
             Catch ex As Exception
-                sb.Append("Error Purchase Order " & sPO & ": " & ex.Message & Chr(13))
+                sb.Append("Error Purchase Order " & sName & ": " & ex.Message & Chr(13))
             End Try
         Next
         Return sb.ToString
     End Function
 
-    ''' <summary>Saves the row's line of the PO: the line at ORD nOrd, or a new last line when nOrd is Nothing; its extended cost follows.</summary>
+    ''' <summary>The POP10100 columns of the PO template's and the PO form's header names (the PO type aside).</summary>
+    Private Const POHeader As String = "Vendor ID=VENDORID|Vendor Name=VENDNAME|Customer Id=CUSTNMBR|Document Date=@DOCDATE|Requisition Date=@REQTNDT|Required Date=@REQDATE|" &
+        "Promise Date;Promised Date=@PRMDATE|Promise Ship Date;Promised Ship Date=@PRMSHPDTE|Contract Expiration Date=@CONTENDDTE|Buyer ID=BUYERID|Currency Id=CURNCYID|" &
+        "Rate Type Id=RATETPID|Allow Sales Commitments;AllowSOCommitments=#ALLOWSOCMTS|Trade Discount Amount=#TRDISAMT|Freight Amount=#FRTAMNT|" &
+        "Miscellaneous Charge Amount;MiscChargesAmount=#MSCCHAMT|Tax Amount=#TAXAMNT|Vendor Address ID=VADCDPAD|Bill To Address Id=PRBTADCD|ShipTo Address Id=PRSTADCD|" &
+        "Shipping Method=SHIPMTHD|Contract Number=POPCONTNUM|Payment Terms=PYMTRMID|Vendor Tax Registration Number=TXRGNNUM|Confirm By=CONFIRM1|Tax Schedule Id=TAXSCHID|" &
+        "Comment Id=COMMNTID|ShipTo Company Name=CMPNYNAM|ShipTo Contact Person=CONTACT|ShipTo Address 1=ADDRESS1|ShipTo Address 2=ADDRESS2|ShipTo Address 3=ADDRESS3|" &
+        "ShipTo City=CITY|ShipTo State=STATE|ShipTo Zip Code=ZIPCODE|ShipTo Country Code=CCode|ShipTo Country=COUNTRY|ShipTo Phone 1=PHONE1|ShipTo Phone 2=PHONE2|" &
+        "ShipTo Phone 3=PHONE3|ShipTo Fax=FAX|Print Phone Number=#Print_Phone_NumberGB|Purchase Company Name=PURCHCMPNYNAM|Purchase Contact=PURCHCONTACT|" &
+        "Purchase Address 1;Address1=PURCHADDRESS1|Purchase Address 2;Address2=PURCHADDRESS2|Purchase Address 3=PURCHADDRESS3|Purchase City;City=PURCHCITY|" &
+        "Purchase State=PURCHSTATE|Purchase Zip Code=PURCHZIPCODE|Purchase Country Code=PURCHCCode|Purchase Country=PURCHCOUNTRY|Purchase Phone 1=PURCHPHONE1|" &
+        "Purchase Phone 2=PURCHPHONE2|Purchase Phone 3=PURCHPHONE3|Purchase Fax=PURCHFAX|Discount Percent Amount=#DSCPCTAM|Discount Dollar Amount=#DSCDLRAM|" &
+        "Discount Available Amount=#DISAMTAV|Due Date=@DUEDATE|Discount Date=@DISCDATE|Hold=#HOLD|Purchase Freight Taxable=#Purchase_Freight_Taxable|" &
+        "Purchase Miscellaneous Taxable=#Purchase_Misc_Taxable|Freight Tax Schedule Id=FRTSCHID|Miscellaneous Tax Schedule Id=MSCSCHID|Freight Tax Amount=#FRTTXAMT|" &
+        "Miscellaneous Tax Amount=#MSCTXAMT|Back Tax Amount=#BCKTXAMT|Back Out Freight Tax Amount=#BackoutFreightTaxAmt|Back Out Miscellaneous Tax Amount=#BackoutMiscTaxAmt|" &
+        "Back Out Trade Discount Tax Amount=#BackoutTradeDiscTax|Using Header Level Taxes=#USINGHEADERLEVELTAXES|Exchange Rate=#XCHGRATE|Expiration Date=@EXPNDATE|" &
+        "Exchange Date=@EXCHDATE|Rate Calculation Method=#RATECALC|Time1=@TIME1|User ID=USER2ENT|PO Status=#POSTATUS:1|Control Blanket By=#CNTRLBLKTBY|Revision Number=#REVNUMBR"
+
+    ''' <summary>The POP10110 columns of the PO template's and the PO form's line names (the account aside).</summary>
+    Private Const POLine As String = "Item Number;Item No=ITEMNMBR|Item Description=ITEMDESC|Vendor Item Number;Vendor Item=VNDITNUM|Vendor Item Description=VNDITDSC|Site ID=LOCNCODE|" &
+        "Unit Of Measure;UofM=UOFM|Quantity;Quantity Ordered=#QTYORDER|Unit Cost=#UNITCOST|Quantity Canceled=#QTYCANCE|Line Required Date=@REQDATE|Line Release By Date=@RELEASEBYDATE|" &
+        "Line Promised Date;Line Promise Date=@PRMDATE|Line Promised Ship Date=@PRMSHPDTE|Non Inven=#NONINVEN|Free on Board=#FREEONBOARD|Requested By=REQSTDBY|" &
+        "Landed Cost Group=Landed_Cost_Group_ID|Line Comment Id=COMMNTID|Line Shipping Method=SHIPMTHD|Address Code=ADRSCODE|Inventory Item Taxable Option=#Purchase_IV_Item_Taxable|" &
+        "Item Tax Schedule=Purchase_Item_Tax_Schedu|Site Tax Schedule=Purchase_Site_Tax_Schedu|Based On Invoice Total=#BSIVCTTL|Line Tax Amount=#TAXAMNT|Line Back Tax Amount=#BCKTXAMT|" &
+        "Planned Supplier=#PLNNDSPPLID|Back Out Trade Discount Amount=#BackoutTradeDiscTax|PO Line Status=#POLNESTA:1|Line Customer Number=CUSTNMBR|Name=CMPNYNAM|Line Contact=CONTACT|" &
+        "Line Address Line 1=ADDRESS1|Line Address Line 2=ADDRESS2|Line Address Line 3=ADDRESS3|Line City=CITY|Line State=STATE|Line Zip Code/Postal Code=ZIPCODE|" &
+        "Line Country Code=CCode|Line Country=COUNTRY|Line Phone 1=PHONE1|Line Phone 2=PHONE2|Line Phone 3=PHONE3|Line Fax=FAX|Line Print Phone Number=#Print_Phone_NumberGB|" &
+        "Project Number=ProjNum|Cost Category Id=CostCatID"
+
+    ''' <summary>The PO line's account, by the template's name or the PO form's.</summary>
+    Private Const POAccount As String = "Inventory Account;Purch/Inv. Account=INVINDX"
+
+    ''' <summary>
+    ''' Saves the row's line of the PO: the line at ORD nOrd, or a new line when nOrd is Nothing (at the row's ORD or
+    ''' last); its line number is the row's or its place, and its extended cost follows.
+    ''' </summary>
     Private Shared Sub SavePOLine(ByVal dt As DataTable, ByVal r As DataRow, ByVal sPO As String, ByVal nOrd As Object)
-        If nOrd Is Nothing Then nOrd = CInt(RunSQL("SELECT ISNULL(MAX(ORD), 0) + 16384 FROM POP10110 WHERE PONUMBER = @p0", sPO))
-        SaveRow(dt, r, "POP10110", 2, "Item Number;Item No=ITEMNMBR|Item Description=ITEMDESC|Vendor Item Number;Vendor Item=VNDITNUM|Vendor Item Description=VNDITDSC|Site ID=LOCNCODE|Unit Of Measure;UofM=UOFM|Quantity;Quantity Ordered=#QTYORDER|Unit Cost=#UNITCOST",
-                "PONUMBER", sPO, "#ORD", nOrd, "#LineNumber", CInt(nOrd) \ 16384)
+        If nOrd Is Nothing Then nOrd = If(Col(dt, r, "ORD") <> "", CInt(Col(dt, r, "ORD")), CInt(RunSQL("SELECT ISNULL(MAX(ORD), 0) + 16384 FROM POP10110 WHERE PONUMBER = @p0", sPO)))
+        SaveRow(dt, r, "POP10110", 2, POLine, New Object() {"PONUMBER", sPO, "#ORD", nOrd, "#LineNumber", If(Col(dt, r, "Line Number") <> "", CInt(Col(dt, r, "Line Number")), CInt(nOrd) \ 16384)}.
+                Concat(AccountIndexes(dt, r, POAccount)).ToArray)
         RunSQL("UPDATE POP10110 SET EXTDCOST = QTYORDER * UNITCOST WHERE PONUMBER = @p0 AND ORD = @p1", sPO, nOrd)
     End Sub
+
+    ''' <summary>Each row's Action as its ProcessStyles name ("" for none); throws for an action that is not among those offered.</summary>
+    Private Shared Function RowActions(ByVal dt As DataTable, ByVal rows As List(Of DataRow), ParamArray offered() As ProcessStyles) As List(Of String)
+        Return rows.Select(Function(r)
+                               Dim sAction As String = Col(dt, r, "Action")
+                               Dim sName As String = offered.Select(Function(p) p.ToString).FirstOrDefault(Function(p) p.Equals(sAction, StringComparison.OrdinalIgnoreCase))
+                               If sAction <> "" And sName Is Nothing Then Throw New Exception("Action '" & sAction & "' is not offered here")
+                               Return If(sName, "")
+                           End Function).ToList
+    End Function
+
+    ''' <summary>The document's name in a result line: its number, or for a new one the party the row names (e.g. "vendor X") and the row.</summary>
+    Private Shared Function DocName(ByVal dt As DataTable, ByVal h As DataRow, ByVal sNumber As String, ByVal sParty As String, ByVal sPartyHeader As String) As String
+        Return If(sNumber <> "", sNumber, "new for " & sParty & " " & Col(dt, h, sPartyHeader) & " (row " & dt.Rows.IndexOf(h) & ")")
+    End Function
+
+    ''' <summary>The "#COLUMN", index pairs of the accounts the row gives under sMap's "Header=COLUMN" pairs; throws when an account is not in GP.</summary>
+    Private Shared Function AccountIndexes(ByVal dt As DataTable, ByVal r As DataRow, ByVal sMap As String) As Object()
+        Dim a As New List(Of Object)
+        For Each p() As String In sMap.Split("|"c).Select(Function(s) s.Split("="c))
+            If Col(dt, r, p(0)) = "" Then Continue For
+            Dim oIndex As Object = RunSQL("SELECT ACTINDX FROM GL00105 WHERE ACTNUMST = @p0", Col(dt, r, p(0)))
+            If oIndex Is Nothing Then Throw New Exception(p(0).Split(";"c)(0) & " '" & Col(dt, r, p(0)) & "' not found")
+            a.AddRange({"#" & p(1), oIndex})
+        Next
+        Return a.ToArray
+    End Function
 
     ''' <summary>The PO type as a number (1 to 4), from the number the template takes or the name the PO form shows.</summary>
     Private Shared Function POType(ByVal sType As String) As Decimal
@@ -212,35 +288,129 @@ Public Class tgpPaste
         Return MasterPaste(dt, "Customer", "RM00101", 1, "Customer Number=CUSTNMBR|Hold Status=#HOLD|Inactive=#INACTIVE|Customer Name=CUSTNAME|Short Name=SHRTNAME|Statement Name=STMTNAME|Customer Class Id=CUSTCLAS|Primary Address Id=ADRSCODE|Contact Person=CNTCPRSN|Customer Address One=ADDRESS1|Customer Address Two=ADDRESS2|Customer Address Three=ADDRESS3|City=CITY|State=STATE|Zip Code=ZIP|Country=COUNTRY|Phone One=PHONE1|Fax=FAX|Price Level=PRCLEVEL|Payment Terms Id=PYMTRMID|Credit Limit Amount=#CRLMTAMT", "")
     End Function
 
-    ''' <summary>A sales transaction per document, for a customer and items that exist, under the sheet's number or the next of its type.</summary>
+    ''' <summary>
+    ''' A sales transaction per document, each row by its Action: none saves a new document under the sheet's number or
+    ''' the next of its type ("New" asks for the next) with its lines; on a document in GP, "AddLine" adds the row's line,
+    ''' "UpdateLine" changes (or adds) the line it names by sequence number or item, "DeleteLine" removes it,
+    ''' "UpdateHeader" changes only the header, "VoidDoc" marks it voided, "DeleteDoc" removes it with its lines, and
+    ''' "Purchase" buys the line it names (or all lines) on a new purchase order per vendor (the row's Vendor ID, else the
+    ''' item's primary vendor at the line's site), linked to the sales lines. A row that saves a line or the header writes
+    ''' the columns it gives. Every action, customer, item, site, vendor and account must be valid, and the document must
+    ''' exist for an action on one, before anything of it is written; its subtotal and amount follow its lines.
+    ''' </summary>
     Public Shared Function SOPEntryPaste(ByVal dt As DataTable) As String
         Dim sb As New System.Text.StringBuilder
         For Each doc As List(Of DataRow) In Documents(dt, "Type", "Document No", "Customer No")
             Dim h As DataRow = doc(0)
             Dim sDoc As String = Col(dt, h, "Document No")
+            If sDoc.Equals("New", StringComparison.OrdinalIgnoreCase) Then sDoc = ""
+            Dim sName As String = DocName(dt, h, sDoc, "customer", "Customer No")
             Try
-                If Col(dt, h, "Customer No") = "" Then Throw New Exception("Customer No is required")
+                Dim aActions As List(Of String) = RowActions(dt, doc, ProcessStyles.AddLine, ProcessStyles.UpdateLine, ProcessStyles.DeleteLine, ProcessStyles.UpdateHeader,
+                                                             ProcessStyles.VoidDoc, ProcessStyles.DeleteDoc, ProcessStyles.Purchase)
                 For Each r As DataRow In doc
-                    Check(dt, r, "Customer No=RM00101.CUSTNMBR|ItemNo=IV00101.ITEMNMBR|Line Site ID=IV40700.LOCNCODE")
+                    Check(dt, r, "Customer No=RM00101.CUSTNMBR|Item Number;ItemNo=IV00101.ITEMNMBR|Line Site ID=IV40700.LOCNCODE|Vendor ID=PM00200.VENDORID")
+                    AccountIndexes(dt, r, SOPAccounts)
                 Next
                 Dim nType As Integer = CInt(Typed("#", If(Col(dt, h, "Type") = "", "2", Col(dt, h, "Type"))))
+                Dim bExisted As Boolean = CInt(RunSQL("SELECT COUNT(*) FROM SOP10100 WHERE SOPTYPE = @p0 AND SOPNUMBE = @p1", nType, sDoc)) > 0
+                If Not bExisted And aActions.Any(Function(a) a <> "") Then Throw New Exception("Document No '" & sDoc & "' not found")
+                If bExisted And aActions.Contains("") Then Throw New Exception("Document No '" & sDoc & "' already exists")
+                If Not bExisted And Col(dt, h, "Customer No") = "" Then Throw New Exception("Customer No is required")
                 If sDoc = "" Then sDoc = NextNumber("SOP40200", "SOPNUMBE", "SOPTYPE = @p1", nType)
-                Dim nTotal As Decimal = 0
+                Dim aBuy As New List(Of KeyValuePair(Of String, Object))
+                For i As Integer = 0 To doc.Count - 1
+                    If aActions(i) = "Purchase" Then aBuy.AddRange(PurchaseLines(dt, doc(i), nType, sDoc))
+                Next
                 For i As Integer = 0 To doc.Count - 1
                     Dim r As DataRow = doc(i)
-                    Dim nQty As Decimal = Typed("#", Col(dt, r, "Quantity")), nPrice As Decimal = Typed("#", Col(dt, r, "Unit Price"))
-                    RunSQL("INSERT INTO SOP10200 (SOPTYPE, SOPNUMBE, LNITMSEQ, ITEMNMBR, ITEMDESC, UOFM, LOCNCODE, QUANTITY, UNITPRCE, XTNDPRCE) VALUES (@p0, @p1, @p2, @p3, @p4, @p5, @p6, @p7, @p8, @p9)",
-                           nType, sDoc, (i + 1) * 16384, Col(dt, r, "ItemNo"), Col(dt, r, "Description"), Col(dt, r, "UofM"), Col(dt, r, "Line Site ID"), nQty, nPrice, nQty * nPrice)
-                    nTotal += nQty * nPrice
+                    Dim nSeq As Object = If(bExisted, RunSQL("SELECT LNITMSEQ FROM SOP10200 WHERE SOPTYPE = @p0 AND SOPNUMBE = @p1 AND (LNITMSEQ = @p2 OR @p2 = 0 AND ITEMNMBR = @p3)",
+                                                             nType, sDoc, Typed("#", Col(dt, r, "Line Item Sequence Number")), Col(dt, r, "Item Number;ItemNo")), Nothing)
+                    Select Case aActions(i)
+                        Case "DeleteDoc"
+                            RunSQL("DELETE FROM SOP10200 WHERE SOPTYPE = @p0 AND SOPNUMBE = @p1 DELETE FROM SOP10100 WHERE SOPTYPE = @p0 AND SOPNUMBE = @p1", nType, sDoc)
+                        Case "VoidDoc"
+                            RunSQL("UPDATE SOP10100 SET VOIDSTTS = 1 WHERE SOPTYPE = @p0 AND SOPNUMBE = @p1", nType, sDoc)
+                        Case "DeleteLine"
+                            RunSQL("DELETE FROM SOP10200 WHERE SOPTYPE = @p0 AND SOPNUMBE = @p1 AND LNITMSEQ = @p2", nType, sDoc, If(nSeq, 0))
+                        Case "Purchase"
+                        Case Else
+                            SaveRow(dt, r, "SOP10100", 2, SOPHeader, "#SOPTYPE", nType, "SOPNUMBE", sDoc)
+                            If aActions(i) = "UpdateHeader" Then Continue For
+                            If nSeq Is Nothing Or aActions(i) = "AddLine" Then
+                                nSeq = If(Col(dt, r, "Line Item Sequence Number") <> "", CInt(Col(dt, r, "Line Item Sequence Number")),
+                                          CInt(RunSQL("SELECT ISNULL(MAX(LNITMSEQ), 0) + 16384 FROM SOP10200 WHERE SOPTYPE = @p0 AND SOPNUMBE = @p1", nType, sDoc)))
+                            End If
+                            SaveRow(dt, r, "SOP10200", 3, SOPLine, New Object() {"#SOPTYPE", nType, "SOPNUMBE", sDoc, "#LNITMSEQ", nSeq}.Concat(AccountIndexes(dt, r, SOPAccounts)).ToArray)
+                            RunSQL("UPDATE SOP10200 SET XTNDPRCE = QUANTITY * UNITPRCE WHERE SOPTYPE = @p0 AND SOPNUMBE = @p1 AND LNITMSEQ = @p2", nType, sDoc, nSeq)
+                    End Select
                 Next
-                RunSQL("INSERT INTO SOP10100 (SOPTYPE, SOPNUMBE, DOCID, CUSTNMBR, CUSTNAME, DOCDATE, BACHNUMB, LOCNCODE, CURNCYID, CSTPONBR, DOCAMNT) VALUES (@p0, @p1, @p2, @p3, @p4, @p5, @p6, @p7, @p8, @p9, @p10)",
-                       nType, sDoc, Col(dt, h, "TypeID"), Col(dt, h, "Customer No"), Col(dt, h, "Customer Name"), Typed("@", Col(dt, h, "Doc Date")), Col(dt, h, "Batch ID"), Col(dt, h, "Default Site Id"), Col(dt, h, "Currency ID"), Col(dt, h, "Customer PO"), nTotal)
-                sb.Append("Sales Transaction: " & sDoc & Chr(13))
+                Dim sPOs As String = ""
+                For Each g In aBuy.GroupBy(Function(b) b.Key)
+                    Dim sPO As String = NextNumber("POP40100", "PONUMBER"), nOrd As Integer = 0
+                    For Each b In g
+                        nOrd += 16384
+                        RunSQL("INSERT INTO POP10110 (PONUMBER, ORD, LineNumber, ITEMNMBR, ITEMDESC, LOCNCODE, UOFM, QTYORDER, UNITCOST, EXTDCOST, POLNESTA) SELECT @p0, @p1, @p1 / 16384, ITEMNMBR, ITEMDESC, LOCNCODE, UOFM, QUANTITY, UNITCOST, QUANTITY * UNITCOST, 1 " &
+                               "FROM SOP10200 WHERE SOPTYPE = @p2 AND SOPNUMBE = @p3 AND LNITMSEQ = @p4 INSERT INTO SOP60100 (SOPTYPE, SOPNUMBE, LNITMSEQ, CMPNTSEQ, PONUMBER, ORD) VALUES (@p2, @p3, @p4, 0, @p0, @p1)",
+                               sPO, nOrd, nType, sDoc, b.Value)
+                    Next
+                    RunSQL("INSERT INTO POP10100 (PONUMBER, POTYPE, POSTATUS, VENDORID, VENDNAME, DOCDATE, SUBTOTAL) " &
+                           "SELECT @p0, 1, 1, VENDORID, VENDNAME, @p1, (SELECT SUM(EXTDCOST) FROM POP10110 WHERE PONUMBER = @p0) FROM PM00200 WHERE VENDORID = @p2", sPO, DateTime.Today, g.Key)
+                    sPOs &= "Purchase Order: " & sPO & Chr(13)
+                Next
+                RunSQL("UPDATE SOP10100 SET SUBTOTAL = (SELECT ISNULL(SUM(XTNDPRCE), 0) FROM SOP10200 WHERE SOPTYPE = @p0 AND SOPNUMBE = @p1) WHERE SOPTYPE = @p0 AND SOPNUMBE = @p1 " &
+                       "UPDATE SOP10100 SET DOCAMNT = SUBTOTAL - TRDISAMT + FRTAMNT + MISCAMNT WHERE SOPTYPE = @p0 AND SOPNUMBE = @p1", nType, sDoc)
+                sb.Append("Sales Transaction: " & sDoc & Chr(13) & sPOs)
             Catch ex As Exception
-                sb.Append("Error Sales Transaction " & sDoc & ": " & ex.Message & Chr(13))
+                sb.Append("Error Sales Transaction " & sName & ": " & ex.Message & Chr(13))
             End Try
         Next
         Return sb.ToString
+    End Function
+
+    ''' <summary>The SOP10100 columns of the sales templates' header names (the type and number aside).</summary>
+    Private Const SOPHeader As String = "TypeID=DOCID|Customer No=CUSTNMBR|Customer Name=CUSTNAME|Ship To Address=PRSTADCD|Doc Date;Document Date=@DOCDATE|Batch ID;Batch No=BACHNUMB|" &
+        "Default Site Id=LOCNCODE|Currency ID=CURNCYID|Customer PO=CSTPONBR|Payment Terms=PYMTRMID|Bill To Address=PRBTADCD|Ship To Name=ShipToName|Address 1=ADDRESS1|" &
+        "Address 2=ADDRESS2|Address 3=ADDRESS3|Contact Person=CNTCPRSN|Fax Number=FAXNUMBR|City=CITY|State=STATE|Zip Code=ZIPCODE|Country=COUNTRY|Phone 1=PHNUMBR1|Ups Zone=UPSZONE|" &
+        "Freight Amount=#FRTAMNT|Miscellaneous Amount;Miscellaneous=#MISCAMNT|Freight Tax Schedule=FRTSCHID|Miscellaneous Tax Schedule=MSCSCHID|Freight Taxable Option=#FRGTTXBL|" &
+        "Miscellaneous Taxable Option=#MISCTXBL|Shipping Method=SHIPMTHD|Trade Discount Amount;Trade Discount=#TRDISAMT|Price Level=PRCLEVEL|Territory;Sales Territory=SALSTERR|" &
+        "SalesPerson;Salesperson Id=SLPRSNID|ReqShipDate=@ReqShipDate|Quote Expiration Date=@QUOEXPDA|Header Comment Id=COMMNTID"
+
+    ''' <summary>The SOP10200 columns of the sales templates' line names (the sequence number and accounts aside).</summary>
+    Private Const SOPLine As String = "Item Number;ItemNo=ITEMNMBR|Item Description;Description=ITEMDESC|Unit Of Measure;UofM=UOFM|Line Site ID=LOCNCODE|Quantity=#QUANTITY|" &
+        "Unit Price=#UNITPRCE|Unit Cost=#UNITCOST|Price Level=PRCLEVEL|Quantity On Hand=#QTYONHND|Quantity Returned=#QTYRTRND|Quantity In Use=#QTYINUSE|" &
+        "Quantity In Service=#QTYINSVC|Quantity Damaged=#QTYDMGED|Quantity To Back Order=#QTYTBAOR|Quantity Canceled=#QTYCANCE|Quantity Fulfilled=#QTYFULFI|" &
+        "Non IV;Non-Inventory=#NONINVEN|DropShip;Drop Ship=#DROPSHIP|Territory;Sales Territory=SALSTERR|SalesPerson;Salesperson Id=SLPRSNID|MarkDown;Markdown Amount=#MRKDNAMT|" &
+        "MarkDown Percentage;Markdown Percent=#MRKDNPCT|ReqShipDate=@ReqShipDate|Fulfill Date=@FUFILDAT|Actual Ship Date=@ACTLSHIP|Ship To Tax Schedule Id=TAXSCHID|" &
+        "Line Tax Amount;Tax Amount=#TAXAMNT|Iv Item Taxable=#IVITMTXB|Item Tax Schedule Id=ITMTSHID|Primary Ship To Address=PRSTADCD|Ship To Name=ShipToName|" &
+        "Contact Person=CNTCPRSN|Customer Address 1=ADDRESS1|Customer Address 2=ADDRESS2|Customer Address 3c=ADDRESS3|City Per Ship To Line Item=CITY|" &
+        "State Per Ship To Line Item=STATE|Zip Code Per Ship To Line Item=ZIPCODE|Country Per Ship To Line Item=COUNTRY|Phone 1 Per Ship To Line Item=PHONE1|" &
+        "Phone 2 Per Ship To Line Item=PHONE2|Phone 3 Per Ship To Line Item=PHONE3|Fax Per Ship To Line Item=FAXNUMBR|Print Phone Number=#Print_Phone_NumberGB"
+
+    ''' <summary>The sales line's accounts.</summary>
+    Private Const SOPAccounts As String = "Inventory Account=INVINDX|Cost Of Goods Sold Account=CSLSINDX|Sales Account=SLSINDX|Markdowns Account=MKDNINDX|Returns Account=RTNSINDX|" &
+        "In Use Account=INUSINDX|In Service Account=INSRINDX|Damaged Account=DMGDINDX"
+
+    ''' <summary>
+    ''' The lines of the sales document that a "Purchase" row buys (the line it names by sequence number or item, or
+    ''' else all), each with its vendor: the row's Vendor ID, else the item's primary vendor at the line's site. Throws
+    ''' when there is no such line or a line has no vendor.
+    ''' </summary>
+    Private Shared Function PurchaseLines(ByVal dt As DataTable, ByVal r As DataRow, ByVal nType As Integer, ByVal sDoc As String) As List(Of KeyValuePair(Of String, Object))
+        Dim aBuy As New List(Of KeyValuePair(Of String, Object))
+        Dim nSeq As Object = 0
+        Do
+            nSeq = RunSQL("SELECT MIN(LNITMSEQ) FROM SOP10200 WHERE SOPTYPE = @p0 AND SOPNUMBE = @p1 AND LNITMSEQ > @p2 AND (LNITMSEQ = @p3 OR @p3 = 0 AND (ITEMNMBR = @p4 OR @p4 = ''))",
+                          nType, sDoc, nSeq, Typed("#", Col(dt, r, "Line Item Sequence Number")), Col(dt, r, "Item Number;ItemNo"))
+            If IsDBNull(nSeq) Then Exit Do
+            Dim sVendor As String = Col(dt, r, "Vendor ID")
+            If sVendor = "" Then sVendor = If(RunSQL("SELECT PRIMVNDR FROM IV00102 v JOIN SOP10200 l ON v.ITEMNMBR = l.ITEMNMBR AND v.LOCNCODE = l.LOCNCODE WHERE l.SOPTYPE = @p0 AND l.SOPNUMBE = @p1 AND l.LNITMSEQ = @p2",
+                                                     nType, sDoc, nSeq), "").ToString.Trim
+            If sVendor = "" Then Throw New Exception("no vendor to purchase line " & nSeq.ToString & " from")
+            aBuy.Add(New KeyValuePair(Of String, Object)(sVendor, nSeq))
+        Loop
+        If aBuy.Count = 0 Then Throw New Exception("no line to purchase")
+        Return aBuy
     End Function
 
     ''' <summary>
@@ -381,9 +551,15 @@ Public Class tgpPaste
 
 End Class
 
-''' <summary>The actions of a purchase-order paste row, as the Action column lists them.</summary>
+''' <summary>The actions of a document paste row, as the Action column lists them.</summary>
 Public Enum ProcessStyles
     UpdateLine
     DeleteLine
     Purchase
+    AddLine
+    UpdateHeader
+    VoidDoc
+    DeleteDoc
+    Ignore
+    RemoveSOPLink
 End Enum

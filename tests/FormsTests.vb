@@ -123,7 +123,7 @@ Public Class FormsTests
         ws.Range("O16").Value = "128 SDRAM" : ws.Range("G16").Value = 1 : ws.Range("H16").Value = 20
         ws.Range("O17").Value = "NO-SUCH-ITEM" : ws.Range("G17").Value = 1 : ws.Range("H17").Value = 20
         Dim seen = Upload()
-        Assert.Contains("Error Purchase Order : Item Number 'NO-SUCH-ITEM' not found", String.Join("|", seen))
+        Assert.Contains("Error Purchase Order new for vendor AARONFIT0001 (row 1): Item Number 'NO-SUCH-ITEM' not found", String.Join("|", seen))
         Assert.Equal(nBefore, CInt(Scalar(TitaniumGP.sConn, "SELECT COUNT(*) FROM POP10110")))
     End Sub
 

@@ -17,7 +17,12 @@ Public Class PasteTests
     ''' header, "*" marks aside), and the header row and rows selected.
     ''' </summary>
     Friend Shared Function TemplateSheet(btn As RibbonButton, firstHeader As String, ParamArray rows As Dictionary(Of String, String)()) As Range
-        Answering(DialogResult.OK, Sub() btn.PerformClick())
+        Return TemplateSheet(Sub() btn.PerformClick(), firstHeader, rows)
+    End Function
+
+    ''' <summary>As above, with the template's sheet made by the action given.</summary>
+    Friend Shared Function TemplateSheet(makeSheet As Action, firstHeader As String, ParamArray rows As Dictionary(Of String, String)()) As Range
+        Answering(DialogResult.OK, makeSheet)
         Dim ws As Worksheet = Globals.ThisAddIn.Application.ActiveSheet
         For r As Integer = 1 To 40
             For c As Integer = 1 To 5
@@ -184,7 +189,7 @@ Public Class PasteTests
         Dim nBefore As Integer = CInt(Scalar(TitaniumGP.sConn, "SELECT COUNT(*) FROM SOP10200"))
         Dim sResult = tgpPaste.SOPEntryPaste(TGPFunctions.Range2DataTable(TemplateSheet(Globals.Ribbons.Ribbon1.sp_PTempl_SalesTransactions, "Type",
                       Row("Type", "2", "Customer No", "NOBODY0001", "Doc Date", "2025-02-01", "Batch ID", "SO-BAD", "ItemNo", "128 SDRAM", "Quantity", "1"))))
-        Assert.Equal("Error Sales Transaction : Customer No 'NOBODY0001' not found" & Chr(13), sResult)
+        Assert.Equal("Error Sales Transaction new for customer NOBODY0001 (row 1): Customer No 'NOBODY0001' not found" & Chr(13), sResult)
         Assert.Equal(0, CInt(Scalar(TitaniumGP.sConn, "SELECT COUNT(*) FROM SOP10100 WHERE BACHNUMB = 'SO-BAD'")))
         Assert.Equal(nBefore, CInt(Scalar(TitaniumGP.sConn, "SELECT COUNT(*) FROM SOP10200")))
     End Sub
@@ -197,6 +202,96 @@ Public Class PasteTests
                       Row("Batch Number", "PM-1", "Document Type", "1", "Doc. Date", "2025-02-01", "Vendor Id", "ACETRAVE0001", "Document Number", "INV-77", "Purchases", "100", "Freight", "5"))))
         Assert.Equal("Payables Transaction: " & sNext & Chr(13), sResult)
         Assert.Equal(105D, CDec(Scalar(TitaniumGP.sConn, "SELECT DOCAMNT FROM PM10000 WHERE VCHNUMWK = '" & sNext & "' AND DOCNUMBR = 'INV-77'")))
+    End Sub
+
+    <Fact>
+    Public Sub EachActionOfAPurchaseOrderRowIsCarriedOutAndAnUnknownOrderOrActionIsRefused()
+        Gates()
+        Dim rib As RibTitaniumGP = Globals.Ribbons.Ribbon1, p As String = "PA" & DateTime.Now.Ticks Mod 100000 & "-"
+        TitaniumGP.TemplateUpdate = True
+        TemplateSheet(rib.sp_PTempl_PurchaseOrders, "Action",
+                      Row("Action", "Purchase", "PO Number", p & "1", "Vendor ID", "ACETRAVE0001", "Item Number", "128 SDRAM", "Quantity", "2", "Unit Cost", "20"),
+                      Row("Item Number", "ACCS-CRD-12WH", "Quantity", "5", "Unit Cost", "1.5"),
+                      Row("PO Number", p & "2", "Vendor ID", "ACETRAVE0001", "Item Number", "128 SDRAM", "Quantity", "1", "Unit Cost", "20"),
+                      Row("PO Number", p & "3", "Vendor ID", "ACETRAVE0001", "Item Number", "128 SDRAM", "Quantity", "1", "Unit Cost", "20"),
+                      Row("Action", "Ignore", "PO Number", p & "4", "Vendor ID", "ACETRAVE0001", "Item Number", "128 SDRAM"))
+        Assert.Equal(String.Join(vbNewLine, "Purchase Order: " & p & "1", "Purchase Order: " & p & "2", "Purchase Order: " & p & "3", ""), PasteThroughPane("Purchase Orders").txtResults.Text)
+        TemplateSheet(rib.sp_PTempl_PurchaseOrders, "Action",
+                      Row("Action", "UpdateHeader", "PO Number", p & "1", "Buyer ID", "ANN"),
+                      Row("Action", "UpdateLine", "Item Number", "128 SDRAM", "Quantity", "3", "Unit Cost", "20"),
+                      Row("Action", "DeleteLine", "Item Number", "ACCS-CRD-12WH"),
+                      Row("Action", "VoidDoc", "PO Number", p & "2"),
+                      Row("Action", "DeleteDoc", "PO Number", p & "3"),
+                      Row("Action", "UpdateHeader", "PO Number", p & "4", "Buyer ID", "ANN"),
+                      Row("Action", "DeleteDoc", "PO Number", p & "1"),
+                      Row("Action", "AddLine", "Item Number", "128 SDRAM"))
+        TitaniumGP.TemplateUpdate = False
+        Assert.Equal(String.Join(vbNewLine, "Purchase Order: " & p & "1", "Purchase Order: " & p & "2", "Purchase Order: " & p & "3", "Error Purchase Order " & p & "4: PO Number '" & p & "4' not found",
+                                 "Error Purchase Order " & p & "1: Action 'AddLine' is not offered here", ""), PasteThroughPane("Purchase Line Items").txtResults.Text)
+        Assert.Equal("ANN", Scalar(TitaniumGP.sConn, "SELECT RTRIM(BUYERID) FROM POP10100 WHERE PONUMBER = '" & p & "1' AND SUBTOTAL = 60"))
+        Assert.Equal("128 SDRAM|3", Scalar(TitaniumGP.sConn, "SELECT RTRIM(MIN(ITEMNMBR)) + '|' + CAST(CAST(SUM(QTYORDER) AS int) AS varchar(9)) FROM POP10110 WHERE PONUMBER = '" & p & "1'"))
+        Assert.Equal(6, CInt(Scalar(TitaniumGP.sConn, "SELECT POSTATUS FROM POP10100 WHERE PONUMBER = '" & p & "2'")))
+        Assert.Equal(0, CInt(Scalar(TitaniumGP.sConn, "SELECT COUNT(*) FROM POP10100 WHERE PONUMBER IN ('" & p & "3', '" & p & "4')")) + CInt(Scalar(TitaniumGP.sConn, "SELECT COUNT(*) FROM POP10110 WHERE PONUMBER = '" & p & "3'")))
+    End Sub
+
+    <Fact>
+    Public Sub EachActionOfASalesDocumentRowIsCarriedOutAndItsPurchaseLinkCanBeRemoved()
+        Gates()
+        Dim rib As RibTitaniumGP = Globals.Ribbons.Ribbon1, s As String = "SA" & DateTime.Now.Ticks Mod 100000 & "-"
+        TemplateSheet(rib.sp_PTempl_SalesTransactions, "Type",
+                      Row("Type", "2", "Document No", s & "1", "Customer No", "ADVANCED0001", "ItemNo", "128 SDRAM", "Quantity", "2", "Unit Price", "10", "Unit Cost", "6"),
+                      Row("ItemNo", "ACCS-CRD-12WH", "Quantity", "1", "Unit Price", "5"),
+                      Row("Type", "2", "Document No", s & "2", "Customer No", "ADVANCED0001", "ItemNo", "128 SDRAM", "Quantity", "1"),
+                      Row("Type", "2", "Document No", s & "3", "Customer No", "ADVANCED0001", "ItemNo", "128 SDRAM", "Quantity", "1"))
+        PasteThroughPane("Sales Transactions")
+        Dim sPO As String = Scalar(TitaniumGP.sConn, "SELECT RTRIM(PONUMBER) FROM POP40100").ToString
+        TemplateSheet(Sub()
+                          tgpPasteTemplates.GetSalesOrderItemUpdateTemplate()
+                          CType(Globals.ThisAddIn.Application.ActiveWorkbook.Worksheets.Add(), Worksheet).Paste()
+                      End Sub, "Action",
+                      Row("Action", "AddLine", "Type", "2", "Document No", s & "1", "Item Number", "ACCS-CRD-12WH", "Quantity", "4", "Unit Price", "5"),
+                      Row("Action", "UpdateLine", "Line Item Sequence Number", "16384", "Quantity", "3"),
+                      Row("Action", "DeleteLine", "Line Item Sequence Number", "32768"),
+                      Row("Action", "UpdateHeader", "Customer PO", "CPO-7"),
+                      Row("Action", "Purchase", "Line Item Sequence Number", "16384", "Vendor ID", "ACETRAVE0001"),
+                      Row("Action", "VoidDoc", "Type", "2", "Document No", s & "2"),
+                      Row("Action", "DeleteDoc", "Type", "2", "Document No", s & "3"),
+                      Row("Action", "UpdateHeader", "Type", "2", "Document No", s & "9", "Customer PO", "CPO-9"))
+        Assert.Equal(String.Join(vbNewLine, "Sales Transaction: " & s & "1", "Purchase Order: " & sPO, "Sales Transaction: " & s & "2", "Sales Transaction: " & s & "3",
+                                 "Error Sales Transaction " & s & "9: Document No '" & s & "9' not found", ""), PasteThroughPane("Sales Line Items").txtResults.Text)
+        Assert.Equal("CPO-7|50", Scalar(TitaniumGP.sConn, "SELECT RTRIM(CSTPONBR) + '|' + CAST(CAST(DOCAMNT AS int) AS varchar(9)) FROM SOP10100 WHERE SOPNUMBE = '" & s & "1' AND SUBTOTAL = 50"))
+        Assert.Equal(2, CInt(Scalar(TitaniumGP.sConn, "SELECT COUNT(*) FROM SOP10200 WHERE SOPNUMBE = '" & s & "1' AND LNITMSEQ IN (16384, 49152) AND QUANTITY IN (3, 4)")))
+        Assert.Equal(1, CInt(Scalar(TitaniumGP.sConn, "SELECT VOIDSTTS FROM SOP10100 WHERE SOPNUMBE = '" & s & "2'")))
+        Assert.Equal(0, CInt(Scalar(TitaniumGP.sConn, "SELECT COUNT(*) FROM SOP10100 WHERE SOPNUMBE IN ('" & s & "3', '" & s & "9')")))
+        Assert.Equal("ACETRAVE0001|18", Scalar(TitaniumGP.sConn, "SELECT RTRIM(VENDORID) + '|' + CAST(CAST(SUBTOTAL AS int) AS varchar(9)) FROM POP10100 WHERE PONUMBER = '" & sPO & "'"))
+        Dim sLinks As String = "SELECT COUNT(*) FROM SOP60100 WHERE SOPNUMBE = '" & s & "1' AND LNITMSEQ = 16384 AND PONUMBER = '" & sPO & "'"
+        Assert.Equal(1, CInt(Scalar(TitaniumGP.sConn, sLinks)))
+
+        TitaniumGP.TemplateUpdate = True : rib.Chk_SP_Templates_AllFields.Checked = True
+        TemplateSheet(rib.sp_PTempl_PurchaseOrders, "Action", Row("Action", "RemoveSOPLink", "PO Number", sPO, "Item Number", "128 SDRAM", "Sop Number", s & "1", "Sop Type", "2"))
+        TitaniumGP.TemplateUpdate = False : rib.Chk_SP_Templates_AllFields.Checked = False
+        Assert.Equal("Purchase Order: " & sPO & vbNewLine, PasteThroughPane("Purchase Line Items").txtResults.Text)
+        Assert.Equal(0, CInt(Scalar(TitaniumGP.sConn, sLinks)))
+    End Sub
+
+    <Fact>
+    Public Sub FreightAndADateOnAPurchaseOrderAndASalesOrderAreSaved()
+        Gates()
+        Dim rib As RibTitaniumGP = Globals.Ribbons.Ribbon1
+        Dim sPO As String = Scalar(TitaniumGP.sConn, "SELECT RTRIM(PONUMBER) FROM POP40100").ToString
+        Dim sSO As String = Scalar(TitaniumGP.sConn, "SELECT RTRIM(SOPNUMBE) FROM SOP40200 WHERE SOPTYPE = 2").ToString
+        TemplateSheet(rib.sp_PTempl_PurchaseOrders, "PO Type",
+                      Row("Vendor ID", "ACETRAVE0001", "Required Date", "2025-03-10", "Freight Amount", "15", "Item Number", "128 SDRAM", "Quantity", "1", "Unit Cost", "20"))
+        Assert.Equal("Purchase Order: " & sPO & vbNewLine, PasteThroughPane("Purchase Orders").txtResults.Text)
+        rib.Chk_SP_Templates_AllFields.Checked = True
+        TemplateSheet(rib.sp_PTempl_SalesTransactions, "Type",
+                      Row("Type", "2", "Customer No", "ADVANCED0001", "Freight Amount", "7.5", "ReqShipDate", "2025-03-12", "ItemNo", "128 SDRAM", "Quantity", "2", "Unit Price", "10"))
+        rib.Chk_SP_Templates_AllFields.Checked = False
+        Assert.Equal("Sales Transaction: " & sSO & vbNewLine, PasteThroughPane("Sales Transactions").txtResults.Text)
+        Assert.Equal(15D, CDec(Scalar(TitaniumGP.sConn, "SELECT FRTAMNT FROM POP10100 WHERE PONUMBER = '" & sPO & "'")))
+        Assert.Equal(New Date(2025, 3, 10), CDate(Scalar(TitaniumGP.sConn, "SELECT REQDATE FROM POP10100 WHERE PONUMBER = '" & sPO & "'")))
+        Assert.Equal(27.5D, CDec(Scalar(TitaniumGP.sConn, "SELECT DOCAMNT FROM SOP10100 WHERE SOPTYPE = 2 AND SOPNUMBE = '" & sSO & "' AND FRTAMNT = 7.5")))
+        Assert.Equal(New Date(2025, 3, 12), CDate(Scalar(TitaniumGP.sConn, "SELECT ReqShipDate FROM SOP10100 WHERE SOPTYPE = 2 AND SOPNUMBE = '" & sSO & "'")))
     End Sub
 
 End Class

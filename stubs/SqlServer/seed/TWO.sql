@@ -203,6 +203,34 @@ INSERT INTO POP10110 (PONUMBER, ORD, LineNumber, ITEMNMBR, ITEMDESC, VNDITNUM, V
     VALUES ('PO1002', 16384, 1, '128 SDRAM', '128 meg SDRAM', 'SD-128', 'SDRAM 128 MB', 'WAREHOUSE', 'Each', 3, 15, 45, 1, '2024-03-13', '2024-03-11')
 
 
+-- [paste-rows] the PO and sales columns that the templates and the PO form give, and the sales-to-purchase links
+ALTER TABLE POP10100 ADD CUSTNMBR char(15), REQTNDT datetime, CONTENDDTE datetime, RATETPID char(15), ALLOWSOCMTS tinyint, TRDISAMT numeric(19,5), MSCCHAMT numeric(19,5),
+    VADCDPAD char(15), PRBTADCD char(15), PRSTADCD char(15), SHIPMTHD char(15), POPCONTNUM char(21), PYMTRMID char(21), TXRGNNUM char(25), CONFIRM1 char(21), TAXSCHID char(15),
+    CMPNYNAM char(65), CONTACT char(61), ADDRESS1 char(61), ADDRESS2 char(61), ADDRESS3 char(61), CITY char(35), STATE char(29), ZIPCODE char(11), CCode char(7), COUNTRY char(61),
+    PHONE1 char(21), PHONE2 char(21), PHONE3 char(21), FAX char(21), Print_Phone_NumberGB smallint, PURCHCMPNYNAM char(65), PURCHCONTACT char(61), PURCHADDRESS1 char(61),
+    PURCHADDRESS2 char(61), PURCHADDRESS3 char(61), PURCHCITY char(35), PURCHSTATE char(29), PURCHZIPCODE char(11), PURCHCCode char(7), PURCHCOUNTRY char(61), PURCHPHONE1 char(21),
+    PURCHPHONE2 char(21), PURCHPHONE3 char(21), PURCHFAX char(21), DSCPCTAM smallint, DSCDLRAM numeric(19,5), DISAMTAV numeric(19,5), DUEDATE datetime, DISCDATE datetime,
+    Purchase_Freight_Taxable smallint, Purchase_Misc_Taxable smallint, FRTSCHID char(15), MSCSCHID char(15), FRTTXAMT numeric(19,5), MSCTXAMT numeric(19,5), BCKTXAMT numeric(19,5),
+    BackoutFreightTaxAmt numeric(19,5), BackoutMiscTaxAmt numeric(19,5), BackoutTradeDiscTax numeric(19,5), USINGHEADERLEVELTAXES smallint, XCHGRATE numeric(19,7), EXPNDATE datetime,
+    EXCHDATE datetime, RATECALC smallint, TIME1 datetime, CNTRLBLKTBY smallint
+ALTER TABLE POP10110 ADD QTYCANCE numeric(19,5), REQDATE datetime, RELEASEBYDATE datetime, NONINVEN smallint, FREEONBOARD smallint, REQSTDBY char(21), Landed_Cost_Group_ID char(15),
+    COMMNTID char(15), SHIPMTHD char(15), ADRSCODE char(15), Purchase_IV_Item_Taxable smallint, Purchase_Item_Tax_Schedu char(15), Purchase_Site_Tax_Schedu char(15), BSIVCTTL tinyint,
+    TAXAMNT numeric(19,5), BCKTXAMT numeric(19,5), PLNNDSPPLID smallint, BackoutTradeDiscTax numeric(19,5), POLNESTA smallint, CUSTNMBR char(15), CMPNYNAM char(65), CONTACT char(61),
+    ADDRESS1 char(61), ADDRESS2 char(61), ADDRESS3 char(61), CITY char(35), STATE char(29), ZIPCODE char(11), CCode char(7), COUNTRY char(61), PHONE1 char(21), PHONE2 char(21),
+    PHONE3 char(21), FAX char(21), Print_Phone_NumberGB smallint, ProjNum char(15), CostCatID char(15)
+ALTER TABLE SOP10100 ADD SUBTOTAL numeric(19,5), VOIDSTTS smallint, PRSTADCD char(15), PYMTRMID char(21), PRBTADCD char(15), ShipToName char(65), ADDRESS1 char(61), ADDRESS2 char(61),
+    ADDRESS3 char(61), CNTCPRSN char(61), FAXNUMBR char(21), CITY char(35), STATE char(29), ZIPCODE char(11), COUNTRY char(61), PHNUMBR1 char(21), UPSZONE char(3), FRTAMNT numeric(19,5),
+    MISCAMNT numeric(19,5), FRTSCHID char(15), MSCSCHID char(15), FRGTTXBL smallint, MISCTXBL smallint, SHIPMTHD char(15), TRDISAMT numeric(19,5), PRCLEVEL char(11), SALSTERR char(15),
+    SLPRSNID char(15), ReqShipDate datetime, QUOEXPDA datetime, COMMNTID char(15)
+ALTER TABLE SOP10200 ADD UNITCOST numeric(19,5), PRCLEVEL char(11), QTYONHND numeric(19,5), QTYRTRND numeric(19,5), QTYINUSE numeric(19,5), QTYINSVC numeric(19,5), QTYDMGED numeric(19,5),
+    QTYTBAOR numeric(19,5), QTYCANCE numeric(19,5), QTYFULFI numeric(19,5), NONINVEN smallint, DROPSHIP smallint, SALSTERR char(15), SLPRSNID char(15), MRKDNAMT numeric(19,5),
+    MRKDNPCT smallint, ReqShipDate datetime, FUFILDAT datetime, ACTLSHIP datetime, TAXSCHID char(15), TAXAMNT numeric(19,5), IVITMTXB smallint, ITMTSHID char(15), INVINDX int,
+    CSLSINDX int, SLSINDX int, MKDNINDX int, RTNSINDX int, INUSINDX int, INSRINDX int, DMGDINDX int, PRSTADCD char(15), ShipToName char(65), CNTCPRSN char(61), ADDRESS1 char(61),
+    ADDRESS2 char(61), ADDRESS3 char(61), CITY char(35), STATE char(29), ZIPCODE char(11), COUNTRY char(61), PHONE1 char(21), PHONE2 char(21), PHONE3 char(21), FAXNUMBR char(21),
+    Print_Phone_NumberGB smallint
+CREATE TABLE SOP60100 (SOPTYPE smallint NOT NULL, SOPNUMBE char(21) NOT NULL, LNITMSEQ int NOT NULL, CMPNTSEQ int NOT NULL, PONUMBER char(17) NOT NULL, ORD int NOT NULL)
+
+
 -- [verify]
 INSERT INTO PM00200 (VENDORID, VENDNAME) VALUES ('ADVANCED0001', 'Advanced Office Systems')
 INSERT INTO PM00200 (VENDORID, VENDNAME) VALUES ('ASSOCIAT0001', 'Associated Insurance Co.')
