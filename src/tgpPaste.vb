@@ -9,23 +9,31 @@ Public Class tgpPaste
     ''' <summary>The number the forms show for a document that is not in GP yet: it gets the next number.</summary>
     Private Const NewDocument As String = "*new"
 
+    ''' <summary>
+    ''' An account per row: its index (the next one for a new number), the account master columns the row gives,
+    ''' the category by its description, the four lookups as DSPLKUPS bits (Sales first) and the notes.
+    ''' </summary>
     Public Shared Function ActMaintPaste(ByVal dt As DataTable) As String
         Dim sb As New System.Text.StringBuilder
         For Each r As DataRow In DataRows(dt)
             Dim sAccount As String = Col(dt, r, "Account")
             Try
                 If sAccount = "" Then Throw New Exception("Account is required")
+                Check(dt, r, "Account Category=GL00102.ACCATDSC")
                 Dim oIndex As Object = RunSQL("SELECT ACTINDX FROM GL00105 WHERE ACTNUMST = @p0", sAccount)
                 If oIndex Is Nothing Then
                     oIndex = CInt(RunSQL("SELECT ISNULL(MAX(ACTINDX), 0) + 1 FROM GL00105"))
                     RunSQL("INSERT INTO GL00105 (ACTINDX, ACTNUMST) VALUES (@p0, @p1)", oIndex, sAccount)
                 End If
                 Dim aSegments() As String = (sAccount & "--").Split("-"c)
-                SaveRow(dt, r, "GL00100", 1, "Account Alias=ACTALIAS|Account Type=#ACCTTYPE:1|Account Description=ACTDESCR|Posting Type=#PSTNGTYP|Active=#ACTIVE:1|Typical Balance=#TPCLBLNC|Decimal Places=#DECPLACS|User Defined 1=USERDEF1|User Defined 2=USERDEF2",
+                SaveRow(dt, r, "GL00100", 1, "Account Alias=ACTALIAS|Account Type=#ACCTTYPE:1|Account Description=ACTDESCR|Posting Type=#PSTNGTYP|Active=#ACTIVE:1|Typical Balance=#TPCLBLNC|Decimal Places=#DECPLACS|Fixed Or Variable Allocation=#FXDORVAR|Balance for Calculation=#BALFRCLC|User Defined 1=USERDEF1|User Defined 2=USERDEF2|Post Sales In=#PostSlsIn|Post Inventory In=#PostIvIn|Post Purchasing In=#PostPurchIn|Post Payroll In=#PostPRIn|Allow Account Entry=#ACCTENTR|User Defined String 1=USRDEFS1|User Defined String 2=USRDEFS2|Notes Field=~NOTEINDX",
                         "#ACTINDX", oIndex, "ACTNUMBR_1", aSegments(0), "ACTNUMBR_2", aSegments(1), "ACTNUMBR_3", aSegments(2))
+                If Col(dt, r, "Account Category") <> "" Then RunSQL("UPDATE GL00100 SET ACCATNUM = (SELECT ACCATNUM FROM GL00102 WHERE ACCATDSC = @p1) WHERE ACTINDX = @p0", oIndex, Col(dt, r, "Account Category"))
+                Dim aLookups() As String = {"Sales", "Inventory Control", "Purchasing", "Payroll"}.Select(Function(s) Col(dt, r, "Include In Lookup For " & s)).ToArray
+                If aLookups.Any(Function(s) s <> "") Then RunSQL("UPDATE GL00100 SET DSPLKUPS = @p1 WHERE ACTINDX = @p0", oIndex, aLookups.Select(Function(s, i) CInt(Typed("#", s)) << i).Sum)
                 sb.Append("Account: " & sAccount & Chr(13))
             Catch ex As Exception
-                sb.Append("Error Account " & sAccount & ": " & ex.Message & Chr(13))
+                sb.Append("Error Account " & If(sAccount = "", "(row " & dt.Rows.IndexOf(r) & ")", sAccount) & ": " & ex.Message & Chr(13))
             End Try
         Next
         Return sb.ToString
@@ -33,17 +41,22 @@ Public Class tgpPaste
 
     ''' <summary>
     ''' One journal entry per document (rows whose header columns are blank belong to the one above). A
-    ''' document is saved, with the next journal entry number unless the sheet gives one, only when its lines
-    ''' balance and every account exists; otherwise nothing of it is written.
+    ''' document is saved, with the next journal entry number unless the sheet gives one, only when its own lines
+    ''' balance and every account exists; otherwise nothing of it is written. The User Defined columns are written
+    ''' only when the sheet has them (the template shows them only where GL10000 has User_Defined_Text01); the
+    ''' transaction type is the template's number or the JE form's name (Standard, Reversing).
     ''' </summary>
     Public Shared Function JEntryPaste(ByVal dt As DataTable) As String
         Dim sb As New System.Text.StringBuilder
+        Dim sUserDefined As String = If(Col(dt, dt.Rows(0), "User Defined 1") = "", "", "|User Defined 1=User_Defined_Text01|User Defined 2=User_Defined_Text02")
         For Each doc As List(Of DataRow) In Documents(dt, "Journal Entry Number", "Batch Number", "Reference", "Transaction Date")
             Dim h As DataRow = doc(0)
             Dim sRef As String = Col(dt, h, "Reference")
+            Dim sJE As String = Col(dt, h, "Journal Entry Number")
+            If sJE = NewDocument Then sJE = ""
             Try
                 Dim aIndex As New List(Of Object)
-                Dim nDebit, nCredit As Decimal
+                Dim nDebit As Decimal = 0, nCredit As Decimal = 0
                 For Each r As DataRow In doc
                     Dim oIndex As Object = RunSQL("SELECT ACTINDX FROM GL00105 WHERE ACTNUMST = @p0", Col(dt, r, "Account"))
                     If oIndex Is Nothing Then Throw New Exception("account '" & Col(dt, r, "Account") & "' not found")
@@ -51,17 +64,17 @@ Public Class tgpPaste
                     nDebit += Typed("#", Col(dt, r, "Debit")) : nCredit += Typed("#", Col(dt, r, "Credit"))
                 Next
                 If nDebit <> nCredit Then Throw New Exception("debits " & nDebit & " and credits " & nCredit & " do not balance")
-                Dim sJE As String = Col(dt, h, "Journal Entry Number")
-                If sJE = "" Or sJE = NewDocument Then sJE = NextNumber("GL40000", "NJRNLENT")
-                RunSQL("INSERT INTO GL10000 (JRNENTRY, BACHNUMB, REFRENCE, TRXDATE, RVRSNGDT, SOURCDOC, CURNCYID) VALUES (@p0, @p1, @p2, @p3, @p4, @p5, @p6)",
-                       CInt(sJE), Col(dt, h, "Batch Number"), sRef, Typed("@", Col(dt, h, "Transaction Date")), Typed("@", Col(dt, h, "Reversing Date")), Col(dt, h, "Source Doc"), Col(dt, h, "Currency Id"))
+                Dim nType As Integer = Array.IndexOf({"Standard", "Reversing"}, Col(dt, h, "Transaction Type"))
+                If sJE = "" Then sJE = NextNumber("GL40000", "NJRNLENT")
+                SaveRow(dt, h, "GL10000", 1, "Batch Number=BACHNUMB|Reference=REFRENCE|Transaction Date=@TRXDATE|Reversing Date=@RVRSNGDT|Source Doc=SOURCDOC|Currency Id=CURNCYID|Note Text=~NOTEINDX" & sUserDefined,
+                        "#JRNENTRY", CInt(sJE), "#TRXTYPE", If(nType >= 0, nType, Typed("#", Col(dt, h, "Transaction Type"))))
                 For i As Integer = 0 To doc.Count - 1
-                    RunSQL("INSERT INTO GL10001 (JRNENTRY, SQNCLINE, ACTINDX, DEBITAMT, CRDTAMNT, DSCRIPTN) VALUES (@p0, @p1, @p2, @p3, @p4, @p5)",
-                           CInt(sJE), (i + 1) * 16384, aIndex(i), Typed("#", Col(dt, doc(i), "Debit")), Typed("#", Col(dt, doc(i), "Credit")), Col(dt, doc(i), "Distribution Reference"))
+                    SaveRow(dt, doc(i), "GL10001", 2, "Debit=#DEBITAMT|Credit=#CRDTAMNT|Distribution Reference=DSCRIPTN|Originating Control Number=ORCTRNUM|Originating Document Number=ORDOCNUM|Originating Master Id=ORMSTRID|Originating Master Name=ORMSTRNM|Originating Transaction Type=#ORTRXTYP|Originating Sequence Number=#OrigSeqNum|Originating Transaction Description=ORTRXDESC|CoID=INTERID",
+                            "#JRNENTRY", CInt(sJE), "#SQNCLINE", (i + 1) * 16384, "#ACTINDX", aIndex(i))
                 Next
                 sb.Append("Journal Entry: " & sJE & Chr(13))
             Catch ex As Exception
-                sb.Append("Error Journal Entry " & sRef & ": " & ex.Message & Chr(13))
+                sb.Append("Error Journal Entry " & If(sJE = "", "(new, reference " & sRef & ")", sJE) & ": " & ex.Message & Chr(13))
             End Try
         Next
         Return sb.ToString
@@ -73,7 +86,12 @@ Public Class tgpPaste
     End Function
 
     Public Shared Function ItemMaintPaste(ByVal dt As DataTable) As String
-        Return MasterPaste(dt, "Item", "IV00101", 1, "Item Number=ITEMNMBR|Item Description=ITEMDESC|Short Description=ITEMSHNM|Generic Description=ITMGEDSC|Class Id=ITMCLSCD|Inactive=#INACTIVE|Item Type=#ITEMTYPE:1|Valuation Method=#VCTNMTHD:1|Tax Schedule Id=ITMTSHID|Unit Of Measure Schedule Id=UOMSCHDL|Shipping Weight=#ITEMSHWT|Standard Cost=#STNDCOST|Current Cost=#CURRCOST", "")
+        Return MasterPaste(dt, "Item", "IV00101", 1, "Item Number=ITEMNMBR|Item Description=ITEMDESC|Short Description=ITMSHNAM|Generic Description=ITMGEDSC|Class Id=ITMCLSCD|Inactive=#INACTIVE|Item Type=#ITEMTYPE:1|Valuation Method=#VCTNMTHD:1|Sales Tax Options=#TAXOPTNS:1|Tax Schedule Id=ITMTSHID|Unit Of Measure Schedule Id=UOMSCHDL|Shipping Weight=#ITEMSHWT|Quantity Decimals=#DECPLQTY|" &
+                           "Tax Community Code=TCC|Country Origin=CNTRYORGN|Currency Decimals=#DECPLCUR|Purchasing Tax Option=#Purchase_Tax_Options:1|Purchase Tax Schedule Id=Purchase_Item_Tax_Schedu|Standard Cost=#STNDCOST|Current Cost=#CURRCOST|Note Text=~NOTEINDX|Alternate Item 1=ALTITEM1|Alternate Item 2=ALTITEM2|Item Tracking=#ITMTRKOP:1|Lot Category=LOTTYPE|Lot Expiration Warn=#LOTEXPWARN|Days Before Lot Expires=#LOTEXPWARNDAYS|Include In Demand Planning=#INCLUDEINDP|" &
+                           "Minimum Shelf Life 1=#MINSHELF1|Minimum Shelf Life 2=#MINSHELF2|Allow Back Orders=#ALWBKORD|Warranty Days=#WRNTYDYS|Abc Code=#ABCCODE:1|User Category 1=USCATVLS_1|User Category 2=USCATVLS_2|User Category 3=USCATVLS_3|User Category 4=USCATVLS_4|User Category 5=USCATVLS_5|User Category 6=USCATVLS_6|" &
+                           "Maintain History—Calendar Year=#KPCALHST|Maintain History—Fiscal Year=#KPERHIST|Maintain History—Transaction=#KPTRXHST|Maintain History—Distribution=#KPDSTHST|Inventory Account=$IVIVINDX|Inventory Offset Account=$IVIVOFIX|Cost Of Goods Sold Account=$IVCOGSIX|Sales Account=$IVSLSIDX|Markdown Account=$IVSLDSIX|Sales Return Account=$IVSLRNIX|" &
+                           "In Use Account=$IVINUSIX|In Service Account=$IVINSVIX|Damaged Account=$IVDMGIDX|Variance Account=$IVVARIDX|Drop-Ship Items Account=$DPSHPIDX|Purchase Price Variance Account=$PURPVIDX|Unrealized Purchase Price Variance Account=$UPPVIDX|Inventory Returns Account=$IVRETIDX|Assembly Variance Account=$ASMVRIDX|" &
+                           "Cost Of Goods Sold Account Source=#KTACCTSR|Selling Unit Of Measure=SELNGUOM|Purchasing Unit Of Measure=PRCHSUOM|Revalue Inventory For Cost Variance=#Revalue_Inventory|Tolerance Percentage=#Tolerance_Percentage", "")
     End Function
 
     Public Shared Function ItemPriceListPaste(ByVal dt As DataTable) As String
@@ -82,7 +100,13 @@ Public Class tgpPaste
     End Function
 
     Public Shared Function ItemQuantitiesPaste(ByVal dt As DataTable) As String
-        Return MasterPaste(dt, "Item Quantities", "IV00102", 2, "Item Number=ITEMNMBR|Site ID=LOCNCODE|Bin=BINNMBR|Primary Vendor=PRIMVNDR|Order Point Qty=#ORDRPNTQTY|Order Up To Level=#ORDRUPTOLVL",
+        Return MasterPaste(dt, "Item Quantities", "IV00102", 2, "Item Number=ITEMNMBR|Site ID=LOCNCODE|Bin=BINNMBR|Primary Vendor=PRIMVNDR|Landed Cost Group Id=Landed_Cost_Group_ID|Requisition Quantity=#QTYRQSTN|Item Freeze Flag=#ITMFRFLG|" &
+                           "Next Count Date=@NXTCNTDT|Next Count Time=@NXTCNTTM|Last Count Date=@LSTCNTDT|Last Count Time=@LSTCNTTM|Stock Count Interval=#STCKCNTINTRVL|Buyer ID=BUYERID|Planner ID=PLANNERID|Order Policy=#ORDERPOLICY|Fixed Order Qty=#FXDORDRQTY|Order Point Qty=#ORDRPNTQTY|Number of Days=#NMBROFDYS|" &
+                           "Minimum Order Qty=#MNMMORDRQTY|Maximum Order Qty=#MXMMORDRQTY|Order Multiple=#ORDERMULTIPLE|Replenishment Method=#REPLENISHMENTMETHOD|Shrinkage Factor=#SHRINKAGEFACTOR|Purchasing Lead Time=#PRCHSNGLDTM|Manufacturing Fixed Lead Time=#MNFCTRNGFXDLDTM|Manufacturing Variable Lead Time=#MNFCTRNGVRBLLDTM|" &
+                           "Staging Lead Time=#STAGINGLDTME|Planning Time Fence Days=#PLNNNGTMFNCDYS|Demand Time Fence Periods=#DMNDTMFNCPRDS|Included in Planning=#INCLDDINPLNNNG|Calculate ATP=#CALCULATEATP|Auto Check ATP=#AUTOCHKATP|Plan Final PAB=#PLNFNLPAB|Forecast Consumption Period=#FRCSTCNSMPTNPRD|Order Up To Level=#ORDRUPTOLVL|" &
+                           "Safety Stock Qty=#SFTYSTCKQTY|Reorder Variance=#REORDERVARIANCE|Purchase Receipt Bin=PORECEIPTBIN|Purchase Returns Bin=PORETRNBIN|SO Fulfillment Bin=SOFULFILLMENTBIN|SO Return Bin=SORETURNBIN|BOM Receipt Bin=BOMRCPTBIN|Material Issues Bin=MATERIALISSUEBIN|MO Receipt Bin=MORECEIPTBIN|Repair Issues Bin=REPAIRISSUESBIN|" &
+                           "Replenishment Level=#ReplenishmentLevel|POP Order Method=#POPOrderMethod|Master Location Code=MasterLocationCode|POP Vendor Selection=#POPVendorSelection|POP Pricing Selection=#POPPricingSelection|Purchase Price=#PurchasePrice|Include Allocations=#IncludeAllocations|Include Backorders=#IncludeBackorders|Include Requisitions=#IncludeRequisitions|" &
+                           "Picking Ticket Item Option=#PICKTICKETITEMOPT|Inactive=#INACTIVE",
                            "Item Number=IV00101.ITEMNMBR|Site ID=IV40700.LOCNCODE|Primary Vendor=PM00200.VENDORID")
     End Function
 
@@ -95,12 +119,13 @@ Public Class tgpPaste
     End Function
 
     Public Shared Function ItemVendorPaste(ByVal dt As DataTable) As String
-        Return MasterPaste(dt, "Vendor Item", "IV00103", 2, "Item Number=ITEMNMBR|Vendor Id=VENDORID|Vendor Item Number=VNDITNUM|Vendor Item Description=VNDITDSC|Minimum Order Quantity=#MINORQTY|Maximum Order Quantity=#MAXORDQTY|Economic Order Quantity=#ECORDQTY|Last Originating Cost=#Last_Originating_Cost|Purchasing Unit Of Measure=PRCHSUOM",
+        Return MasterPaste(dt, "Vendor Item", "IV00103", 2, "Item Number=ITEMNMBR|Vendor Id=VENDORID|Vendor Item Number=VNDITNUM|Vendor Item Description=VNDITDSC|Minimum Order Quantity=#MINORQTY|Maximum Order Quantity=#MAXORDQTY|Economic Order Quantity=#ECORDQTY|Last Originating Cost=#Last_Originating_Cost|Purchasing Unit Of Measure=PRCHSUOM|" &
+                           "Quantity Requisitioned=#QTYRQSTN|Average Lead Time=#AVRGLDTM|Number Of Receipts For Item=#NORCTITM|Last Currency Id=Last_Currency_ID|Free On Board=#FREEONBOARD|Planning Lead Time=#PLANNINGLEADTIME|Order Multiple=#ORDERMULTIPLE|Manufacturers Item=MNFCTRITMNMBR",
                            "Item Number=IV00101.ITEMNMBR|Vendor Id=PM00200.VENDORID")
     End Function
 
     Public Shared Function PriceSheetPaste(ByVal dt As DataTable) As String
-        Return MasterPaste(dt, "Price Sheet", "IV10401", 4, "Pricesheet=PRCSHID|Item No=ITEMNMBR|U Of M=UOFM|Start Qty=#QTYFROM|End Qty=#QTYTO:999999999999|Line Type=#EPITMTYP|Item Value=#PSITMVAL",
+        Return MasterPaste(dt, "Price Sheet", "IV10401", 4, "Pricesheet=PRCSHID|Item No=ITEMNMBR|U Of M=UOFM|Start Qty=#QTYFROM:1|End Qty=#QTYTO:999999999999|Line Type=#EPITMTYP|Item Value=#PSITMVAL",
                            "Pricesheet=IV10400.PRCSHID|Item No=IV00101.ITEMNMBR")
     End Function
 
@@ -116,12 +141,14 @@ Public Class tgpPaste
                 Dim nPurchases As Decimal = Typed("#", Col(dt, h, "Purchases")), nTrade As Decimal = Typed("#", Col(dt, h, "Trade Discount")), nFreight As Decimal = Typed("#", Col(dt, h, "Freight")),
                     nMisc As Decimal = Typed("#", Col(dt, h, "Miscellaneous")), nTax As Decimal = Typed("#", Col(dt, h, "Tax"))
                 Dim sVoucher As String = NextNumber("PM40100", "NTVCHNUM")
-                RunSQL("INSERT INTO PM10000 (VCHNUMWK, BACHNUMB, DOCTYPE, DOCDATE, TRXDSCRN, VENDORID, DOCNUMBR, PORDNMBR, PRCHAMNT, TRDISAMT, FRTAMNT, MSCCHAMT, TAXAMNT, DOCAMNT) VALUES (@p0, @p1, @p2, @p3, @p4, @p5, @p6, @p7, @p8, @p9, @p10, @p11, @p12, @p13)",
-                       sVoucher, Col(dt, h, "Batch Number"), Typed("#", If(Col(dt, h, "Document Type") = "", "1", Col(dt, h, "Document Type"))), Typed("@", Col(dt, h, "Doc. Date")), Col(dt, h, "Description"),
-                       Col(dt, h, "Vendor Id"), sDoc, Col(dt, h, "PO Number"), nPurchases, nTrade, nFreight, nMisc, nTax, nPurchases - nTrade + nFreight + nMisc + nTax)
+                SaveRow(dt, h, "PM10000", 1, "Batch Number=BACHNUMB|Document Type=#DOCTYPE:1|Doc. Date=@DOCDATE|Description=TRXDSCRN|Vendor Id=VENDORID|Address Id=VADDCDPR|Remit Address=VADCDTRO|Payment Terms=PYMTRMID|Document Number=DOCNUMBR|PO Number=PORDNMBR|Purchases=#PRCHAMNT|Trade Discount=#TRDISAMT|Freight=#FRTAMNT|" &
+                        "Miscellaneous=#MSCCHAMT|Tax=#TAXAMNT|1099 Amount=#TEN99AMNT|Posting Date=@PSTGDATE|Cash Amount=#CASHAMNT|Cash Amount Checkbook Id=CAMCBKID|Cash Document Number=CDOCNMBR|Cash Amount Date=@CAMTDATE|Cash Amount Payment Number=CAMPMTNM|Check Amount=#CHEKAMNT|Check Amount Checkbook Id=CHAMCBID|" &
+                        "Check Document Number=CHEKNMBR|Check Amount Date=@CHEKDATE|Check Payment Number=CAMPYNBR|Credit Card Amount=#CRCRDAMT|Credit Card Payment Number=CCAMPYNM|Credit Card Name=CARDNAME|Credit Card Receipt Number=CCRCTNUM|Credit Card Amount Date=@CRCARDDT|1099 Type=#TEN99TYPE|1099 Box Number=#TEN99BOXNUMBER|" &
+                        "Discount Amount Available=#DISAMTAV|Discount Taken Amount=#DISTKNAM|Applied Discount Taken Amount=#APDSTKAM|Checkbook Id=CHEKBKID|Shipping Method=SHIPMTHD|Tax Schedule Id=TAXSCHID|Due Date=@DUEDATE|Discount Amount=#DSCDLRAM|Discount Date=@DISCDATE|Currency Id=CURNCYID|Notes=~NOTEINDX",
+                        "VCHNUMWK", sVoucher, "#DOCAMNT", nPurchases - nTrade + nFreight + nMisc + nTax)
                 sb.Append("Payables Transaction: " & sVoucher & Chr(13))
             Catch ex As Exception
-                sb.Append("Error Payables Transaction " & sDoc & ": " & ex.Message & Chr(13))
+                sb.Append("Error Payables Transaction (new, vendor " & Col(dt, h, "Vendor Id") & ", document " & sDoc & "): " & ex.Message & Chr(13))
             End Try
         Next
         Return sb.ToString
@@ -190,26 +217,44 @@ Public Class tgpPaste
     End Function
 
     Public Shared Function VendorAddressPaste(ByVal dt As DataTable) As String
-        Return MasterPaste(dt, "Vendor Address", "PM00300", 2, "Vendor ID=VENDORID|Address Code=ADRSCODE|Vendor Contact=VNDCNTCT|Address 1=ADDRESS1|Address 2=ADDRESS2|Address 3=ADDRESS3|City=CITY|State=STATE|Zip Code=ZIPCODE|Country=COUNTRY|Phone Number 1=PHNUMBR1|Phone Number 2=PHNUMBR2|Phone 3=PHONE3|Fax Number=FAXNUMBR|Shipping Method=SHIPMTHD|Tax Schedule ID=TAXSCHID",
+        Return MasterPaste(dt, "Vendor Address", "PM00300", 2, "Vendor ID=VENDORID|Address Code=ADRSCODE|Vendor Contact=VNDCNTCT|Address 1=ADDRESS1|Address 2=ADDRESS2|Address 3=ADDRESS3|City=CITY|State=STATE|Zip Code=ZIPCODE|Country=COUNTRY|Phone Number 1=PHNUMBR1|Phone Number 2=PHNUMBR2|Phone 3=PHONE3|Fax Number=FAXNUMBR|UPS Zone=UPSZONE|Shipping Method=SHIPMTHD|Tax Schedule ID=TAXSCHID|" &
+                           "Email Purchase Orders=#EmailPOs|Purchase Order Email Recipient=POEmailRecipient|Email PO Format=#EmailPOFormat|Fax Purchase Orders=#FaxPOs|Purchase Order Fax Number=POFaxNumber|Fax PO Format=#FaxPOFormat|Country Code=CCode|Declarant ID=DECLID",
                            "Vendor ID=PM00200.VENDORID")
     End Function
 
     Public Shared Function VendorPaste(ByVal dt As DataTable) As String
-        Return MasterPaste(dt, "Vendor", "PM00200", 1, "Vendor Id=VENDORID|Vendor Name=VENDNAME|Vendor Short Name=VENDSHNM|Vendor Check Name=VNDCHKNM|Hold=#HOLD|Vendor Status=#VENDSTTS:1|Vendor Class Id=VNDCLSID|Primary Vendor Address Id=VADDCDPR|Vendor Contact=VNDCNTCT|Address 1=ADDRESS1|Address 2=ADDRESS2|Address 3=ADDRESS3|City=CITY|State=STATE|Zip Code=ZIPCODE|Country=COUNTRY|Phone 1=PHNUMBR1|Fax Number=FAXNUMBR|Currency Id=CURNCYID|Payment Terms Id=PYMTRMID", "")
+        Return MasterPaste(dt, "Vendor", "PM00200", 1, "Vendor Id=VENDORID|Vendor Name=VENDNAME|Vendor Short Name=VENDSHNM|Vendor Check Name=VNDCHKNM|Hold=#HOLD|Vendor Status=#VENDSTTS:1|Vendor Class Id=VNDCLSID|Primary Vendor Address Id=VADDCDPR|Vendor Contact=VNDCNTCT|Address 1=ADDRESS1|Address 2=ADDRESS2|Address 3=ADDRESS3|City=CITY|State=STATE|Zip Code=ZIPCODE|Country Code=CCode|Country=COUNTRY|Phone 1=PHNUMBR1|Phone 2=PHNUMBR2|Phone 3=PHONE3|Fax Number=FAXNUMBR|" &
+                           "Tax Schedule Id=TAXSCHID|Shipping Method=SHIPMTHD|Ups Zone=UPSZONE|Vendor Purchase Address Id=VADCDPAD|Vendor Remit To Address Id=VADCDTRO|Vendor Ship From Address Id=VADCDSFR|Vendor Account Number=ACNMVNDR|Comment 1=COMMENT1|Comment 2=COMMENT2|Note Text=~NOTEINDX|Currency Id=CURNCYID|Rate Type Id=RATETPID|Payment Terms Id=PYMTRMID|" &
+                           "Discount Grace Period=#DISGRPER|Due Date Grace Period=#DUEGRPER|Payment Priority=PYMNTPRI|Minimum Order=#MINORDER|Trade Discount=#TRDDISCT|Tax Id Number=TXIDNMBR|Tax Registration Number=TXRGNNUM|Checkbook Id=CHEKBKID|User-Defined 1=USERDEF1|User-Defined 2=USERDEF2|Tax 1099 Type=#TEN99TYPE|Tax 1099 Box Number=#TEN99BOXNUMBER|" &
+                           "Free On Board=#FREEONBOARD|User Language=#USERLANG|Minimum Payment Type=#MINPYTYP|Minimum Payment Dollar Amount=#MINPYDLR|Minimum Payment Percent=#MINPYPCT|Maximum Invoice Amount Type=#MXIAFVND|Maximum Invoice Dollar Amount=#MAXINDLR|Credit Limit Type=#CREDTLMT|Credit Limit Dollar Amount=#CRLMTDLR|Write-Off Type=#WRITEOFF|" &
+                           "Maximum Write-Off Amount=#MXWOFAMT|Revalue Vendor=#Revalue_Vendor|Post Results To=#Post_Results_To|Maintain History—Calendar Year=#KPCALHST|Maintain History—Fiscal Year=#KPERHIST|Maintain History—Transaction=#KPTRXHST|Maintain History—Distribution=#KGLDSTHS|Use Cash Account From=#PTCSHACF|Cash Account=$PMCSHIDX|" &
+                           "Accounts Payable Account=$PMAPINDX|Terms Discount Available Account=$PMDAVIDX|Terms Discount Taken Account=$PMDTKIDX|Finance Charges Account=$PMFINIDX|Purchases Account=$PMPRCHIX|Trade Discount Account=$PMTDSCIX|Miscellaneous Account=$PMMSCHIX|Freight Account=$PMFRTIDX|Tax Account=$PMTAXIDX|Write-Off Account=$PMWRTIDX|" &
+                           "Accrued Purchases Account=$ACPURIDX|Purchase Price Variance Account=$PURPVIDX", "")
     End Function
 
     Public Shared Function CustomerAddressPaste(ByVal dt As DataTable) As String
-        Return MasterPaste(dt, "Customer Address", "RM00102", 2, "Customer Number=CUSTNMBR|Address Id=ADRSCODE|Salesperson Id=SLPRSNID|Ups Zone=UPSZONE|Shipping Method=SHIPMTHD|Tax Schedule=TAXSCHID|Contact Person=CNTCPRSN|Customer Address One=ADDRESS1|Customer Address Two=ADDRESS2|Customer Address Three=ADDRESS3|Customer Country=COUNTRY|Customer City=CITY|Customer State=STATE|Customer Zip=ZIP|Phone One=PHONE1|Phone Two=PHONE2|Phone Three=PHONE3|Fax=FAX",
+        Return MasterPaste(dt, "Customer Address", "RM00102", 2, "Customer Number=CUSTNMBR|Address Id=ADRSCODE|Salesperson Id=SLPRSNID|Ups Zone=UPSZONE|Shipping Method=SHIPMTHD|Tax Schedule=TAXSCHID|Contact Person=CNTCPRSN|Customer Address One=ADDRESS1|Customer Address Two=ADDRESS2|Customer Address Three=ADDRESS3|Customer Country=COUNTRY|Customer City=CITY|Customer State=STATE|Customer Zip=ZIP|Phone One=PHONE1|Phone Two=PHONE2|Phone Three=PHONE3|Fax=FAX|" &
+                           "Country Code=CCode|Site ID=LOCNCODE|Sales Territory=SALSTERR|Ship To Name=ShipToName|Print Phone Number=#Print_Phone_NumberGB|User Defined 1=USERDEF1|User Defined 2=USERDEF2",
                            "Customer Number=RM00101.CUSTNMBR")
     End Function
 
     Public Shared Function CustomerItemPaste(ByVal dt As DataTable) As String
-        Return MasterPaste(dt, "Customer Item", "SOP60300", 2, "Customer Id=CUSTNMBR|Item Number=ITEMNMBR|Customer Item=CUSTITEMNMBR|Customer Item Description=CUSTITEMDESC|Customer Item Short Name=CUSTITEMSHORTNAME|Customer Generic=CUSTITEMGENERICDESC",
+        Return MasterPaste(dt, "Customer Item", "SOP60300", 2, "Customer Id=CUSTNMBR|Item Number=ITEMNMBR|Customer Item=CUSTITEMNMBR|Customer Item Description=CUSTITEMDESC|Customer Item Short Name=CUSTITEMSHORTNAME|Customer Generic=CUSTITEMGENERICDESC|" &
+                           "User Defined 1=USERDEF1|User Defined 2=USERDEF2|User Defined 3=USRDEF03|User Defined 4=USRDEF04|User Defined 5=USRDEF05",
                            "Customer Id=RM00101.CUSTNMBR|Item Number=IV00101.ITEMNMBR")
     End Function
 
     Public Shared Function CustomerPaste(ByVal dt As DataTable) As String
-        Return MasterPaste(dt, "Customer", "RM00101", 1, "Customer Number=CUSTNMBR|Hold Status=#HOLD|Inactive=#INACTIVE|Customer Name=CUSTNAME|Short Name=SHRTNAME|Statement Name=STMTNAME|Customer Class Id=CUSTCLAS|Primary Address Id=ADRSCODE|Contact Person=CNTCPRSN|Customer Address One=ADDRESS1|Customer Address Two=ADDRESS2|Customer Address Three=ADDRESS3|City=CITY|State=STATE|Zip Code=ZIP|Country=COUNTRY|Phone One=PHONE1|Fax=FAX|Price Level=PRCLEVEL|Payment Terms Id=PYMTRMID|Credit Limit Amount=#CRLMTAMT", "")
+        Return MasterPaste(dt, "Customer", "RM00101", 1, "Customer Number=CUSTNMBR|Hold Status=#HOLD|Inactive=#INACTIVE|Customer Name=CUSTNAME|Short Name=SHRTNAME:[Customer Name]:15|Statement Name=STMTNAME:[Customer Name]|Customer Class Id=CUSTCLAS|Customer Priority=#CUSTPRIORITY:1|Primary Address Id=ADRSCODE|Contact Person=CNTCPRSN|" &
+                           "Customer Address One=ADDRESS1|Customer Address Two=ADDRESS2|Customer Address Three=ADDRESS3|City=CITY|State=STATE|Zip Code=ZIP|Country Code=CCode|Country=COUNTRY|Phone One=PHONE1|Phone Two=PHONE2|Phone Three=PHONE3|Fax=FAX|Ups Zone=UPSZONE|Shipping Method=SHIPMTHD|Tax Schedule Id=TAXSCHID|" &
+                           "Ship Complete Documents=#SHIPCOMPLETE|Primary Ship To Address Code=PRSTADCD|Primary Bill To Address Code=PRBTADCD|Statement To Address Code=STADDRCD|Salesperson Id=SLPRSNID|Sales Territory=SALSTERR|User-Defined One=USERDEF1|User-Defined Two=USERDEF2|Comment One=COMMENT1|Comment Two=COMMENT2|" &
+                           "Trade Discount=#CUSTDISC|Payment Terms Id=PYMTRMID|Discount Grace Period=#DISGRPER|Due Date Grace Period=#DUEGRPER|Price Level=PRCLEVEL|Note Text=~NOTEINDX|Balance Type=#BALNCTYP|Finance Charge Type=#FNCHATYP|Finance Charge Percent=#FNCHPCNT|Finance Charge Dollar=#FINCHDLR|" &
+                           "Minimum Payment Type=#MINPYTYP|Minimum Payment Percent=#MINPYPCT|Minimum Payment Dollar Amount=#MINPYDLR|Credit Limit Type=#CRLMTTYP|Credit Limit Amount=#CRLMTAMT|Credit Limit Period=#CRLMTPER|Credit Limit Period Amount=#CRLMTPAM|Maximum Write-Off Type=#MXWOFTYP|Maximum Write-Off Amount=#MXWROFAM|" &
+                           "Revalue Customer=#Revalue_Customer:1|Post Results To=#Post_Results_To|Order Fulfillment Shortage=#ORDERFULFILLDEFAULT:1|Include In Demand Planning=#INCLUDEINDP:1|Credit Card Id=CRCARDID|Credit Card Number=CRCRDNUM|Credit Card Expiration Date=@CCRDXPDT|Bank Name=BANKNAME|Bank Branch=BNKBRNCH|" &
+                           "User Language=#USERLANG|Tax Exempt One=TAXEXMT1|Tax Exempt Two=TAXEXMT2|Tax Registration Number=TXRGNNUM|Currency Id=CURNCYID|Rate Type Id=RATETPID|Statement Cycle=#STMTCYCL|Maintain History—Calendar Year=#KPCALHST:1|Maintain History—Fiscal Year=#KPERHIST:1|Maintain History—Transaction=#KPTRXHST:1|" &
+                           "Maintain History—Distribution=#KPDSTHST:1|Send E-Mail Statements=#Send_Email_Statements|Checkbook Id=CHEKBKID|Cash Account From=#DEFCACTY|Cash Account=$RMCSHACC|Accounts Receivable Account=$RMARACC|Sales Account=$RMSLSACC|Cost Of Sales Account=$RMCOSACC|Inventory Account=$RMIVACC|" &
+                           "Terms Discount Taken Account=$RMTAKACC|Terms Discount Available Account=$RMAVACC|Finance Charges Account=$RMFCGACC|Write-Offs Account=$RMWRACC|Sales Order Returns Account=$RMSORACC|Overpayment Write-Offs Account=$RMOvrpymtWrtoffAcctIdx|Front Office Integration Id=GPSFOINTEGRATIONID|" &
+                           "Integration Source=#INTEGRATIONSOURCE|Integration Id=INTEGRATIONID", "")
     End Function
 
     ''' <summary>A sales transaction per document, for a customer and items that exist, under the sheet's number or the next of its type.</summary>
@@ -245,7 +290,8 @@ Public Class tgpPaste
 
     ''' <summary>
     ''' An inventory transaction (adjustment) or transfer per document: every item and site must exist, then the
-    ''' header and its lines are saved under the sheet's document number or the next one.
+    ''' header and its lines are saved under the sheet's document number or the next one. A blank document date is
+    ''' today, a blank unit of measure the item's base unit of measure (its U of M schedule's).
     ''' </summary>
     Private Shared Function InvDocPaste(ByVal dt As DataTable, ByVal bTransfer As Boolean) As String
         Dim sb As New System.Text.StringBuilder
@@ -258,30 +304,31 @@ Public Class tgpPaste
                 Next
                 If sDoc = "" Then sDoc = NextNumber("IV40100", If(bTransfer, "NXTIVXFR", "NXTIVNUM"))
                 Dim nType As Integer = If(bTransfer, 3, If(Col(dt, h, "Document Type") = "", 1, CInt(Col(dt, h, "Document Type"))))
-                RunSQL("INSERT INTO IV10000 (IVDOCNBR, IVDOCTYP, BACHNUMB, DOCDATE) VALUES (@p0, @p1, @p2, @p3)", sDoc, nType, Col(dt, h, "Batch Number"), Typed("@", Col(dt, h, "Document Date")))
+                SaveRow(dt, h, "IV10000", 2, "Batch Number=BACHNUMB|Document Date=@DOCDATE:" & Today.ToString("yyyy-MM-dd") & "|Note Text=~NOTEINDX", "IVDOCNBR", sDoc, "#IVDOCTYP", nType)
                 For i As Integer = 0 To doc.Count - 1
-                    Dim r As DataRow = doc(i)
-                    RunSQL("INSERT INTO IV10001 (IVDOCNBR, IVDOCTYP, LNSEQNBR, ITEMNMBR, UOFM, TRXQTY, UNITCOST, TRXLOCTN, TRNSTLOC) VALUES (@p0, @p1, @p2, @p3, @p4, @p5, @p6, @p7, @p8)",
-                           sDoc, nType, (i + 1) * 16384, Col(dt, r, "ItemNo"), Col(dt, r, "Unit Of Measure"), Typed("#", Col(dt, r, If(bTransfer, "Quantity", "Transaction Quantity"))),
-                           Typed("#", Col(dt, r, "Unit Cost")), Col(dt, r, If(bTransfer, "From Location", "Location Id")), Col(dt, r, "To Location"))
+                    Dim oBase As Object = RunSQL("SELECT BASEUOFM FROM IV40201 u JOIN IV00101 i ON i.UOMSCHDL = u.UOMSCHDL WHERE i.ITEMNMBR = @p0", Col(dt, doc(i), "ItemNo"))
+                    SaveRow(dt, doc(i), "IV10001", 3, "ItemNo=ITEMNMBR|Unit Of Measure=UOFM:" & If(oBase, "").ToString.Trim & "|Transaction Quantity;Quantity=#TRXQTY|Unit Cost=#UNITCOST|Location Id;From Location=TRXLOCTN|To Location=TRNSTLOC|" &
+                            "From Quantity Type=#TRFQTYTY:1|To Quantity Type=#TRTQTYTY:1|Inventory Account Number;Inventory Account=$IVIVINDX|Inventory Offset Account;Inventory Account For Offset=$IVIVOFIX",
+                            "IVDOCNBR", sDoc, "#IVDOCTYP", nType, "#LNSEQNBR", (i + 1) * 16384)
                 Next
                 sb.Append(If(bTransfer, "Item Transfer: ", "Item Transaction: ") & sDoc & Chr(13))
             Catch ex As Exception
-                sb.Append("Error " & If(bTransfer, "Item Transfer ", "Item Transaction ") & sDoc & ": " & ex.Message & Chr(13))
+                sb.Append("Error " & If(bTransfer, "Item Transfer ", "Item Transaction ") & If(sDoc = "", "(new, row " & dt.Rows.IndexOf(h) & ")", sDoc) & ": " & ex.Message & Chr(13))
             End Try
         Next
         Return sb.ToString
     End Function
 
     ''' <summary>
-    ''' A master record per row: sMap's "Header=COLUMN" pairs (# numeric, @ date, ":value" the default of a
-    ''' new record), the first nKeys its key, each required; sChecks' "Header=TABLE.COLUMN" pairs name the
-    ''' records a given value must exist as. Returns "sLabel: key" per row, or an Error line with the reason.
+    ''' A master record per row: sMap's "Header=COLUMN" pairs (as SaveRow takes them), the first nKeys its key;
+    ''' sChecks' "Header=TABLE.COLUMN" pairs name the records a given value must exist as. Returns "sLabel: key"
+    ''' per row, or an Error line with the reason that names the key, or the row when it has none.
     ''' </summary>
     Private Shared Function MasterPaste(ByVal dt As DataTable, ByVal sLabel As String, ByVal sTable As String, ByVal nKeys As Integer, ByVal sMap As String, ByVal sChecks As String) As String
         Dim sb As New System.Text.StringBuilder
         For Each r As DataRow In DataRows(dt)
             Dim sKey As String = String.Join(" ", sMap.Split("|"c).Take(nKeys).Select(Function(p) Col(dt, r, p.Split("="c)(0))))
+            If sKey.Trim = "" Then sKey = "(row " & dt.Rows.IndexOf(r) & ")"
             Try
                 Check(dt, r, sChecks)
                 SaveRow(dt, r, sTable, nKeys, sMap)
@@ -306,18 +353,24 @@ Public Class tgpPaste
 
     ''' <summary>
     ''' Adds the row's record to sTable, or updates the one with its key (the first nKeys columns, the extra
-    ''' "COLUMN", value pairs first). An update writes only the values the row gives.
+    ''' "COLUMN", value pairs first). An update writes only the values the row gives. sMap's "Header=COLUMN" pairs:
+    ''' "#" a number, "@" a date, "$" an account number kept as its index, "~NOTEINDX" the record's note text;
+    ''' ":value" the default of a new record ("[Header]" the row's value under that header, then ":n" cut to n
+    ''' characters); a key without a default is required.
     ''' </summary>
     Private Shared Sub SaveRow(ByVal dt As DataTable, ByVal r As DataRow, ByVal sTable As String, ByVal nKeys As Integer, ByVal sMap As String, ParamArray extra() As Object)
-        Dim aCols As New List(Of String), aVals As New List(Of Object), aGiven As New List(Of Boolean)
+        Dim aCols As New List(Of String), aVals As New List(Of Object), aGiven As New List(Of Boolean), sNote As String = ""
         For i As Integer = 0 To extra.Length - 1 Step 2
             aCols.Add(extra(i).ToString.TrimStart("#"c, "@"c)) : aVals.Add(extra(i + 1)) : aGiven.Add(True)
         Next
         For Each sPair As String In sMap.Split("|"c)
             Dim a() As String = sPair.Split("="c, ":"c)
             Dim sValue As String = Col(dt, r, a(0))
-            If aCols.Count < nKeys And sValue = "" Then Throw New Exception(a(0) & " is required")
-            aCols.Add(a(1).TrimStart("#"c, "@"c)) : aVals.Add(Typed(a(1), If(sValue = "" And a.Length > 2, a(a.Length - 1), sValue))) : aGiven.Add(sValue <> "")
+            If aCols.Count < nKeys And sValue = "" And a.Length < 3 Then Throw New Exception(a(0) & " is required")
+            If a(1).StartsWith("~") Then sNote = sValue : Continue For
+            Dim sDefault As String = If(a.Length > 2, a(2), "")
+            If sDefault.StartsWith("[") Then sDefault = Left(Col(dt, r, sDefault.Trim("["c, "]"c)), If(a.Length > 3, CInt(a(3)), Integer.MaxValue))
+            aCols.Add(a(1).TrimStart("#"c, "@"c, "$"c)) : aVals.Add(Typed(a(1), If(sValue = "", sDefault, sValue))) : aGiven.Add(sValue <> "")
         Next
         Dim sWhere As String = String.Join(" AND ", aCols.Take(nKeys).Select(Function(c, i) c & " = @p" & i))
         Dim aSet = Enumerable.Range(nKeys, aCols.Count - nKeys).Where(Function(i) aGiven(i)).Select(Function(i) aCols(i) & " = @p" & i).ToList
@@ -326,6 +379,21 @@ Public Class tgpPaste
         ElseIf aSet.Count > 0 Then
             RunSQL("UPDATE " & sTable & " SET " & String.Join(", ", aSet) & " WHERE " & sWhere, aVals.ToArray)
         End If
+        If sNote <> "" Then SaveNote(sNote, sTable, sWhere, aVals.Take(nKeys).ToArray)
+    End Sub
+
+    ''' <summary>
+    ''' Writes sText ("\n" a line break) as the note (SY03900) of the sTable record where sWhere holds for the
+    ''' keys: under the record's note index, or under a new one (the highest in SY03900 + 1) that the record takes.
+    ''' </summary>
+    Private Shared Sub SaveNote(ByVal sText As String, ByVal sTable As String, ByVal sWhere As String, ByVal keys() As Object)
+        Dim oNote As Object = RunSQL("SELECT NOTEINDX FROM " & sTable & " WHERE NOTEINDX > 0 AND " & sWhere, keys)
+        If oNote Is Nothing Then
+            oNote = RunSQL("SELECT ISNULL(MAX(NOTEINDX), 0) + 1 FROM SY03900")
+            RunSQL("UPDATE " & sTable & " SET NOTEINDX = @p" & keys.Length & " WHERE " & sWhere, keys.Concat({oNote}).ToArray)
+        End If
+        RunSQL("DELETE FROM SY03900 WHERE NOTEINDX = @p0", oNote)
+        RunSQL("INSERT INTO SY03900 (NOTEINDX, TXTFIELD) VALUES (@p0, @p1)", oNote, sText.Replace("\n", vbCr))
     End Sub
 
     ''' <summary>The value of the row under the template header (row 0; "*" marks, spaces and case aside; "A;B" either name), or "" when the sheet has no such column.</summary>
@@ -336,10 +404,15 @@ Public Class tgpPaste
         Return ""
     End Function
 
-    ''' <summary>A cell's text as its column takes it: "#…" a number, "@…" a date (blank: 0 and 1900-01-01).</summary>
+    ''' <summary>A cell's text as its column takes it: "#…" a number, "@…" a date, "$…" an account's index (blank: 0, 1900-01-01, 0).</summary>
     Private Shared Function Typed(ByVal sColumn As String, ByVal sValue As String) As Object
         If sColumn.StartsWith("#") Then Return If(sValue = "", 0D, CDec(sValue))
         If sColumn.StartsWith("@") Then Return If(sValue = "", New DateTime(1900, 1, 1), CDate(sValue))
+        If sColumn.StartsWith("$") Then
+            Dim oIndex As Object = If(sValue = "", 0, RunSQL("SELECT ACTINDX FROM GL00105 WHERE ACTNUMST = @p0", sValue))
+            If oIndex Is Nothing Then Throw New Exception("account '" & sValue & "' not found")
+            Return oIndex
+        End If
         Return sValue
     End Function
 

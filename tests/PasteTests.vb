@@ -108,9 +108,34 @@ Public Class PasteTests
                       Row("Batch Number", "JE-BAD", "Reference", "Unknown", "Transaction Date", "2025-01-31", "Account", "000-1100-00", "Debit", "10"),
                       Row("Account", "999-9999-99", "Credit", "10"))
         Dim lines = tgpPaste.JEntryPaste(TGPFunctions.Range2DataTable(rng)).Split(Chr(13))
-        Assert.StartsWith("Error Journal Entry Unbalanced", lines(0))
-        Assert.StartsWith("Error Journal Entry Unknown: account '999-9999-99'", lines(1))
+        Assert.StartsWith("Error Journal Entry (new, reference Unbalanced)", lines(0))
+        Assert.StartsWith("Error Journal Entry (new, reference Unknown): account '999-9999-99'", lines(1))
         Assert.Equal(0, CInt(Scalar(TitaniumGP.sConn, "SELECT COUNT(*) FROM GL10000 WHERE BACHNUMB = 'JE-BAD'")))
+    End Sub
+
+    <Fact>
+    Public Sub EachJournalEntryOfAPasteBalancesOnItsOwnLines()
+        Gates()
+        Dim nNext As Integer = CInt(Scalar(TitaniumGP.sConn, "SELECT NJRNLENT FROM GL40000"))
+        TemplateSheet(Globals.Ribbons.Ribbon1.sp_PTempl_JournalEntries, "Batch Number",
+                      Row("Batch Number", "JE-TWO", "Reference", "Off by a cent", "Transaction Date", "2025-02-28", "Account", "000-1100-00", "Debit", "129.60"),
+                      Row("Account", "000-4100-00", "Credit", "129.59"),
+                      Row("Batch Number", "JE-TWO", "Reference", "Balanced", "Transaction Date", "2025-02-28", "Account", "000-1100-00", "Debit", "2"),
+                      Row("Account", "000-4100-00", "Credit", "2"))
+        Dim cp = PasteThroughPane("Journal Entries")
+        Assert.Equal("Error Journal Entry (new, reference Off by a cent): debits 129.60 and credits 129.59 do not balance" & vbNewLine &
+                     "Journal Entry: " & nNext & vbNewLine, cp.txtResults.Text)
+        Assert.Equal("Balanced|4", Scalar(TitaniumGP.sConn, "SELECT RTRIM(h.REFRENCE) + '|' + CAST(CAST(SUM(l.DEBITAMT + l.CRDTAMNT) AS int) AS varchar(9)) FROM GL10000 h JOIN GL10001 l ON l.JRNENTRY = h.JRNENTRY WHERE h.BACHNUMB = 'JE-TWO' GROUP BY h.REFRENCE"))
+    End Sub
+
+    <Fact>
+    Public Sub AnItemTransactionWithoutDateOrUnitTakesTodayAndTheItemsBaseUnit()
+        Gates()
+        TemplateSheet(Globals.Ribbons.Ribbon1.sp_PTempl_ItemTransactions, "Batch Number",
+                      Row("Batch Number", "IV-DFLT", "ItemNo", "128 SDRAM", "Transaction Quantity", "3", "Location Id", "NORTH"))
+        Dim cp = PasteThroughPane("Item Transactions")
+        Assert.StartsWith("Item Transaction: ", cp.txtResults.Text)
+        Assert.Equal(Today.ToString("yyyy-MM-dd") & "|Each", Scalar(TitaniumGP.sConn, "SELECT CONVERT(varchar(10), h.DOCDATE, 120) + '|' + RTRIM(l.UOFM) FROM IV10000 h JOIN IV10001 l ON l.IVDOCNBR = h.IVDOCNBR AND l.IVDOCTYP = h.IVDOCTYP WHERE h.BACHNUMB = 'IV-DFLT'"))
     End Sub
 
     <Fact>
