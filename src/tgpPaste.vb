@@ -74,7 +74,7 @@ Public Class tgpPaste
                 Next
                 sb.Append("Journal Entry: " & sJE & Chr(13))
             Catch ex As Exception
-                sb.Append("Error Journal Entry " & If(sJE = "", "(new, reference " & sRef & ")", sJE) & ": " & ex.Message & Chr(13))
+                sb.Append("Error Journal Entry " & DocName(dt, h, sJE, "reference", "Reference") & ": " & ex.Message & Chr(13))
             End Try
         Next
         Return sb.ToString
@@ -148,7 +148,7 @@ Public Class tgpPaste
                         "VCHNUMWK", sVoucher, "#DOCAMNT", nPurchases - nTrade + nFreight + nMisc + nTax)
                 sb.Append("Payables Transaction: " & sVoucher & Chr(13))
             Catch ex As Exception
-                sb.Append("Error Payables Transaction (new, vendor " & Col(dt, h, "Vendor Id") & ", document " & sDoc & "): " & ex.Message & Chr(13))
+                sb.Append("Error Payables Transaction " & sDoc & " " & DocName(dt, h, "", "vendor", "Vendor Id") & ": " & ex.Message & Chr(13))
             End Try
         Next
         Return sb.ToString
@@ -269,19 +269,16 @@ Public Class tgpPaste
                            End Function).ToList
     End Function
 
-    ''' <summary>The document's name in a result line: its number, or for a new one the party the row names (e.g. "vendor X") and the row.</summary>
+    ''' <summary>The document's name in a result line: its number, or for a new one the party the row names, if any (e.g. "vendor X"), and the row.</summary>
     Private Shared Function DocName(ByVal dt As DataTable, ByVal h As DataRow, ByVal sNumber As String, ByVal sParty As String, ByVal sPartyHeader As String) As String
-        Return If(sNumber <> "", sNumber, "new for " & sParty & " " & Col(dt, h, sPartyHeader) & " (row " & dt.Rows.IndexOf(h) & ")")
+        Return If(sNumber <> "", sNumber, "new" & If(sParty <> "", " for " & sParty & " " & Col(dt, h, sPartyHeader), "") & " (row " & dt.Rows.IndexOf(h) & ")")
     End Function
 
     ''' <summary>The "#COLUMN", index pairs of the accounts the row gives under sMap's "Header=COLUMN" pairs; throws when an account is not in GP.</summary>
     Private Shared Function AccountIndexes(ByVal dt As DataTable, ByVal r As DataRow, ByVal sMap As String) As Object()
         Dim a As New List(Of Object)
         For Each p() As String In sMap.Split("|"c).Select(Function(s) s.Split("="c))
-            If Col(dt, r, p(0)) = "" Then Continue For
-            Dim oIndex As Object = RunSQL("SELECT ACTINDX FROM GL00105 WHERE ACTNUMST = @p0", Col(dt, r, p(0)))
-            If oIndex Is Nothing Then Throw New Exception(p(0).Split(";"c)(0) & " '" & Col(dt, r, p(0)) & "' not found")
-            a.AddRange({"#" & p(1), oIndex})
+            If Col(dt, r, p(0)) <> "" Then a.AddRange({"#" & p(1), Typed("$", Col(dt, r, p(0)))})
         Next
         Return a.ToArray
     End Function
@@ -483,7 +480,7 @@ Public Class tgpPaste
                 Next
                 sb.Append(If(bTransfer, "Item Transfer: ", "Item Transaction: ") & sDoc & Chr(13))
             Catch ex As Exception
-                sb.Append("Error " & If(bTransfer, "Item Transfer ", "Item Transaction ") & If(sDoc = "", "(new, row " & dt.Rows.IndexOf(h) & ")", sDoc) & ": " & ex.Message & Chr(13))
+                sb.Append("Error " & If(bTransfer, "Item Transfer ", "Item Transaction ") & DocName(dt, h, sDoc, "", "") & ": " & ex.Message & Chr(13))
             End Try
         Next
         Return sb.ToString

@@ -113,8 +113,8 @@ Public Class PasteTests
                       Row("Batch Number", "JE-BAD", "Reference", "Unknown", "Transaction Date", "2025-01-31", "Account", "000-1100-00", "Debit", "10"),
                       Row("Account", "999-9999-99", "Credit", "10"))
         Dim lines = tgpPaste.JEntryPaste(TGPFunctions.Range2DataTable(rng)).Split(Chr(13))
-        Assert.StartsWith("Error Journal Entry (new, reference Unbalanced)", lines(0))
-        Assert.StartsWith("Error Journal Entry (new, reference Unknown): account '999-9999-99'", lines(1))
+        Assert.StartsWith("Error Journal Entry new for reference Unbalanced (row 1)", lines(0))
+        Assert.StartsWith("Error Journal Entry new for reference Unknown (row 3): account '999-9999-99'", lines(1))
         Assert.Equal(0, CInt(Scalar(TitaniumGP.sConn, "SELECT COUNT(*) FROM GL10000 WHERE BACHNUMB = 'JE-BAD'")))
     End Sub
 
@@ -128,7 +128,7 @@ Public Class PasteTests
                       Row("Batch Number", "JE-TWO", "Reference", "Balanced", "Transaction Date", "2025-02-28", "Account", "000-1100-00", "Debit", "2"),
                       Row("Account", "000-4100-00", "Credit", "2"))
         Dim cp = PasteThroughPane("Journal Entries")
-        Assert.Equal("Error Journal Entry (new, reference Off by a cent): debits 129.60 and credits 129.59 do not balance" & vbNewLine &
+        Assert.Equal("Error Journal Entry new for reference Off by a cent (row 1): debits 129.60 and credits 129.59 do not balance" & vbNewLine &
                      "Journal Entry: " & nNext & vbNewLine, cp.txtResults.Text)
         Assert.Equal("Balanced|4", Scalar(TitaniumGP.sConn, "SELECT RTRIM(h.REFRENCE) + '|' + CAST(CAST(SUM(l.DEBITAMT + l.CRDTAMNT) AS int) AS varchar(9)) FROM GL10000 h JOIN GL10001 l ON l.JRNENTRY = h.JRNENTRY WHERE h.BACHNUMB = 'JE-TWO' GROUP BY h.REFRENCE"))
     End Sub
