@@ -178,7 +178,7 @@ Public Class tgpPaste
                                                              ProcessStyles.UpdateHeader, ProcessStyles.VoidDoc, ProcessStyles.DeleteDoc)
                 For Each r As DataRow In doc
                     Check(dt, r, "Vendor ID=PM00200.VENDORID|Item Number;Item No=IV00101.ITEMNMBR|Site ID=IV40700.LOCNCODE")
-                    AccountIndexes(dt, r, POAccount)
+                    CheckAccounts(dt, r, POLine)
                 Next
                 Dim bExisted As Boolean = CInt(RunSQL("SELECT COUNT(*) FROM POP10100 WHERE PONUMBER = @p0", sPO)) > 0, bExists As Boolean = bExisted
                 If Not bExisted And aActions.Any(Function(a) a <> "" And a <> "Purchase" And a <> "UpdateLine") Then Throw New Exception("PO Number '" & sPO & "' not found")
@@ -234,7 +234,7 @@ Public Class tgpPaste
         "Back Out Trade Discount Tax Amount=#BackoutTradeDiscTax|Using Header Level Taxes=#USINGHEADERLEVELTAXES|Exchange Rate=#XCHGRATE|Expiration Date=@EXPNDATE|" &
         "Exchange Date=@EXCHDATE|Rate Calculation Method=#RATECALC|Time1=@TIME1|User ID=USER2ENT|PO Status=#POSTATUS:1|Control Blanket By=#CNTRLBLKTBY|Revision Number=#REVNUMBR"
 
-    ''' <summary>The POP10110 columns of the PO template's and the PO form's line names (the account aside).</summary>
+    ''' <summary>The POP10110 columns of the PO template's and the PO form's line names.</summary>
     Private Const POLine As String = "Item Number;Item No=ITEMNMBR|Item Description=ITEMDESC|Vendor Item Number;Vendor Item=VNDITNUM|Vendor Item Description=VNDITDSC|Site ID=LOCNCODE|" &
         "Unit Of Measure;UofM=UOFM|Quantity;Quantity Ordered=#QTYORDER|Unit Cost=#UNITCOST|Quantity Canceled=#QTYCANCE|Line Required Date=@REQDATE|Line Release By Date=@RELEASEBYDATE|" &
         "Line Promised Date;Line Promise Date=@PRMDATE|Line Promised Ship Date=@PRMSHPDTE|Non Inven=#NONINVEN|Free on Board=#FREEONBOARD|Requested By=REQSTDBY|" &
@@ -243,10 +243,7 @@ Public Class tgpPaste
         "Planned Supplier=#PLNNDSPPLID|Back Out Trade Discount Amount=#BackoutTradeDiscTax|PO Line Status=#POLNESTA:1|Line Customer Number=CUSTNMBR|Name=CMPNYNAM|Line Contact=CONTACT|" &
         "Line Address Line 1=ADDRESS1|Line Address Line 2=ADDRESS2|Line Address Line 3=ADDRESS3|Line City=CITY|Line State=STATE|Line Zip Code/Postal Code=ZIPCODE|" &
         "Line Country Code=CCode|Line Country=COUNTRY|Line Phone 1=PHONE1|Line Phone 2=PHONE2|Line Phone 3=PHONE3|Line Fax=FAX|Line Print Phone Number=#Print_Phone_NumberGB|" &
-        "Project Number=ProjNum|Cost Category Id=CostCatID"
-
-    ''' <summary>The PO line's account, by the template's name or the PO form's.</summary>
-    Private Const POAccount As String = "Inventory Account;Purch/Inv. Account=INVINDX"
+        "Project Number=ProjNum|Cost Category Id=CostCatID|Inventory Account;Purch/Inv. Account=$INVINDX"
 
     ''' <summary>
     ''' Saves the row's line of the PO: the line at ORD nOrd, or a new line when nOrd is Nothing (at the row's ORD or
@@ -254,8 +251,7 @@ Public Class tgpPaste
     ''' </summary>
     Private Shared Sub SavePOLine(ByVal dt As DataTable, ByVal r As DataRow, ByVal sPO As String, ByVal nOrd As Object)
         If nOrd Is Nothing Then nOrd = If(Col(dt, r, "ORD") <> "", CInt(Col(dt, r, "ORD")), CInt(RunSQL("SELECT ISNULL(MAX(ORD), 0) + 16384 FROM POP10110 WHERE PONUMBER = @p0", sPO)))
-        SaveRow(dt, r, "POP10110", 2, POLine, New Object() {"PONUMBER", sPO, "#ORD", nOrd, "#LineNumber", If(Col(dt, r, "Line Number") <> "", CInt(Col(dt, r, "Line Number")), CInt(nOrd) \ 16384)}.
-                Concat(AccountIndexes(dt, r, POAccount)).ToArray)
+        SaveRow(dt, r, "POP10110", 2, POLine, New Object() {"PONUMBER", sPO, "#ORD", nOrd, "#LineNumber", If(Col(dt, r, "Line Number") <> "", CInt(Col(dt, r, "Line Number")), CInt(nOrd) \ 16384)})
         RunSQL("UPDATE POP10110 SET EXTDCOST = QTYORDER * UNITCOST WHERE PONUMBER = @p0 AND ORD = @p1", sPO, nOrd)
     End Sub
 
@@ -274,14 +270,12 @@ Public Class tgpPaste
         Return If(sNumber <> "", sNumber, "new" & If(sParty <> "", " for " & sParty & " " & Col(dt, h, sPartyHeader), "") & " (row " & dt.Rows.IndexOf(h) & ")")
     End Function
 
-    ''' <summary>The "#COLUMN", index pairs of the accounts the row gives under sMap's "Header=COLUMN" pairs; throws when an account is not in GP.</summary>
-    Private Shared Function AccountIndexes(ByVal dt As DataTable, ByVal r As DataRow, ByVal sMap As String) As Object()
-        Dim a As New List(Of Object)
-        For Each p() As String In sMap.Split("|"c).Select(Function(s) s.Split("="c))
-            If Col(dt, r, p(0)) <> "" Then a.AddRange({"#" & p(1), Typed("$", Col(dt, r, p(0)))})
+    ''' <summary>Throws when an account the row gives under a "$" column of sMap is not in GP, so that a document can be checked before anything of it is written.</summary>
+    Private Shared Sub CheckAccounts(ByVal dt As DataTable, ByVal r As DataRow, ByVal sMap As String)
+        For Each p() As String In sMap.Split("|"c).Select(Function(s) s.Split("="c)).Where(Function(a) a(1).StartsWith("$"))
+            Typed(p(1), Col(dt, r, p(0)))
         Next
-        Return a.ToArray
-    End Function
+    End Sub
 
     ''' <summary>The PO type as a number (1 to 4), from the number the template takes or the name the PO form shows.</summary>
     Private Shared Function POType(ByVal sType As String) As Decimal
@@ -352,7 +346,7 @@ Public Class tgpPaste
                                                              ProcessStyles.VoidDoc, ProcessStyles.DeleteDoc, ProcessStyles.Purchase)
                 For Each r As DataRow In doc
                     Check(dt, r, "Customer No=RM00101.CUSTNMBR|Item Number;ItemNo=IV00101.ITEMNMBR|Line Site ID=IV40700.LOCNCODE|Vendor ID=PM00200.VENDORID")
-                    AccountIndexes(dt, r, SOPAccounts)
+                    CheckAccounts(dt, r, SOPLine)
                 Next
                 Dim nType As Integer = CInt(Typed("#", If(Col(dt, h, "Type") = "", "2", Col(dt, h, "Type"))))
                 Dim bExisted As Boolean = CInt(RunSQL("SELECT COUNT(*) FROM SOP10100 WHERE SOPTYPE = @p0 AND SOPNUMBE = @p1", nType, sDoc)) > 0
@@ -383,7 +377,7 @@ Public Class tgpPaste
                                 nSeq = If(Col(dt, r, "Line Item Sequence Number") <> "", CInt(Col(dt, r, "Line Item Sequence Number")),
                                           CInt(RunSQL("SELECT ISNULL(MAX(LNITMSEQ), 0) + 16384 FROM SOP10200 WHERE SOPTYPE = @p0 AND SOPNUMBE = @p1", nType, sDoc)))
                             End If
-                            SaveRow(dt, r, "SOP10200", 3, SOPLine, New Object() {"#SOPTYPE", nType, "SOPNUMBE", sDoc, "#LNITMSEQ", nSeq}.Concat(AccountIndexes(dt, r, SOPAccounts)).ToArray)
+                            SaveRow(dt, r, "SOP10200", 3, SOPLine, "#SOPTYPE", nType, "SOPNUMBE", sDoc, "#LNITMSEQ", nSeq)
                             RunSQL("UPDATE SOP10200 SET XTNDPRCE = QUANTITY * UNITPRCE WHERE SOPTYPE = @p0 AND SOPNUMBE = @p1 AND LNITMSEQ = @p2", nType, sDoc, nSeq)
                     End Select
                 Next
@@ -418,7 +412,7 @@ Public Class tgpPaste
         "Miscellaneous Taxable Option=#MISCTXBL|Shipping Method=SHIPMTHD|Trade Discount Amount;Trade Discount=#TRDISAMT|Price Level=PRCLEVEL|Territory;Sales Territory=SALSTERR|" &
         "SalesPerson;Salesperson Id=SLPRSNID|ReqShipDate=@ReqShipDate|Quote Expiration Date=@QUOEXPDA|Header Comment Id=COMMNTID"
 
-    ''' <summary>The SOP10200 columns of the sales templates' line names (the sequence number and accounts aside).</summary>
+    ''' <summary>The SOP10200 columns of the sales templates' line names (the sequence number aside).</summary>
     Private Const SOPLine As String = "Item Number;ItemNo=ITEMNMBR|Item Description;Description=ITEMDESC|Unit Of Measure;UofM=UOFM|Line Site ID=LOCNCODE|Quantity=#QUANTITY|" &
         "Unit Price=#UNITPRCE|Unit Cost=#UNITCOST|Price Level=PRCLEVEL|Quantity On Hand=#QTYONHND|Quantity Returned=#QTYRTRND|Quantity In Use=#QTYINUSE|" &
         "Quantity In Service=#QTYINSVC|Quantity Damaged=#QTYDMGED|Quantity To Back Order=#QTYTBAOR|Quantity Canceled=#QTYCANCE|Quantity Fulfilled=#QTYFULFI|" &
@@ -427,11 +421,9 @@ Public Class tgpPaste
         "Line Tax Amount;Tax Amount=#TAXAMNT|Iv Item Taxable=#IVITMTXB|Item Tax Schedule Id=ITMTSHID|Primary Ship To Address=PRSTADCD|Ship To Name=ShipToName|" &
         "Contact Person=CNTCPRSN|Customer Address 1=ADDRESS1|Customer Address 2=ADDRESS2|Customer Address 3c=ADDRESS3|City Per Ship To Line Item=CITY|" &
         "State Per Ship To Line Item=STATE|Zip Code Per Ship To Line Item=ZIPCODE|Country Per Ship To Line Item=COUNTRY|Phone 1 Per Ship To Line Item=PHONE1|" &
-        "Phone 2 Per Ship To Line Item=PHONE2|Phone 3 Per Ship To Line Item=PHONE3|Fax Per Ship To Line Item=FAXNUMBR|Print Phone Number=#Print_Phone_NumberGB"
-
-    ''' <summary>The sales line's accounts.</summary>
-    Private Const SOPAccounts As String = "Inventory Account=INVINDX|Cost Of Goods Sold Account=CSLSINDX|Sales Account=SLSINDX|Markdowns Account=MKDNINDX|Returns Account=RTNSINDX|" &
-        "In Use Account=INUSINDX|In Service Account=INSRINDX|Damaged Account=DMGDINDX"
+        "Phone 2 Per Ship To Line Item=PHONE2|Phone 3 Per Ship To Line Item=PHONE3|Fax Per Ship To Line Item=FAXNUMBR|Print Phone Number=#Print_Phone_NumberGB|" &
+        "Inventory Account=$INVINDX|Cost Of Goods Sold Account=$CSLSINDX|Sales Account=$SLSINDX|Markdowns Account=$MKDNINDX|Returns Account=$RTNSINDX|" &
+        "In Use Account=$INUSINDX|In Service Account=$INSRINDX|Damaged Account=$DMGDINDX"
 
     ''' <summary>
     ''' The lines of the sales document that a "Purchase" row buys (the line it names by sequence number or item, or
