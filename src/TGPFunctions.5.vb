@@ -759,7 +759,7 @@ Partial Public Class TGPFunctions
             ' keeps the column of the PO number in step with PONumCtr.
             For Each thisName In activeSheet.Names
                 If (thisName.Name.Contains("frmTGP_PurchaseOrderWork_PONumber")) Then
-                    PONum = activeSheet.Range(thisName.Value).Value.trim()
+                    PONum = If(activeSheet.Range(thisName.Value).Value, "").ToString.Trim()
                     PONumCtr = xCtr
                 End If
 

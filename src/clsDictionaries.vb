@@ -42,7 +42,9 @@ Partial Public Class clsDictionaries
         For Each s As String In {"PONumber|RTRIM(PONUMBER)|STR", "POType|CASE POTYPE WHEN 1 THEN 'Standard' WHEN 2 THEN 'Drop-Ship' WHEN 3 THEN 'Blanket' ELSE 'Drop-Ship Blanket' END|INT",
                                  "DocumentDate|DOCDATE|DATE", "BuyerID|RTRIM(BUYERID)|STR", "Hold|HOLD|INT", "RequiredDate|REQDATE|DATE", "PromisedDate|PRMDATE|DATE",
                                  "PromisedShipDate|PRMSHPDTE|DATE", "VendorID|RTRIM(VENDORID)|STR", "CurrencyID|RTRIM(CURNCYID)|STR", "RevisionNumber|REVNUMBR|INT",
-                                 "POStatus|POSTATUS|INT", "UserToEnter|RTRIM(USER2ENT)|STR", "CommentID|RTRIM(COMMNTID)|STR", "FreightAmount|FRTAMNT|CUR", "TaxAmount|TAXAMNT|CUR"}
+                                 "POStatus|POSTATUS|INT", "UserToEnter|RTRIM(USER2ENT)|STR", "CommentID|RTRIM(COMMNTID)|STR", "FreightAmount|FRTAMNT|CUR", "TaxAmount|TAXAMNT|CUR",
+                                 "AllowSOCommitments|ALLOWSOCMTS|INT", "Address1|RTRIM(PURCHADDRESS1)|STR", "Address2|RTRIM(PURCHADDRESS2)|STR", "City|RTRIM(PURCHCITY)|STR",
+                                 "TradeDiscountAmount|TRDISAMT|CUR", "MiscChargesAmount|MSCCHAMT|CUR"}
             AddRsc(dPurchaseOrderWork, "frmTGP_PurchaseOrderWork_", s)
         Next
         For Each s As String In {"LineNumber|LineNumber|INT", "VendorItemNumber|RTRIM(VNDITNUM)|STR", "VendorItemDescription|RTRIM(VNDITDSC)|STR", "UOfM|RTRIM(UOFM)|STR",

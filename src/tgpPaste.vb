@@ -156,10 +156,12 @@ Public Class tgpPaste
 
     ''' <summary>
     ''' A purchase order per document, each row by its Action: none or "Purchase" saves a new PO under the sheet's number
-    ''' or the next; "UpdateLine" changes (or adds) the line the row names by ORD, Line Number or item ("UpdateLine" on a
-    ''' number not in GP yet, as the PO form sends, saves it as new); "DeleteLine" removes that line, "RemoveSOPLink" its
-    ''' links to sales lines (all, or the one the SOP columns name); "UpdateHeader" changes only the header; "VoidDoc"
-    ''' marks the PO cancelled and "DeleteDoc" removes it with its lines; "Ignore" skips the row. A row that saves a line
+    ''' or the next; "UpdateLine" changes (or adds) the line the row names by ORD, Line Number or, on a sheet with no Line
+    ''' Number column (the templates), item ("UpdateLine" on a number not in GP yet, as the PO form sends, saves it as new);
+    ''' "DeleteLine" removes that line, "RemoveSOPLink" its links to sales lines (all, or the one the SOP columns name);
+    ''' "UpdateHeader" changes only the header; "VoidDoc" marks the PO cancelled and "DeleteDoc" removes it with its lines
+    ''' (a deletion takes its sales links with it); "Ignore" skips the row, though the document's number and vendor are
+    ''' still those of its first row. A row that saves a line
     ''' or the header writes the columns it gives. Every action, vendor, item, site and account must be valid, and the
     ''' PO must exist for an action on one, before anything of it is written; the subtotal is the sum of its lines after.
     ''' The columns go by the template's names or the PO form's.
@@ -167,9 +169,9 @@ Public Class tgpPaste
     Public Shared Function POEntryPaste(ByVal dt As DataTable) As String
         Dim sb As New System.Text.StringBuilder
         For Each doc As List(Of DataRow) In Documents(dt, "PO Number", "Vendor ID")
+            Dim h As DataRow = doc(0)
             doc = doc.Where(Function(r) Not Col(dt, r, "Action").Equals(ProcessStyles.Ignore.ToString, StringComparison.OrdinalIgnoreCase)).ToList
             If doc.Count = 0 Then Continue For
-            Dim h As DataRow = doc(0)
             Dim sPO As String = Col(dt, h, "PO Number")
             If sPO = NewDocument Then sPO = ""
             Dim sName As String = DocName(dt, h, sPO, "vendor", "Vendor ID")
@@ -187,15 +189,15 @@ Public Class tgpPaste
                 If sPO = "" Then sPO = NextNumber("POP40100", "PONUMBER")
                 For i As Integer = 0 To doc.Count - 1
                     Dim r As DataRow = doc(i)
-                    Dim nOrd As Object = If(bExisted, RunSQL("SELECT ORD FROM POP10110 WHERE PONUMBER = @p0 AND (ORD = @p1 OR @p1 = 0 AND (LineNumber = @p2 OR @p2 = 0 AND ITEMNMBR = @p3))",
-                                                             sPO, Typed("#", Col(dt, r, "ORD")), Typed("#", Col(dt, r, "Line Number")), Col(dt, r, "Item Number;Item No")), Nothing)
+                    Dim nOrd As Object = If(bExisted, RunSQL("SELECT ORD FROM POP10110 WHERE PONUMBER = @p0 AND (ORD = @p1 OR @p1 = 0 AND (LineNumber = @p2 OR @p2 = 0 AND @p4 = '' AND ITEMNMBR = @p3))",
+                                                             sPO, Typed("#", Col(dt, r, "ORD")), Typed("#", Col(dt, r, "Line Number")), Col(dt, r, "Item Number;Item No"), Col(dt, dt.Rows(0), "Line Number")), Nothing)
                     Select Case aActions(i)
                         Case "DeleteDoc"
-                            RunSQL("DELETE FROM POP10110 WHERE PONUMBER = @p0 DELETE FROM POP10100 WHERE PONUMBER = @p0", sPO)
+                            RunSQL("DELETE FROM POP10110 WHERE PONUMBER = @p0 DELETE FROM POP10100 WHERE PONUMBER = @p0 DELETE FROM SOP60100 WHERE PONUMBER = @p0", sPO)
                         Case "VoidDoc"
                             RunSQL("UPDATE POP10100 SET POSTATUS = 6 WHERE PONUMBER = @p0", sPO)
                         Case "DeleteLine"
-                            RunSQL("DELETE FROM POP10110 WHERE PONUMBER = @p0 AND ORD = @p1", sPO, If(nOrd, 0))
+                            RunSQL("DELETE FROM POP10110 WHERE PONUMBER = @p0 AND ORD = @p1 DELETE FROM SOP60100 WHERE PONUMBER = @p0 AND ORD = @p1", sPO, If(nOrd, 0))
                         Case "RemoveSOPLink"
                             RunSQL("DELETE FROM SOP60100 WHERE PONUMBER = @p0 AND ORD = @p1 AND (@p2 = 1 OR @p3 = '' OR SOPNUMBE = @p3 AND SOPTYPE = @p4 AND (@p5 = 0 OR LNITMSEQ = @p5) AND CMPNTSEQ = @p6)",
                                    sPO, If(nOrd, 0), Typed("#", Col(dt, r, "Remove All Links")), Col(dt, r, "Sop Number"), Typed("#", Col(dt, r, "Sop Type")),
@@ -327,8 +329,9 @@ Public Class tgpPaste
     ''' <summary>
     ''' A sales transaction per document, each row by its Action: none saves a new document under the sheet's number or
     ''' the next of its type ("New" asks for the next) with its lines; on a document in GP, "AddLine" adds the row's line,
-    ''' "UpdateLine" changes (or adds) the line it names by sequence number or item, "DeleteLine" removes it,
-    ''' "UpdateHeader" changes only the header, "VoidDoc" marks it voided, "DeleteDoc" removes it with its lines, and
+    ''' "UpdateLine" changes (or adds) the line it names by sequence number or item, "DeleteLine" removes it, "UpdateHeader"
+    ''' changes only the header, "VoidDoc" marks it voided, "DeleteDoc" removes it with its lines (a deletion takes its
+    ''' purchase links with it), and
     ''' "Purchase" buys the line it names (or all lines) on a new purchase order per vendor (the row's Vendor ID, else the
     ''' item's primary vendor at the line's site), linked to the sales lines. A row that saves a line or the header writes
     ''' the columns it gives. Every action, customer, item, site, vendor and account must be valid, and the document must
@@ -364,11 +367,11 @@ Public Class tgpPaste
                                                              nType, sDoc, Typed("#", Col(dt, r, "Line Item Sequence Number")), Col(dt, r, "Item Number;ItemNo")), Nothing)
                     Select Case aActions(i)
                         Case "DeleteDoc"
-                            RunSQL("DELETE FROM SOP10200 WHERE SOPTYPE = @p0 AND SOPNUMBE = @p1 DELETE FROM SOP10100 WHERE SOPTYPE = @p0 AND SOPNUMBE = @p1", nType, sDoc)
+                            RunSQL("DELETE FROM SOP10200 WHERE SOPTYPE = @p0 AND SOPNUMBE = @p1 DELETE FROM SOP10100 WHERE SOPTYPE = @p0 AND SOPNUMBE = @p1 DELETE FROM SOP60100 WHERE SOPTYPE = @p0 AND SOPNUMBE = @p1", nType, sDoc)
                         Case "VoidDoc"
                             RunSQL("UPDATE SOP10100 SET VOIDSTTS = 1 WHERE SOPTYPE = @p0 AND SOPNUMBE = @p1", nType, sDoc)
                         Case "DeleteLine"
-                            RunSQL("DELETE FROM SOP10200 WHERE SOPTYPE = @p0 AND SOPNUMBE = @p1 AND LNITMSEQ = @p2", nType, sDoc, If(nSeq, 0))
+                            RunSQL("DELETE FROM SOP10200 WHERE SOPTYPE = @p0 AND SOPNUMBE = @p1 AND LNITMSEQ = @p2 DELETE FROM SOP60100 WHERE SOPTYPE = @p0 AND SOPNUMBE = @p1 AND LNITMSEQ = @p2", nType, sDoc, If(nSeq, 0))
                         Case "Purchase"
                         Case Else
                             SaveRow(dt, r, "SOP10100", 2, SOPHeader, "#SOPTYPE", nType, "SOPNUMBE", sDoc)
@@ -448,8 +451,8 @@ Public Class tgpPaste
     End Function
 
     ''' <summary>
-    ''' An inventory transaction (adjustment) or transfer per document: every item and site must exist, then the
-    ''' header and its lines are saved under the sheet's document number or the next one. A blank document date is
+    ''' An inventory transaction (adjustment) or transfer per document: every item, site and account must exist and the
+    ''' document number must not be in GP yet, then the header and its lines are saved under it or the next number. A blank document date is
     ''' today, a blank unit of measure the item's base unit of measure (its U of M schedule's).
     ''' </summary>
     Private Shared Function InvDocPaste(ByVal dt As DataTable, ByVal bTransfer As Boolean) As String
@@ -460,15 +463,15 @@ Public Class tgpPaste
             Try
                 For Each r As DataRow In doc
                     Check(dt, r, "ItemNo=IV00101.ITEMNMBR|Location Id=IV40700.LOCNCODE|From Location=IV40700.LOCNCODE|To Location=IV40700.LOCNCODE")
+                    CheckAccounts(dt, r, InvLine)
                 Next
+                If CInt(RunSQL("SELECT COUNT(*) FROM IV10000 WHERE IVDOCNBR = @p0", sDoc)) > 0 Then Throw New Exception("Document Number '" & sDoc & "' already exists")
                 If sDoc = "" Then sDoc = NextNumber("IV40100", If(bTransfer, "NXTIVXFR", "NXTIVNUM"))
                 Dim nType As Integer = If(bTransfer, 3, If(Col(dt, h, "Document Type") = "", 1, CInt(Col(dt, h, "Document Type"))))
                 SaveRow(dt, h, "IV10000", 2, "Batch Number=BACHNUMB|Document Date=@DOCDATE:" & Today.ToString("yyyy-MM-dd") & "|Note Text=~NOTEINDX", "IVDOCNBR", sDoc, "#IVDOCTYP", nType)
                 For i As Integer = 0 To doc.Count - 1
                     Dim oBase As Object = RunSQL("SELECT BASEUOFM FROM IV40201 u JOIN IV00101 i ON i.UOMSCHDL = u.UOMSCHDL WHERE i.ITEMNMBR = @p0", Col(dt, doc(i), "ItemNo"))
-                    SaveRow(dt, doc(i), "IV10001", 3, "ItemNo=ITEMNMBR|Unit Of Measure=UOFM:" & If(oBase, "").ToString.Trim & "|Transaction Quantity;Quantity=#TRXQTY|Unit Cost=#UNITCOST|Location Id;From Location=TRXLOCTN|To Location=TRNSTLOC|" &
-                            "From Quantity Type=#TRFQTYTY:1|To Quantity Type=#TRTQTYTY:1|Inventory Account Number;Inventory Account=$IVIVINDX|Inventory Offset Account;Inventory Account For Offset=$IVIVOFIX",
-                            "IVDOCNBR", sDoc, "#IVDOCTYP", nType, "#LNSEQNBR", (i + 1) * 16384)
+                    SaveRow(dt, doc(i), "IV10001", 3, "ItemNo=ITEMNMBR|Unit Of Measure=UOFM:" & If(oBase, "").ToString.Trim & "|" & InvLine, "IVDOCNBR", sDoc, "#IVDOCTYP", nType, "#LNSEQNBR", (i + 1) * 16384)
                 Next
                 sb.Append(If(bTransfer, "Item Transfer: ", "Item Transaction: ") & sDoc & Chr(13))
             Catch ex As Exception
@@ -477,6 +480,10 @@ Public Class tgpPaste
         Next
         Return sb.ToString
     End Function
+
+    ''' <summary>The IV10001 columns of the inventory templates' line names (the item and unit of measure aside).</summary>
+    Private Const InvLine As String = "Transaction Quantity;Quantity=#TRXQTY|Unit Cost=#UNITCOST|Location Id;From Location=TRXLOCTN|To Location=TRNSTLOC|" &
+        "From Quantity Type=#TRFQTYTY:1|To Quantity Type=#TRTQTYTY:1|Inventory Account Number;Inventory Account=$IVIVINDX|Inventory Offset Account;Inventory Account For Offset=$IVIVOFIX"
 
     ''' <summary>
     ''' A master record per row: sMap's "Header=COLUMN" pairs (as SaveRow takes them), the first nKeys its key;
@@ -563,10 +570,10 @@ Public Class tgpPaste
         Return ""
     End Function
 
-    ''' <summary>A cell's text as its column takes it: "#…" a number, "@…" a date, "$…" an account's index (blank: 0, 1900-01-01, 0).</summary>
+    ''' <summary>A cell's text as its column takes it: "#…" a number, "@…" a date (a time alone on 1900-01-01), "$…" an account's index (blank: 0, 1900-01-01, 0).</summary>
     Private Shared Function Typed(ByVal sColumn As String, ByVal sValue As String) As Object
         If sColumn.StartsWith("#") Then Return If(sValue = "", 0D, CDec(sValue))
-        If sColumn.StartsWith("@") Then Return If(sValue = "", New DateTime(1900, 1, 1), CDate(sValue))
+        If sColumn.StartsWith("@") Then Return If(sValue = "", New DateTime(1900, 1, 1), If(CDate(sValue).Year = 1, New DateTime(1900, 1, 1) + CDate(sValue).TimeOfDay, CDate(sValue)))
         If sColumn.StartsWith("$") Then
             Dim oIndex As Object = If(sValue = "", 0, RunSQL("SELECT ACTINDX FROM GL00105 WHERE ACTNUMST = @p0", sValue))
             If oIndex Is Nothing Then Throw New Exception("account '" & sValue & "' not found")

@@ -89,7 +89,10 @@ Public Class FormsTests
     <Fact>
     Public Sub PurchaseOrderFormUploadsItsLinesAndAnEditedQuantity()
         Dim ws = BuildForm(Globals.Ribbons.Ribbon1.btn_Form_POEntry)
+        ' Cleared, the PO number is blank: a new PO.
+        Answering(DialogResult.OK, Sub() Pane().btnClear.PerformClick())
         ws.Range("H5").Value = "AARONFIT0001" : ws.Range("D8").Value = "JOE"
+        ws.Range("D9").Value = 1 : ws.Range("H7").Value = "12 Main St" : ws.Range("H8").Value = "Suite 4" : ws.Range("H9").Value = "Chicago" : ws.Range("I33").Value = 5 : ws.Range("I35").Value = 2
         ws.Range("O16").Value = "128 SDRAM" : ws.Range("F16").Value = "Each" : ws.Range("G16").Value = 12 : ws.Range("H16").Value = 2.5
         ws.Range("O17").Value = "ACCS-CRD-12WH" : ws.Range("F17").Value = "Each" : ws.Range("G17").Value = 4 : ws.Range("H17").Value = 31.75
         Dim seen = Upload()
@@ -101,7 +104,8 @@ Public Class FormsTests
         Assert.Equal("128 SDRAM|Each|12|2.5;ACCS-CRD-12WH|Each|4|31.75", POLines(sPO))
         Assert.Equal(157D, CDec(Scalar(TitaniumGP.sConn, "SELECT SUBTOTAL FROM POP10100 WHERE PONUMBER = '" & sPO & "'")))
 
-        ' Loaded back through the pane's list, a quantity changed and uploaded again.
+        ' Cleared and loaded back through the pane's list, a quantity changed and uploaded again.
+        Answering(DialogResult.OK, Sub() Pane().btnClear.PerformClick())
         Pane().TxtFilter1.Text = "AARONFIT0001"
         Pane().btn_Refresh.PerformClick()
         Dim grid = Pane().DgvLookupRecords
@@ -109,10 +113,14 @@ Public Class FormsTests
         grid.Rows.Cast(Of DataGridViewRow).First(Function(r) r.Cells(0).Value.ToString.Trim = sPO).Selected = True
         Assert.Equal("ACCS-CRD-12WH", ws.Range("O17").Value)
         Assert.Equal(4D, CDec(ws.Range("G17").Value))
+        Assert.Equal({"12 Main St", "Suite 4", "Chicago"}, {"H7", "H8", "H9"}.Select(Function(c) CStr(ws.Range(c).Value)).ToArray)
+        Assert.Equal({1D, 5D, 2D}, {"D9", "I33", "I35"}.Select(Function(c) CDec(ws.Range(c).Value)).ToArray)
+        ' A line added on the loaded form is a new line, though its item is on the PO already.
         ws.Range("G17").Value = 5
+        ws.Range("O18").Value = "128 SDRAM" : ws.Range("F18").Value = "Each" : ws.Range("G18").Value = 6 : ws.Range("H18").Value = 2.75
         Upload()
-        Assert.Equal("128 SDRAM|Each|12|2.5;ACCS-CRD-12WH|Each|5|31.75", POLines(sPO))
-        Assert.Equal(188.75D, CDec(Scalar(TitaniumGP.sConn, "SELECT SUBTOTAL FROM POP10100 WHERE PONUMBER = '" & sPO & "'")))
+        Assert.Equal("128 SDRAM|Each|12|2.5;ACCS-CRD-12WH|Each|5|31.75;128 SDRAM|Each|6|2.75", POLines(sPO))
+        Assert.Equal(205.25D, CDec(Scalar(TitaniumGP.sConn, "SELECT SUBTOTAL FROM POP10100 WHERE PONUMBER = '" & sPO & "'")))
     End Sub
 
     <Fact>

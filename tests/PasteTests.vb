@@ -134,25 +134,39 @@ Public Class PasteTests
     End Sub
 
     <Fact>
-    Public Sub AnItemTransactionWithoutDateOrUnitTakesTodayAndTheItemsBaseUnit()
+    Public Sub AnItemTransactionTakesTodayAndTheBaseUnitAndOneAlreadyInGPOrWithAnUnknownAccountIsRefused()
         Gates()
         TemplateSheet(Globals.Ribbons.Ribbon1.sp_PTempl_ItemTransactions, "Batch Number",
                       Row("Batch Number", "IV-DFLT", "ItemNo", "128 SDRAM", "Transaction Quantity", "3", "Location Id", "NORTH"))
         Dim cp = PasteThroughPane("Item Transactions")
         Assert.StartsWith("Item Transaction: ", cp.txtResults.Text)
         Assert.Equal(Today.ToString("yyyy-MM-dd") & "|Each", Scalar(TitaniumGP.sConn, "SELECT CONVERT(varchar(10), h.DOCDATE, 120) + '|' + RTRIM(l.UOFM) FROM IV10000 h JOIN IV10001 l ON l.IVDOCNBR = h.IVDOCNBR AND l.IVDOCTYP = h.IVDOCTYP WHERE h.BACHNUMB = 'IV-DFLT'"))
+
+        ' A document number already in GP, or an unknown account on a later line, refuses the whole document.
+        Dim sDoc As String = cp.txtResults.Text.Replace("Item Transaction: ", "").Trim
+        Globals.Ribbons.Ribbon1.Chk_SP_Templates_AllFields.Checked = True
+        Dim rng = TemplateSheet(Globals.Ribbons.Ribbon1.sp_PTempl_ItemTransactions, "Batch Number",
+                      Row("Batch Number", "IV-AGAIN", "Document Number", sDoc, "ItemNo", "128 SDRAM", "Transaction Quantity", "9", "Location Id", "NORTH"),
+                      Row("Batch Number", "IV-ACCT", "Document Number", "IV-ACCT-1", "ItemNo", "128 SDRAM", "Transaction Quantity", "1", "Location Id", "NORTH"),
+                      Row("ItemNo", "128 SDRAM", "Transaction Quantity", "1", "Location Id", "NORTH", "Inventory Offset Account", "999-9999-99"))
+        Globals.Ribbons.Ribbon1.Chk_SP_Templates_AllFields.Checked = False
+        Dim lines = tgpPaste.InvTransactionEntryPaste(TGPFunctions.Range2DataTable(rng)).Split(Chr(13))
+        Assert.Equal({"Error Item Transaction " & sDoc & ": Document Number '" & sDoc & "' already exists", "Error Item Transaction IV-ACCT-1: account '999-9999-99' not found", ""}, lines)
+        Assert.Equal(0, CInt(Scalar(TitaniumGP.sConn, "SELECT COUNT(*) FROM IV10000 WHERE BACHNUMB IN ('IV-AGAIN', 'IV-ACCT')")) + CInt(Scalar(TitaniumGP.sConn, "SELECT COUNT(*) FROM IV10001 WHERE IVDOCNBR = 'IV-ACCT-1' OR TRXQTY = 9")))
     End Sub
 
     <Fact>
-    Public Sub ItemQuantitiesForAnUnknownSiteAreRefused()
+    Public Sub ItemQuantitiesTakeATimeTypedAsTextAndAnUnknownSiteIsRefused()
         Gates()
+        Globals.Ribbons.Ribbon1.Chk_SP_Templates_AllFields.Checked = True
         Dim rng = TemplateSheet(Globals.Ribbons.Ribbon1.sp_PTempl_ItemQuantities, "Item Number",
-                      Row("Item Number", "128 SDRAM", "Site ID", "NORTH"),
+                      Row("Item Number", "128 SDRAM", "Site ID", "NORTH", "Next Count Time", "10:30"),
                       Row("Item Number", "128 SDRAM", "Site ID", "NOWHERE"))
+        Globals.Ribbons.Ribbon1.Chk_SP_Templates_AllFields.Checked = False
         Dim lines = tgpPaste.ItemQuantitiesPaste(TGPFunctions.Range2DataTable(rng)).Split(Chr(13))
         Assert.Equal("Item Quantities: 128 SDRAM NORTH", lines(0))
         Assert.Equal("Error Item Quantities 128 SDRAM NOWHERE: Site ID 'NOWHERE' not found", lines(1))
-        Assert.Equal("NORTH", Scalar(TitaniumGP.sConn, "SELECT RTRIM(LOCNCODE) FROM IV00102 WHERE ITEMNMBR = '128 SDRAM'"))
+        Assert.Equal("NORTH|1900-01-01 10:30", Scalar(TitaniumGP.sConn, "SELECT RTRIM(LOCNCODE) + '|' + CONVERT(varchar(16), NXTCNTTM, 120) FROM IV00102 WHERE ITEMNMBR = '128 SDRAM'"))
     End Sub
 
     <Fact>
@@ -188,27 +202,6 @@ Public Class PasteTests
     End Sub
 
     <Fact>
-    Public Sub APurchaseOrderIsSavedWithItsNumberAndAnUpdateLineRowChangesItsLine()
-        Gates()
-        Dim rib As RibTitaniumGP = Globals.Ribbons.Ribbon1
-        Dim sNext As String = Scalar(TitaniumGP.sConn, "SELECT RTRIM(PONUMBER) FROM POP40100").ToString
-        Dim sResult = tgpPaste.POEntryPaste(TGPFunctions.Range2DataTable(TemplateSheet(rib.sp_PTempl_PurchaseOrders, "PO Type",
-                      Row("Vendor ID", "ACETRAVE0001", "Item Number", "128 SDRAM", "Site ID", "WAREHOUSE", "Quantity", "2", "Unit Cost", "20"),
-                      Row("Item Number", "ACCS-CRD-12WH", "Site ID", "NORTH", "Quantity", "5", "Unit Cost", "1.5"))))
-        Assert.Equal("Purchase Order: " & sNext & Chr(13), sResult)
-        Dim sPO As String = sResult.Substring(sResult.IndexOf(":") + 1, sResult.IndexOf(Chr(13)) - sResult.IndexOf(":") - 1).Trim
-        Assert.Equal(47.5D, CDec(Scalar(TitaniumGP.sConn, "SELECT SUBTOTAL FROM POP10100 WHERE PONUMBER = '" & sPO & "'")))
-
-        Dim dt = TGPFunctions.Range2DataTable(TemplateSheet(rib.sp_PTempl_PurchaseOrders, "PO Type",
-                      Row("PO Number", sPO, "Vendor ID", "ACETRAVE0001", "Item Number", "ACCS-CRD-12WH", "Quantity", "8", "Unit Cost", "1.5")))
-        dt.Columns.Add().DefaultValue = ""
-        dt.Rows(0)(dt.Columns.Count - 1) = "Action" : dt.Rows(1)(dt.Columns.Count - 1) = "UpdateLine"
-        Assert.Equal("Purchase Order: " & sPO & Chr(13), tgpPaste.POEntryPaste(dt))
-        Assert.Equal(12D, CDec(Scalar(TitaniumGP.sConn, "SELECT EXTDCOST FROM POP10110 WHERE PONUMBER = '" & sPO & "' AND ITEMNMBR = 'ACCS-CRD-12WH' AND QTYORDER = 8")))
-        Assert.Equal(2D, CDec(Scalar(TitaniumGP.sConn, "SELECT QTYORDER FROM POP10110 WHERE PONUMBER = '" & sPO & "' AND ITEMNMBR = '128 SDRAM'")))
-    End Sub
-
-    <Fact>
     Public Sub ASalesOrderForAnUnknownCustomerIsRefused()
         Gates()
         Dim nBefore As Integer = CInt(Scalar(TitaniumGP.sConn, "SELECT COUNT(*) FROM SOP10200"))
@@ -233,16 +226,22 @@ Public Class PasteTests
     Public Sub EachActionOfAPurchaseOrderRowIsCarriedOutAndAnUnknownOrderOrActionIsRefused()
         Gates()
         Dim rib As RibTitaniumGP = Globals.Ribbons.Ribbon1, p As String = "PA" & DateTime.Now.Ticks Mod 100000 & "-"
+        Dim sNext As String = Scalar(TitaniumGP.sConn, "SELECT RTRIM(PONUMBER) FROM POP40100").ToString
         TitaniumGP.TemplateUpdate = True
         TemplateSheet(rib.sp_PTempl_PurchaseOrders, "Action",
                       Row("Action", "Purchase", "PO Number", p & "1", "Vendor ID", "ACETRAVE0001", "Item Number", "128 SDRAM", "Quantity", "2", "Unit Cost", "20"),
                       Row("Item Number", "ACCS-CRD-12WH", "Quantity", "5", "Unit Cost", "1.5"),
+                      Row("Vendor ID", "AARONFIT0001", "Required Date", "2025-03-10", "Freight Amount", "15", "Item Number", "128 SDRAM", "Quantity", "1", "Unit Cost", "20"),
                       Row("PO Number", p & "2", "Vendor ID", "ACETRAVE0001", "Item Number", "128 SDRAM", "Quantity", "1", "Unit Cost", "20"),
                       Row("PO Number", p & "3", "Vendor ID", "ACETRAVE0001", "Item Number", "128 SDRAM", "Quantity", "1", "Unit Cost", "20"),
                       Row("Action", "Ignore", "PO Number", p & "4", "Vendor ID", "ACETRAVE0001", "Item Number", "128 SDRAM"))
-        Assert.Equal(String.Join(vbNewLine, "Purchase Order: " & p & "1", "Purchase Order: " & p & "2", "Purchase Order: " & p & "3", ""), PasteThroughPane("Purchase Orders").txtResults.Text)
+        Assert.Equal(String.Join(vbNewLine, "Purchase Order: " & p & "1", "Purchase Order: " & sNext, "Purchase Order: " & p & "2", "Purchase Order: " & p & "3", ""), PasteThroughPane("Purchase Orders").txtResults.Text)
+        Assert.Equal(47.5D, CDec(Scalar(TitaniumGP.sConn, "SELECT SUBTOTAL FROM POP10100 WHERE PONUMBER = '" & p & "1'")))
+        Assert.Equal("AARONFIT0001|2025-03-10|15|20", Scalar(TitaniumGP.sConn, "SELECT RTRIM(VENDORID) + '|' + CONVERT(varchar(10), REQDATE, 120) + '|' + CAST(CAST(FRTAMNT AS int) AS varchar(9)) + '|' + CAST(CAST(SUBTOTAL AS int) AS varchar(9)) FROM POP10100 WHERE PONUMBER = '" & sNext & "'"))
+        ' The ignored first row still gives the document its number and vendor.
         TemplateSheet(rib.sp_PTempl_PurchaseOrders, "Action",
-                      Row("Action", "UpdateHeader", "PO Number", p & "1", "Buyer ID", "ANN"),
+                      Row("Action", "Ignore", "PO Number", p & "1", "Vendor ID", "ACETRAVE0001"),
+                      Row("Action", "UpdateHeader", "Buyer ID", "ANN"),
                       Row("Action", "UpdateLine", "Item Number", "128 SDRAM", "Quantity", "3", "Unit Cost", "20"),
                       Row("Action", "DeleteLine", "Item Number", "ACCS-CRD-12WH"),
                       Row("Action", "VoidDoc", "PO Number", p & "2"),
@@ -280,41 +279,43 @@ Public Class PasteTests
                       Row("Action", "UpdateHeader", "Customer PO", "CPO-7"),
                       Row("Action", "Purchase", "Line Item Sequence Number", "16384", "Vendor ID", "ACETRAVE0001"),
                       Row("Action", "VoidDoc", "Type", "2", "Document No", s & "2"),
-                      Row("Action", "DeleteDoc", "Type", "2", "Document No", s & "3"),
-                      Row("Action", "UpdateHeader", "Type", "2", "Document No", s & "9", "Customer PO", "CPO-9"))
-        Assert.Equal(String.Join(vbNewLine, "Sales Transaction: " & s & "1", "Purchase Order: " & sPO, "Sales Transaction: " & s & "2", "Sales Transaction: " & s & "3",
-                                 "Error Sales Transaction " & s & "9: Document No '" & s & "9' not found", ""), PasteThroughPane("Sales Line Items").txtResults.Text)
+                      Row("Action", "Purchase", "Vendor ID", "ACETRAVE0001"),
+                      Row("Action", "Purchase", "Type", "2", "Document No", s & "3", "Vendor ID", "ACETRAVE0001"),
+                      Row("Action", "UpdateHeader", "Type", "2", "Document No", s & "9", "Customer PO", "CPO-9"),
+                      Row("Action", "DeleteDoc", "Type", "2", "Document No", s & "3"))
+        Dim lines = PasteThroughPane("Sales Line Items").txtResults.Text.Split({vbNewLine}, StringSplitOptions.None)
+        Dim sPO2 As String = lines(3).Replace("Purchase Order: ", ""), sPO3 As String = lines(5).Replace("Purchase Order: ", "")
+        Assert.Equal({"Sales Transaction: " & s & "1", "Purchase Order: " & sPO, "Sales Transaction: " & s & "2", "Purchase Order: " & sPO2, "Sales Transaction: " & s & "3", "Purchase Order: " & sPO3,
+                      "Error Sales Transaction " & s & "9: Document No '" & s & "9' not found", "Sales Transaction: " & s & "3", ""}, lines)
         Assert.Equal("CPO-7|50", Scalar(TitaniumGP.sConn, "SELECT RTRIM(CSTPONBR) + '|' + CAST(CAST(DOCAMNT AS int) AS varchar(9)) FROM SOP10100 WHERE SOPNUMBE = '" & s & "1' AND SUBTOTAL = 50"))
         Assert.Equal(2, CInt(Scalar(TitaniumGP.sConn, "SELECT COUNT(*) FROM SOP10200 WHERE SOPNUMBE = '" & s & "1' AND LNITMSEQ IN (16384, 49152) AND QUANTITY IN (3, 4)")))
         Assert.Equal(1, CInt(Scalar(TitaniumGP.sConn, "SELECT VOIDSTTS FROM SOP10100 WHERE SOPNUMBE = '" & s & "2'")))
         Assert.Equal(0, CInt(Scalar(TitaniumGP.sConn, "SELECT COUNT(*) FROM SOP10100 WHERE SOPNUMBE IN ('" & s & "3', '" & s & "9')")))
         Assert.Equal("ACETRAVE0001|18", Scalar(TitaniumGP.sConn, "SELECT RTRIM(VENDORID) + '|' + CAST(CAST(SUBTOTAL AS int) AS varchar(9)) FROM POP10100 WHERE PONUMBER = '" & sPO & "'"))
-        Dim sLinks As String = "SELECT COUNT(*) FROM SOP60100 WHERE SOPNUMBE = '" & s & "1' AND LNITMSEQ = 16384 AND PONUMBER = '" & sPO & "'"
-        Assert.Equal(1, CInt(Scalar(TitaniumGP.sConn, sLinks)))
+        Dim sLinks As String = "SELECT COUNT(*) FROM SOP60100 WHERE SOPNUMBE = '" & s & "1' AND LNITMSEQ = 16384 AND PONUMBER = '" & sPO & "' OR SOPNUMBE = '" & s & "2' AND PONUMBER = '" & sPO2 & "'"
+        Assert.Equal(2, CInt(Scalar(TitaniumGP.sConn, sLinks)))
+        ' The deleted sales document's link went with it.
+        Assert.Equal("1|0", Scalar(TitaniumGP.sConn, "SELECT CAST(COUNT(*) AS varchar(9)) + '|' + CAST((SELECT COUNT(*) FROM SOP60100 WHERE PONUMBER = '" & sPO3 & "') AS varchar(9)) FROM POP10100 WHERE PONUMBER = '" & sPO3 & "'"))
 
+        ' One link removed, the other with the PO it links.
         TitaniumGP.TemplateUpdate = True : rib.Chk_SP_Templates_AllFields.Checked = True
-        TemplateSheet(rib.sp_PTempl_PurchaseOrders, "Action", Row("Action", "RemoveSOPLink", "PO Number", sPO, "Item Number", "128 SDRAM", "Sop Number", s & "1", "Sop Type", "2"))
+        TemplateSheet(rib.sp_PTempl_PurchaseOrders, "Action", Row("Action", "RemoveSOPLink", "PO Number", sPO, "Line Number", "1", "Sop Number", s & "1", "Sop Type", "2"),
+                      Row("Action", "DeleteDoc", "PO Number", sPO2))
         TitaniumGP.TemplateUpdate = False : rib.Chk_SP_Templates_AllFields.Checked = False
-        Assert.Equal("Purchase Order: " & sPO & vbNewLine, PasteThroughPane("Purchase Line Items").txtResults.Text)
+        Assert.Equal("Purchase Order: " & sPO & vbNewLine & "Purchase Order: " & sPO2 & vbNewLine, PasteThroughPane("Purchase Line Items").txtResults.Text)
         Assert.Equal(0, CInt(Scalar(TitaniumGP.sConn, sLinks)))
     End Sub
 
     <Fact>
-    Public Sub FreightAndADateOnAPurchaseOrderAndASalesOrderAreSaved()
+    Public Sub FreightAndADateOnASalesOrderAreSaved()
         Gates()
         Dim rib As RibTitaniumGP = Globals.Ribbons.Ribbon1
-        Dim sPO As String = Scalar(TitaniumGP.sConn, "SELECT RTRIM(PONUMBER) FROM POP40100").ToString
         Dim sSO As String = Scalar(TitaniumGP.sConn, "SELECT RTRIM(SOPNUMBE) FROM SOP40200 WHERE SOPTYPE = 2").ToString
-        TemplateSheet(rib.sp_PTempl_PurchaseOrders, "PO Type",
-                      Row("Vendor ID", "ACETRAVE0001", "Required Date", "2025-03-10", "Freight Amount", "15", "Item Number", "128 SDRAM", "Quantity", "1", "Unit Cost", "20"))
-        Assert.Equal("Purchase Order: " & sPO & vbNewLine, PasteThroughPane("Purchase Orders").txtResults.Text)
         rib.Chk_SP_Templates_AllFields.Checked = True
         TemplateSheet(rib.sp_PTempl_SalesTransactions, "Type",
                       Row("Type", "2", "Customer No", "ADVANCED0001", "Freight Amount", "7.5", "ReqShipDate", "2025-03-12", "ItemNo", "128 SDRAM", "Quantity", "2", "Unit Price", "10"))
         rib.Chk_SP_Templates_AllFields.Checked = False
         Assert.Equal("Sales Transaction: " & sSO & vbNewLine, PasteThroughPane("Sales Transactions").txtResults.Text)
-        Assert.Equal(15D, CDec(Scalar(TitaniumGP.sConn, "SELECT FRTAMNT FROM POP10100 WHERE PONUMBER = '" & sPO & "'")))
-        Assert.Equal(New Date(2025, 3, 10), CDate(Scalar(TitaniumGP.sConn, "SELECT REQDATE FROM POP10100 WHERE PONUMBER = '" & sPO & "'")))
         Assert.Equal(27.5D, CDec(Scalar(TitaniumGP.sConn, "SELECT DOCAMNT FROM SOP10100 WHERE SOPTYPE = 2 AND SOPNUMBE = '" & sSO & "' AND FRTAMNT = 7.5")))
         Assert.Equal(New Date(2025, 3, 12), CDate(Scalar(TitaniumGP.sConn, "SELECT ReqShipDate FROM SOP10100 WHERE SOPTYPE = 2 AND SOPNUMBE = '" & sSO & "'")))
     End Sub
