@@ -53,8 +53,7 @@ Partial Public Class RibTitaniumGP
 
 
             If WrkShtsToDelete.Count > 0 Then
-                ' The matching sheets are grouped as a selection because the deletion below
-                ' removes the window's SelectedSheets.
+                ' The matching sheets are grouped as a selection, so the user sees them while asked.
                 ActiveWorkBook.Worksheets(WrkShtsToDelete.ToArray).Select()
             End If
 
@@ -73,8 +72,7 @@ Partial Public Class RibTitaniumGP
             Select Case AdvInput("Do you want To delete all the worksheets generated from TGP Smarter?" & SLWrkshts, "Delete TGP Smarter worksheets", "", 3, 2, CStr(2), Nothing, "Normal", "", "", "")
 
                 Case MsgBoxResult.Yes
-                    ' The count is captured before the delete so the status bar can report it.
-                    j = ActiveWin.SelectedSheets.Count
+                    j = WrkShtsToDelete.Count
 
                     ' A workbook must keep at least one sheet, so a blank one is added before
                     ' every sheet is removed.
@@ -82,7 +80,7 @@ Partial Public Class RibTitaniumGP
                         ActiveWorkBook.Worksheets.Add()
                     End If
 
-                    ActiveWin.SelectedSheets.Delete()
+                    ActiveWorkBook.Worksheets(WrkShtsToDelete.ToArray).Delete()
 
                 Case MsgBoxResult.No
 

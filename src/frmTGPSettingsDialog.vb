@@ -95,8 +95,9 @@ Public Class frmTGPSettingsDialog
         GetGPConfig()
     End Sub
 
-    ''' <summary>Replaces a user's security rows: the GP forms (TGP_Global_GPForm_ names), POWERUSER, ADMIN or DISABLED.</summary>
+    ''' <summary>Replaces a user's security rows: the GP forms (TGP_Global_GPForm_ names), POWERUSER, ADMIN or DISABLED. A blank user ID is refused.</summary>
     Friend Sub SaveSecurity(sUserID As String, aSecurityIDs As IEnumerable(Of String))
+        If sUserID = "" Then Throw New Exception("Enter a user ID to save its security")
         Execute(sConnSysDB, "DELETE FROM TGPadvSecurity WHERE USERID = @UserID", "@UserID", sUserID)
         For Each sID As String In aSecurityIDs
             Execute(sConnSysDB, "INSERT INTO TGPadvSecurity (USERID, SECURITYID) VALUES (@UserID, @ID)", "@UserID", sUserID, "@ID", sID)

@@ -15,7 +15,7 @@ Partial Public Class taskPane_WhereOrder
             Case "ACTNUMBR", "ACTINDX", "ACCOUNTNO", "ACCOUNTNUMBER" : FixedUp = "Accounts"
             Case "BUDGET", "BUDGETID"                               : FixedUp = "Budget"
             Case "BATCH", "BATCHNO", "BACHNUMB", "BACHNUMBER"       : FixedUp = "Batch"
-            Case "CUSTOMERNO", "CUSTOMERID", "CUSTNMBR"             : FixedUp = "CustomerNO"
+            Case "CUSTOMERNO", "CUSTOMERID", "CUSTNMBR", "CUSTOMERNUMBER" : FixedUp = "CustomerNO"
             Case "EMPLOYEEID", "EMPLOYID", "EMPLOYEE", "EMPLOYEENO" : FixedUp = "EmployeeID"
             Case "IVDOCNMBR", "DOCNUMBR", "IVDOCNO", "DOCUMENTNUMBER"  : FixedUp = "Inv.Transaction"
             Case "ITEMNMBR", "ITEMNO", "ITEM", "ITEMNUMBER"         : FixedUp = "ItemNo"

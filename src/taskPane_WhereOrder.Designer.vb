@@ -96,6 +96,7 @@ Partial Class taskPane_WhereOrder
     Private bResizeBegin As Boolean = False
     Private bResizeEnd As Boolean = False
     Private SLDataTypes(,) As String
+    Private sWhereJoin As String = "AND"
 
     Private Const CB_GETLBTEXTLEN As Integer = 329
     Private Const CB_SHOWDROPDOWN As Integer = 335

@@ -46,7 +46,8 @@ Partial Public Class taskPane_WhereOrder
     ''' Fills the field combos, lbOrderFields and SLDataTypes with the columns of the active sheet's
     ''' Smarter list (all of its view's columns with chkAllColumns), and lbOrderBy from its INT_SL_OrderBy.
     ''' The filter rows show the conditions in force: the rows the pane applied last (INT_SL_WhereRows),
-    ''' else the favourite's saved search; rtbWhere shows the WHERE the list was run with.
+    ''' else the favourite's saved search, joined as those were (sWhereJoin); rtbWhere shows the WHERE
+    ''' the list was run with.
     ''' </summary>
     Friend Sub WhereOrder_ReLoad()
         Try
@@ -86,10 +87,16 @@ Partial Public Class taskPane_WhereOrder
                     r.Read()
                     aRows = (From n In {1, 2, 3, 4} Select String.Join("|", r("TGPW" & n & "_Field1"), Where_CodeToOperator(r("SearchType" & n).ToString), r("TGPW" & n & "_Value1"), r("TGPW" & n & "_Value2"), r("FieldComparison" & n), r("TGPW" & n & "_Field2"))).ToArray
                 End Using
+                ' The saved search joins its conditions with OR when its Logic Type is 2.
+                Using cmd As New SqlClient.SqlCommand("SELECT ASI_Search_Logic_Type FROM " & TGPSystemDatabase.Trim & "..ASIEXP81 WHERE DEX_ROW_ID = @RowID", sConn)
+                    cmd.Parameters.AddWithValue("@RowID", nRowID)
+                    aRows = aRows.Append(If(Val(cmd.ExecuteScalar()) = 2, "OR", "AND")).ToArray
+                End Using
             End If
             For n As Integer = 1 To 4
                 WhereOrder_ShowRow(n, aRows(n - 1).Split("|"c))
             Next
+            sWhereJoin = aRows(4)
             rtbWhere.Text = GetCustomProperty(ws, "TGPSL_Filter")
         Catch ex As Exception
             MessageBox.Show("Error loading the Smarter list's columns: " & ex.Message, "TitaniumGP")
@@ -108,10 +115,10 @@ Partial Public Class taskPane_WhereOrder
         GroupBox1.Controls("cmbWO_Field" & n & "_2").Text = aRow(5)
     End Sub
 
-    ''' <summary>The filter rows as WhereOrder_ShowRow reads them, one line each, for INT_SL_WhereRows.</summary>
+    ''' <summary>The filter rows as WhereOrder_ShowRow reads them, one line each, then their join, for INT_SL_WhereRows.</summary>
     Private Function CreateWhereRowsFromTaskPane() As String
         Return String.Join(vbLf, From n In {1, 2, 3, 4} Select String.Join("|", GroupBox1.Controls("cmbWO_Field" & n).Text.Trim, GroupBox1.Controls("cmbFilter" & n).Text,
-                                                                             RowValue(n, ""), RowValue(n, "_2"), If(CType(GroupBox1.Controls("chkFieldComp" & n), CheckBox).Checked, "1", "0"), GroupBox1.Controls("cmbWO_Field" & n & "_2").Text.Trim))
+                                                                             RowValue(n, ""), RowValue(n, "_2"), If(CType(GroupBox1.Controls("chkFieldComp" & n), CheckBox).Checked, "1", "0"), GroupBox1.Controls("cmbWO_Field" & n & "_2").Text.Trim)) & vbLf & sWhereJoin
     End Function
 
     ''' <summary>A value of filter row n (sBox "" or "_2"): its date picker's date for a date field, else its box's text.</summary>
@@ -120,7 +127,7 @@ Partial Public Class taskPane_WhereOrder
     End Function
 
     ''' <summary>
-    ''' The WHERE of the filter rows that have a field, joined with AND: "[Field] op value", the value
+    ''' The WHERE of the filter rows that have a field, joined with sWhereJoin: "[Field] op value", the value
     ''' quoted (with the % of Contains/Begins, both values of Between, the list of In) or, with Field
     ''' Comparison, the second field. Nothing, after a message, when a value does not fit its field.
     ''' </summary>
@@ -147,7 +154,7 @@ Partial Public Class taskPane_WhereOrder
             MessageBox.Show(ex.Message, "TitaniumGP Where/Order")
             Return Nothing
         End Try
-        Return String.Join(" AND ", aWhere)
+        Return String.Join(" " & sWhereJoin & " ", aWhere)
     End Function
 
     ''' <summary>lbOrderBy's fields as "[Field] ASC|DESC" by their arrows, the form WhereOrder_ShowOrderList reads back.</summary>

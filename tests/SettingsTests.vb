@@ -48,9 +48,17 @@ Public Class SettingsTests
         dlg.CreateTables()
         dlg.SaveSecurity("LESSONUSER2", {"VendorMaintenance", "ADMIN"})
         TitaniumGP.TGP_GlobalUserID = "LESSONUSER2"
-        Using f As New frmTGPSettingsDialog
+        Using f As New frmTGPSettingsDialog With {.InitialTab = "SecurityRoles"}
             f.Show()
             Assert.Equal({"VendorMaintenance", "ADMIN"}, f.lstSecurity.CheckedItems.Cast(Of String))
+
+            ' Save with the user box empty is refused, and writes nothing.
+            Dim page = f.Controls.OfType(Of TabControl).First.TabPages("SecurityRoles")
+            page.Controls.OfType(Of TextBox).First.Text = ""
+            f.lstSecurity.SetItemChecked(0, True)
+            Assert.Equal({"ELRITRO+ Settings: Enter a user ID to save its security"}, Answering(DialogResult.OK, Sub() page.Controls.OfType(Of Button).First.PerformClick()))
+            Assert.Equal("", page.Controls("lblDone").Text)
+            Assert.Equal(0, Scalar(TitaniumGP.sConnSysDB, "SELECT COUNT(*) FROM TGPadvSecurity WHERE USERID = ''"))
         End Using
     End Sub
 

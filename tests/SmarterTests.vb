@@ -89,6 +89,15 @@ Public Class SmarterTests
         Dim aLeft = book.Worksheets.Cast(Of Object).ToList
         Assert.DoesNotContain(aLeft, Function(w) Prop(w, "TGPSL_Module") <> "")
         Assert.Contains(aLeft, Function(w) w.Name = sPlain)
+
+        ' Every sheet a Smarter sheet: that sheet goes, and a blank one is left in its place.
+        Dim sSmarter As String = RunFavorite("Customers").Name
+        book.Worksheets(aLeft.Select(Function(w) CStr(w.Name)).ToArray).Delete()
+        Answering(DialogResult.Yes, Sub() Globals.Ribbons.Ribbon1.RbBtn_SL_DeleteSLWks.PerformClick())
+        Assert.Equal(1, book.Worksheets.Count)
+        Assert.NotEqual(sSmarter, book.Worksheets(1).Name)
+        Assert.Equal("", Prop(book.Worksheets(1), "TGPSL_Module"))
+        Assert.Equal("Worksheets removed: 1", Globals.ThisAddIn.Application.StatusBar)
     End Sub
 
     <Fact>

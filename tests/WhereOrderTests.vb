@@ -96,6 +96,21 @@ Public Class WhereOrderTests
         p.cmbWO_Field1.SelectedIndex = 0
         Apply(p)
         Assert.Equal("4", Prop(ws, "TGPSL_Records"))
+
+        ' A saved search that matches any of its conditions: its rows are joined with OR, and the sheet keeps that join.
+        p = OpenPane(, "Chicago or Dallas Customers")
+        Dim wsAny = Globals.ThisAddIn.Application.ActiveSheet
+        Assert.Equal({"City", "=", "Dallas"}, {p.cmbWO_Field2.Text, p.cmbFilter2.Text, p.txtFilter2.Text})
+        Assert.Equal("3", Prop(wsAny, "TGPSL_Records"))
+        Apply(p)
+        Assert.Equal("[City] = 'Chicago' OR [City] = 'Dallas'", Prop(wsAny, "INT_SL_Where"))
+        Assert.Equal("3", Prop(wsAny, "TGPSL_Records"))
+        ws.Activate()
+        p.Button1.PerformClick()
+        wsAny.Activate()
+        p.Button1.PerformClick()
+        Apply(p)
+        Assert.Equal("3", Prop(wsAny, "TGPSL_Records"))
     End Sub
 
     <Fact>
@@ -108,6 +123,12 @@ Public Class WhereOrderTests
         Dim g As New frmListLookup With {.lmTable = "Purchase Orders", .WhereFilterField1 = "VendorID", .SelectedValue1 = "X"}
         Assert.Equal({"Purchase Orders - VENDORID: "}, Answering(DialogResult.Cancel, Sub() g.ShowDialog()))
         Assert.Equal("X", g.SelectedValue1)
+
+        ' The pane's lookup button on a "Customer Number" row opens the customers.
+        Dim p = OpenPane()
+        Row(p, 1, "Customer Number", "=", "")
+        Assert.Equal({"CustomerNO - CUSTNMBR: "}, Answering(DialogResult.OK, Sub() p.btnFind1.PerformClick()))
+        Assert.Equal("AARONFIT0001", p.txtFilter1.Text)
     End Sub
 
 End Class

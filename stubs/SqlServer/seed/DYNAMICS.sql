@@ -145,6 +145,7 @@ CREATE TABLE ASIEXP81 (
 )
 INSERT INTO ASIEXP81 (ASI_Favorite_Dict_ID, ASI_Favorite_Type, ASI_Favorite_Save_Level, CMPANYID, ASI_Favorite_Name) VALUES (0, 1, 0, 0, 'Customers')
 INSERT INTO ASIEXP81 (ASI_Favorite_Dict_ID, ASI_Favorite_Type, ASI_Favorite_Save_Level, CMPANYID, ASI_Favorite_Name, ASI_Field_List_1, ASI_Search_Type_1, ASI_String_Start_1) VALUES (0, 1, 2, -1, 'Chicago Customers', 4, 2, 'Chicago')
+INSERT INTO ASIEXP81 (ASI_Favorite_Dict_ID, ASI_Favorite_Type, ASI_Favorite_Save_Level, CMPANYID, ASI_Favorite_Name, ASI_Field_List_1, ASI_Search_Type_1, ASI_String_Start_1, ASI_Field_List_2, ASI_Search_Type_2, ASI_String_Start_2, ASI_Search_Logic_Type) VALUES (0, 1, 2, -1, 'Chicago or Dallas Customers', 4, 2, 'Chicago', 4, 2, 'Dallas', 2)
 
 CREATE TABLE ASIEXP86 (
     ASI_Favorite_Dict_ID smallint NOT NULL,
@@ -161,6 +162,9 @@ INSERT INTO ASIEXP86 VALUES (0, 1, 'Customers', 4, 5, 'Created Date')
 INSERT INTO ASIEXP86 VALUES (0, 1, 'Chicago Customers', 1, 1, 'Customer Number')
 INSERT INTO ASIEXP86 VALUES (0, 1, 'Chicago Customers', 2, 2, 'Customer Name')
 INSERT INTO ASIEXP86 VALUES (0, 1, 'Chicago Customers', 3, 4, 'City')
+INSERT INTO ASIEXP86 VALUES (0, 1, 'Chicago or Dallas Customers', 1, 1, 'Customer Number')
+INSERT INTO ASIEXP86 VALUES (0, 1, 'Chicago or Dallas Customers', 2, 2, 'Customer Name')
+INSERT INTO ASIEXP86 VALUES (0, 1, 'Chicago or Dallas Customers', 3, 4, 'City')
 
 CREATE TABLE ASITAB20 (
     ASI_Favorite_Dict_ID smallint NOT NULL,
