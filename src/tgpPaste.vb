@@ -452,8 +452,8 @@ Public Class tgpPaste
 
     ''' <summary>
     ''' An inventory transaction (adjustment) or transfer per document: every item, site and account must exist and the
-    ''' document number must not be in GP yet, then the header and its lines are saved under it or the next number. A blank document date is
-    ''' today, a blank unit of measure the item's base unit of measure (its U of M schedule's).
+    ''' document number must not be in GP yet, then the header and its lines are saved under it or the next number. A
+    ''' blank document date is today, a blank unit of measure the item's base unit of measure (its U of M schedule's).
     ''' </summary>
     Private Shared Function InvDocPaste(ByVal dt As DataTable, ByVal bTransfer As Boolean) As String
         Dim sb As New System.Text.StringBuilder
@@ -573,7 +573,10 @@ Public Class tgpPaste
     ''' <summary>A cell's text as its column takes it: "#…" a number, "@…" a date (a time alone on 1900-01-01), "$…" an account's index (blank: 0, 1900-01-01, 0).</summary>
     Private Shared Function Typed(ByVal sColumn As String, ByVal sValue As String) As Object
         If sColumn.StartsWith("#") Then Return If(sValue = "", 0D, CDec(sValue))
-        If sColumn.StartsWith("@") Then Return If(sValue = "", New DateTime(1900, 1, 1), If(CDate(sValue).Year = 1, New DateTime(1900, 1, 1) + CDate(sValue).TimeOfDay, CDate(sValue)))
+        If sColumn.StartsWith("@") Then
+            Dim d As DateTime = If(sValue = "", DateTime.MinValue, CDate(sValue))
+            Return If(d.Year = 1, New DateTime(1900, 1, 1) + d.TimeOfDay, d)
+        End If
         If sColumn.StartsWith("$") Then
             Dim oIndex As Object = If(sValue = "", 0, RunSQL("SELECT ACTINDX FROM GL00105 WHERE ACTNUMST = @p0", sValue))
             If oIndex Is Nothing Then Throw New Exception("account '" & sValue & "' not found")
