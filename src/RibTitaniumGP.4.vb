@@ -76,7 +76,7 @@ Partial Public Class RibTitaniumGP
 
                     ' A workbook must keep at least one sheet, so a blank one is added before
                     ' every sheet is removed.
-                    If ActiveWin.SelectedSheets.Count() = ActiveWorkBook.Worksheets.Count Then
+                    If WrkShtsToDelete.Count = ActiveWorkBook.Worksheets.Count Then
                         ActiveWorkBook.Worksheets.Add()
                     End If
 

@@ -209,6 +209,10 @@ Public Class TaskPane_ScrollRecords
                 TGPDetailsList2.ListRows(index - 1).Delete()
             Next
 
+            ' As in ClearTGPForm, the cleared rows get the form's formulas back before the record
+            ' is written over them.
+            TGPPOForm_Formulas(activeWB, activeWS)
+
             ' The first result set is the header. Only its first row is read, and each column goes
             ' to the defined name that matches its alias.
             If TGPDataReader.Read() Then

@@ -43,6 +43,7 @@ Public Class frmTGPSettingsDialog
         Dim btn As New Button With {.Text = sText, .Dock = DockStyle.Bottom}
         AddHandler btn.Click, Sub()
                                   Try
+                                      btn.Parent.Controls("lblDone").Text = ""
                                       onClick()
                                       btn.Parent.Controls("lblDone").Text = sText & ": done"
                                   Catch ex As Exception

@@ -156,14 +156,14 @@ Public Class tgpPaste
 
     ''' <summary>
     ''' A purchase order per document, each row by its Action: none or "Purchase" saves a new PO under the sheet's number
-    ''' or the next; "UpdateLine" changes (or adds) the line the row names by ORD, Line Number or, on a sheet with no Line
-    ''' Number column (the templates), item ("UpdateLine" on a number not in GP yet, as the PO form sends, saves it as new);
-    ''' "DeleteLine" removes that line, "RemoveSOPLink" its links to sales lines (all, or the one the SOP columns name);
-    ''' "UpdateHeader" changes only the header; "VoidDoc" marks the PO cancelled and "DeleteDoc" removes it with its lines
-    ''' (a deletion takes its sales links with it); "Ignore" skips the row, though the document's number and vendor are
-    ''' still those of its first row. A row that saves a line
-    ''' or the header writes the columns it gives. Every action, vendor, item, site and account must be valid, and the
-    ''' PO must exist for an action on one, before anything of it is written; the subtotal is the sum of its lines after.
+    ''' or the next; "UpdateLine" changes (or adds) the line the row names by ORD, Line Number or item ("UpdateLine" on a
+    ''' number not in GP yet, as the PO form sends, saves it as new); "DeleteLine" removes that line, "RemoveSOPLink" its
+    ''' links to sales lines (all, or the one the SOP columns name); "UpdateHeader" changes only the header; "VoidDoc" marks
+    ''' the PO cancelled and "DeleteDoc" removes it with its lines (a deletion takes its sales links with it); "Ignore"
+    ''' skips the row, though the document's number and vendor are still those of its first row. A row that saves a line
+    ''' or the header writes the columns it gives (a new PO's header the first row's vendor where the row gives none).
+    ''' Every action, vendor, item, site and account must be valid, and the PO must exist for an action on one, before
+    ''' anything of it is written; the subtotal is the sum of its lines after.
     ''' The columns go by the template's names or the PO form's.
     ''' </summary>
     Public Shared Function POEntryPaste(ByVal dt As DataTable) As String
@@ -189,8 +189,8 @@ Public Class tgpPaste
                 If sPO = "" Then sPO = NextNumber("POP40100", "PONUMBER")
                 For i As Integer = 0 To doc.Count - 1
                     Dim r As DataRow = doc(i)
-                    Dim nOrd As Object = If(bExisted, RunSQL("SELECT ORD FROM POP10110 WHERE PONUMBER = @p0 AND (ORD = @p1 OR @p1 = 0 AND (LineNumber = @p2 OR @p2 = 0 AND @p4 = '' AND ITEMNMBR = @p3))",
-                                                             sPO, Typed("#", Col(dt, r, "ORD")), Typed("#", Col(dt, r, "Line Number")), Col(dt, r, "Item Number;Item No"), Col(dt, dt.Rows(0), "Line Number")), Nothing)
+                    Dim nOrd As Object = If(bExisted, RunSQL("SELECT ORD FROM POP10110 WHERE PONUMBER = @p0 AND (ORD = @p1 OR @p1 = 0 AND (LineNumber = @p2 OR @p2 = 0 AND ITEMNMBR = @p3))",
+                                                             sPO, Typed("#", Col(dt, r, "ORD")), Typed("#", Col(dt, r, "Line Number")), Col(dt, r, "Item Number;Item No")), Nothing)
                     Select Case aActions(i)
                         Case "DeleteDoc"
                             RunSQL("DELETE FROM POP10110 WHERE PONUMBER = @p0 DELETE FROM POP10100 WHERE PONUMBER = @p0 DELETE FROM SOP60100 WHERE PONUMBER = @p0", sPO)
@@ -204,7 +204,7 @@ Public Class tgpPaste
                                    Typed("#", Col(dt, r, "Line Item Sequence Number")), Typed("#", Col(dt, r, "Component Sequence Number")))
                         Case Else
                             Dim aType() As Object = If(bExists And Col(dt, r, "PO Type") = "", {}, {"#POTYPE", POType(Col(dt, r, "PO Type"))})
-                            SaveRow(dt, r, "POP10100", 1, POHeader, New Object() {"PONUMBER", sPO}.Concat(aType).ToArray)
+                            SaveRow(dt, r, "POP10100", 1, POHeader.Replace("=VENDORID", "=VENDORID:" & Col(dt, h, "Vendor ID")), New Object() {"PONUMBER", sPO}.Concat(aType).ToArray)
                             bExists = True
                             If aActions(i) <> "UpdateHeader" Then SavePOLine(dt, r, sPO, nOrd)
                     End Select

@@ -115,9 +115,13 @@ Public Class FormsTests
         Assert.Equal(4D, CDec(ws.Range("G17").Value))
         Assert.Equal({"12 Main St", "Suite 4", "Chicago"}, {"H7", "H8", "H9"}.Select(Function(c) CStr(ws.Range(c).Value)).ToArray)
         Assert.Equal({1D, 5D, 2D}, {"D9", "I33", "I35"}.Select(Function(c) CDec(ws.Range(c).Value)).ToArray)
-        ' A line added on the loaded form is a new line, though its item is on the PO already.
+        ' The rows under the record hold the form's formulas again. A line added there is a new line, though its item is
+        ' on the PO already; its line number (C18) is typed as Excel would show it, and a second upload changes that line.
+        Assert.Equal({"=IF(CONCATENATE(E17,E18)<>"""",IF(ISNUMBER(C17),C17+1,1),"""")", "=G18*H18"}, {ws.Range("C18").Formula, ws.Range("I18").Formula})
         ws.Range("G17").Value = 5
-        ws.Range("O18").Value = "128 SDRAM" : ws.Range("F18").Value = "Each" : ws.Range("G18").Value = 6 : ws.Range("H18").Value = 2.75
+        ws.Range("O18").Value = "128 SDRAM" : ws.Range("F18").Value = "Each" : ws.Range("G18").Value = 3 : ws.Range("H18").Value = 2.75 : ws.Range("C18").Value = 3
+        Upload()
+        ws.Range("G18").Value = 6
         Upload()
         Assert.Equal("128 SDRAM|Each|12|2.5;ACCS-CRD-12WH|Each|5|31.75;128 SDRAM|Each|6|2.75", POLines(sPO))
         Assert.Equal(205.25D, CDec(Scalar(TitaniumGP.sConn, "SELECT SUBTOTAL FROM POP10100 WHERE PONUMBER = '" & sPO & "'")))

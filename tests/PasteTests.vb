@@ -234,11 +234,15 @@ Public Class PasteTests
                       Row("Vendor ID", "AARONFIT0001", "Required Date", "2025-03-10", "Freight Amount", "15", "Item Number", "128 SDRAM", "Quantity", "1", "Unit Cost", "20"),
                       Row("PO Number", p & "2", "Vendor ID", "ACETRAVE0001", "Item Number", "128 SDRAM", "Quantity", "1", "Unit Cost", "20"),
                       Row("PO Number", p & "3", "Vendor ID", "ACETRAVE0001", "Item Number", "128 SDRAM", "Quantity", "1", "Unit Cost", "20"),
-                      Row("Action", "Ignore", "PO Number", p & "4", "Vendor ID", "ACETRAVE0001", "Item Number", "128 SDRAM"))
-        Assert.Equal(String.Join(vbNewLine, "Purchase Order: " & p & "1", "Purchase Order: " & sNext, "Purchase Order: " & p & "2", "Purchase Order: " & p & "3", ""), PasteThroughPane("Purchase Orders").txtResults.Text)
+                      Row("Action", "Ignore", "PO Number", p & "4", "Vendor ID", "ACETRAVE0001", "Item Number", "128 SDRAM"),
+                      Row("Item Number", "128 SDRAM", "Quantity", "1", "Unit Cost", "20"))
+        Assert.Equal(String.Join(vbNewLine, "Purchase Order: " & p & "1", "Purchase Order: " & sNext, "Purchase Order: " & p & "2", "Purchase Order: " & p & "3", "Purchase Order: " & p & "4", ""),
+                     PasteThroughPane("Purchase Orders").txtResults.Text)
         Assert.Equal(47.5D, CDec(Scalar(TitaniumGP.sConn, "SELECT SUBTOTAL FROM POP10100 WHERE PONUMBER = '" & p & "1'")))
         Assert.Equal("AARONFIT0001|2025-03-10|15|20", Scalar(TitaniumGP.sConn, "SELECT RTRIM(VENDORID) + '|' + CONVERT(varchar(10), REQDATE, 120) + '|' + CAST(CAST(FRTAMNT AS int) AS varchar(9)) + '|' + CAST(CAST(SUBTOTAL AS int) AS varchar(9)) FROM POP10100 WHERE PONUMBER = '" & sNext & "'"))
-        ' The ignored first row still gives the document its number and vendor.
+        ' The ignored first row still gives the document its number and vendor; on the All Fields template, with its Line
+        ' Number column, a row names its line by item alone.
+        rib.Chk_SP_Templates_AllFields.Checked = True
         TemplateSheet(rib.sp_PTempl_PurchaseOrders, "Action",
                       Row("Action", "Ignore", "PO Number", p & "1", "Vendor ID", "ACETRAVE0001"),
                       Row("Action", "UpdateHeader", "Buyer ID", "ANN"),
@@ -246,16 +250,17 @@ Public Class PasteTests
                       Row("Action", "DeleteLine", "Item Number", "ACCS-CRD-12WH"),
                       Row("Action", "VoidDoc", "PO Number", p & "2"),
                       Row("Action", "DeleteDoc", "PO Number", p & "3"),
-                      Row("Action", "UpdateHeader", "PO Number", p & "4", "Buyer ID", "ANN"),
+                      Row("Action", "UpdateHeader", "PO Number", p & "5", "Buyer ID", "ANN"),
                       Row("Action", "DeleteDoc", "PO Number", p & "1"),
                       Row("Action", "AddLine", "Item Number", "128 SDRAM"))
-        TitaniumGP.TemplateUpdate = False
-        Assert.Equal(String.Join(vbNewLine, "Purchase Order: " & p & "1", "Purchase Order: " & p & "2", "Purchase Order: " & p & "3", "Error Purchase Order " & p & "4: PO Number '" & p & "4' not found",
+        TitaniumGP.TemplateUpdate = False : rib.Chk_SP_Templates_AllFields.Checked = False
+        Assert.Equal(String.Join(vbNewLine, "Purchase Order: " & p & "1", "Purchase Order: " & p & "2", "Purchase Order: " & p & "3", "Error Purchase Order " & p & "5: PO Number '" & p & "5' not found",
                                  "Error Purchase Order " & p & "1: Action 'AddLine' is not offered here", ""), PasteThroughPane("Purchase Line Items").txtResults.Text)
         Assert.Equal("ANN", Scalar(TitaniumGP.sConn, "SELECT RTRIM(BUYERID) FROM POP10100 WHERE PONUMBER = '" & p & "1' AND SUBTOTAL = 60"))
         Assert.Equal("128 SDRAM|3", Scalar(TitaniumGP.sConn, "SELECT RTRIM(MIN(ITEMNMBR)) + '|' + CAST(CAST(SUM(QTYORDER) AS int) AS varchar(9)) FROM POP10110 WHERE PONUMBER = '" & p & "1'"))
         Assert.Equal(6, CInt(Scalar(TitaniumGP.sConn, "SELECT POSTATUS FROM POP10100 WHERE PONUMBER = '" & p & "2'")))
-        Assert.Equal(0, CInt(Scalar(TitaniumGP.sConn, "SELECT COUNT(*) FROM POP10100 WHERE PONUMBER IN ('" & p & "3', '" & p & "4')")) + CInt(Scalar(TitaniumGP.sConn, "SELECT COUNT(*) FROM POP10110 WHERE PONUMBER = '" & p & "3'")))
+        Assert.Equal("ACETRAVE0001", Scalar(TitaniumGP.sConn, "SELECT RTRIM(VENDORID) FROM POP10100 WHERE PONUMBER = '" & p & "4'"))
+        Assert.Equal(0, CInt(Scalar(TitaniumGP.sConn, "SELECT COUNT(*) FROM POP10100 WHERE PONUMBER IN ('" & p & "3', '" & p & "5')")) + CInt(Scalar(TitaniumGP.sConn, "SELECT COUNT(*) FROM POP10110 WHERE PONUMBER = '" & p & "3'")))
     End Sub
 
     <Fact>
@@ -299,7 +304,7 @@ Public Class PasteTests
 
         ' One link removed, the other with the PO it links.
         TitaniumGP.TemplateUpdate = True : rib.Chk_SP_Templates_AllFields.Checked = True
-        TemplateSheet(rib.sp_PTempl_PurchaseOrders, "Action", Row("Action", "RemoveSOPLink", "PO Number", sPO, "Line Number", "1", "Sop Number", s & "1", "Sop Type", "2"),
+        TemplateSheet(rib.sp_PTempl_PurchaseOrders, "Action", Row("Action", "RemoveSOPLink", "PO Number", sPO, "Item Number", "128 SDRAM", "Sop Number", s & "1", "Sop Type", "2"),
                       Row("Action", "DeleteDoc", "PO Number", sPO2))
         TitaniumGP.TemplateUpdate = False : rib.Chk_SP_Templates_AllFields.Checked = False
         Assert.Equal("Purchase Order: " & sPO & vbNewLine & "Purchase Order: " & sPO2 & vbNewLine, PasteThroughPane("Purchase Line Items").txtResults.Text)

@@ -52,8 +52,10 @@ Public Class SettingsTests
             f.Show()
             Assert.Equal({"VendorMaintenance", "ADMIN"}, f.lstSecurity.CheckedItems.Cast(Of String))
 
-            ' Save with the user box empty is refused, and writes nothing.
+            ' Save with the user box empty, right after a good one, is refused, writes nothing and clears "done".
             Dim page = f.Controls.OfType(Of TabControl).First.TabPages("SecurityRoles")
+            page.Controls.OfType(Of Button).First.PerformClick()
+            Assert.Equal("Save: done", page.Controls("lblDone").Text)
             page.Controls.OfType(Of TextBox).First.Text = ""
             f.lstSecurity.SetItemChecked(0, True)
             Assert.Equal({"ELRITRO+ Settings: Enter a user ID to save its security"}, Answering(DialogResult.OK, Sub() page.Controls.OfType(Of Button).First.PerformClick()))

@@ -98,6 +98,11 @@ Public Class SmarterTests
         Assert.NotEqual(sSmarter, book.Worksheets(1).Name)
         Assert.Equal("", Prop(book.Worksheets(1), "TGPSL_Module"))
         Assert.Equal("Worksheets removed: 1", Globals.ThisAddIn.Application.StatusBar)
+
+        ' No Smarter sheet left: answered Yes, nothing is added or removed.
+        Answering(DialogResult.Yes, Sub() Globals.Ribbons.Ribbon1.RbBtn_SL_DeleteSLWks.PerformClick())
+        Assert.Equal(1, book.Worksheets.Count)
+        Assert.Equal("Worksheets removed: 0", Globals.ThisAddIn.Application.StatusBar)
     End Sub
 
     <Fact>
