@@ -53,16 +53,16 @@ Partial Public Class TGPExcelForms
 
             rng = CType(newWorksheet, _Worksheet).Range("C16")
             rng.Select()
-            ' Numbers a row when column E of this row or the row above is filled. It continues
-            ' from the row above when that is numeric, otherwise it starts at 1. Example: header
-            ' text in C15 gives C16 = 1 and C17 = 2.
-            rng.Formula = "=IF(CONCATENATE(E15,E16)<>"""",IF(ISNUMBER(C15),C15+1,1),"""")"
+            ' Numbers a row when its vendor item (D) or item (O) is filled, continuing from the
+            ' highest number above it (header text in C15 counts as none). Example: items in rows
+            ' 16 and 17 give C16 = 1 and C17 = 2; loaded lines hold their numbers as values.
+            rng.Formula = "=IF(CONCATENATE(D16,O16)<>"""",MAX(C$15:C15)+1,"""")"
             rng.Copy()
 
             rng = CType(newWorksheet, _Worksheet).Range("C17:C31")
             ' Paste without a destination writes to the current selection, so this Select decides
-            ' where the copies go. The relative references shift per row, so C17 reads E16, E17
-            ' and C16.
+            ' where the copies go. The relative references shift per row, so C17 reads D17, O17
+            ' and C$15:C16.
             rng.Select()
             newWorksheet.Paste()
 

@@ -162,7 +162,7 @@ Public Class tgpPaste
     ''' the PO cancelled and "DeleteDoc" removes it with its lines (a deletion takes its sales links with it); "Ignore"
     ''' skips the row, though the document's number and vendor are still those of its first row. A row that saves a line
     ''' or the header writes the columns it gives (a new PO's header the first row's vendor where the row gives none).
-    ''' Every action, vendor, item, site and account must be valid, and the PO must exist for an action on one, before
+    ''' Every action, vendor (the first row's too), item, site and account must be valid, and the PO must exist for an action on one, before
     ''' anything of it is written; the subtotal is the sum of its lines after.
     ''' The columns go by the template's names or the PO form's.
     ''' </summary>
@@ -178,6 +178,7 @@ Public Class tgpPaste
             Try
                 Dim aActions As List(Of String) = RowActions(dt, doc, ProcessStyles.Purchase, ProcessStyles.UpdateLine, ProcessStyles.DeleteLine, ProcessStyles.RemoveSOPLink,
                                                              ProcessStyles.UpdateHeader, ProcessStyles.VoidDoc, ProcessStyles.DeleteDoc)
+                Check(dt, h, "Vendor ID=PM00200.VENDORID")
                 For Each r As DataRow In doc
                     Check(dt, r, "Vendor ID=PM00200.VENDORID|Item Number;Item No=IV00101.ITEMNMBR|Site ID=IV40700.LOCNCODE")
                     CheckAccounts(dt, r, POLine)
@@ -204,7 +205,8 @@ Public Class tgpPaste
                                    Typed("#", Col(dt, r, "Line Item Sequence Number")), Typed("#", Col(dt, r, "Component Sequence Number")))
                         Case Else
                             Dim aType() As Object = If(bExists And Col(dt, r, "PO Type") = "", {}, {"#POTYPE", POType(Col(dt, r, "PO Type"))})
-                            SaveRow(dt, r, "POP10100", 1, POHeader.Replace("=VENDORID", "=VENDORID:" & Col(dt, h, "Vendor ID")), New Object() {"PONUMBER", sPO}.Concat(aType).ToArray)
+                            SaveRow(dt, r, "POP10100", 1, POHeader, New Object() {"PONUMBER", sPO}.Concat(aType).ToArray)
+                            If Not bExists And Col(dt, r, "Vendor ID") = "" Then RunSQL("UPDATE POP10100 SET VENDORID = @p1 WHERE PONUMBER = @p0", sPO, Col(dt, h, "Vendor ID"))
                             bExists = True
                             If aActions(i) <> "UpdateHeader" Then SavePOLine(dt, r, sPO, nOrd)
                     End Select

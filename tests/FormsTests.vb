@@ -115,16 +115,18 @@ Public Class FormsTests
         Assert.Equal(4D, CDec(ws.Range("G17").Value))
         Assert.Equal({"12 Main St", "Suite 4", "Chicago"}, {"H7", "H8", "H9"}.Select(Function(c) CStr(ws.Range(c).Value)).ToArray)
         Assert.Equal({1D, 5D, 2D}, {"D9", "I33", "I35"}.Select(Function(c) CDec(ws.Range(c).Value)).ToArray)
-        ' The rows under the record hold the form's formulas again. A line added there is a new line, though its item is
-        ' on the PO already; its line number (C18) is typed as Excel would show it, and a second upload changes that line.
-        Assert.Equal({"=IF(CONCATENATE(E17,E18)<>"""",IF(ISNUMBER(C17),C17+1,1),"""")", "=G18*H18"}, {ws.Range("C18").Formula, ws.Range("I18").Formula})
+        ' The rows under the record hold the form's formulas again. Two lines added there with no vendor item description
+        ' are new lines, though their items are on the PO already; their line numbers (C18, C19) are typed as Excel would
+        ' show them, and a second upload changes the first of them.
+        Assert.Equal({"=IF(CONCATENATE(D18,O18)<>"""",MAX(C$15:C17)+1,"""")", "=G18*H18"}, {ws.Range("C18").Formula, ws.Range("I18").Formula})
         ws.Range("G17").Value = 5
         ws.Range("O18").Value = "128 SDRAM" : ws.Range("F18").Value = "Each" : ws.Range("G18").Value = 3 : ws.Range("H18").Value = 2.75 : ws.Range("C18").Value = 3
+        ws.Range("O19").Value = "ACCS-CRD-12WH" : ws.Range("F19").Value = "Each" : ws.Range("G19").Value = 1 : ws.Range("H19").Value = 30 : ws.Range("C19").Value = 4
         Upload()
         ws.Range("G18").Value = 6
         Upload()
-        Assert.Equal("128 SDRAM|Each|12|2.5;ACCS-CRD-12WH|Each|5|31.75;128 SDRAM|Each|6|2.75", POLines(sPO))
-        Assert.Equal(205.25D, CDec(Scalar(TitaniumGP.sConn, "SELECT SUBTOTAL FROM POP10100 WHERE PONUMBER = '" & sPO & "'")))
+        Assert.Equal("128 SDRAM|Each|12|2.5;ACCS-CRD-12WH|Each|5|31.75;128 SDRAM|Each|6|2.75;ACCS-CRD-12WH|Each|1|30", POLines(sPO))
+        Assert.Equal(235.25D, CDec(Scalar(TitaniumGP.sConn, "SELECT SUBTOTAL FROM POP10100 WHERE PONUMBER = '" & sPO & "'")))
     End Sub
 
     <Fact>

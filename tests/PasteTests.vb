@@ -235,8 +235,11 @@ Public Class PasteTests
                       Row("PO Number", p & "2", "Vendor ID", "ACETRAVE0001", "Item Number", "128 SDRAM", "Quantity", "1", "Unit Cost", "20"),
                       Row("PO Number", p & "3", "Vendor ID", "ACETRAVE0001", "Item Number", "128 SDRAM", "Quantity", "1", "Unit Cost", "20"),
                       Row("Action", "Ignore", "PO Number", p & "4", "Vendor ID", "ACETRAVE0001", "Item Number", "128 SDRAM"),
+                      Row("Item Number", "128 SDRAM", "Quantity", "1", "Unit Cost", "20"),
+                      Row("Action", "Ignore", "PO Number", p & "6", "Vendor ID", "NOSUCHVEND"),
                       Row("Item Number", "128 SDRAM", "Quantity", "1", "Unit Cost", "20"))
-        Assert.Equal(String.Join(vbNewLine, "Purchase Order: " & p & "1", "Purchase Order: " & sNext, "Purchase Order: " & p & "2", "Purchase Order: " & p & "3", "Purchase Order: " & p & "4", ""),
+        Assert.Equal(String.Join(vbNewLine, "Purchase Order: " & p & "1", "Purchase Order: " & sNext, "Purchase Order: " & p & "2", "Purchase Order: " & p & "3", "Purchase Order: " & p & "4",
+                                 "Error Purchase Order " & p & "6: Vendor ID 'NOSUCHVEND' not found", ""),
                      PasteThroughPane("Purchase Orders").txtResults.Text)
         Assert.Equal(47.5D, CDec(Scalar(TitaniumGP.sConn, "SELECT SUBTOTAL FROM POP10100 WHERE PONUMBER = '" & p & "1'")))
         Assert.Equal("AARONFIT0001|2025-03-10|15|20", Scalar(TitaniumGP.sConn, "SELECT RTRIM(VENDORID) + '|' + CONVERT(varchar(10), REQDATE, 120) + '|' + CAST(CAST(FRTAMNT AS int) AS varchar(9)) + '|' + CAST(CAST(SUBTOTAL AS int) AS varchar(9)) FROM POP10100 WHERE PONUMBER = '" & sNext & "'"))
@@ -260,7 +263,7 @@ Public Class PasteTests
         Assert.Equal("128 SDRAM|3", Scalar(TitaniumGP.sConn, "SELECT RTRIM(MIN(ITEMNMBR)) + '|' + CAST(CAST(SUM(QTYORDER) AS int) AS varchar(9)) FROM POP10110 WHERE PONUMBER = '" & p & "1'"))
         Assert.Equal(6, CInt(Scalar(TitaniumGP.sConn, "SELECT POSTATUS FROM POP10100 WHERE PONUMBER = '" & p & "2'")))
         Assert.Equal("ACETRAVE0001", Scalar(TitaniumGP.sConn, "SELECT RTRIM(VENDORID) FROM POP10100 WHERE PONUMBER = '" & p & "4'"))
-        Assert.Equal(0, CInt(Scalar(TitaniumGP.sConn, "SELECT COUNT(*) FROM POP10100 WHERE PONUMBER IN ('" & p & "3', '" & p & "5')")) + CInt(Scalar(TitaniumGP.sConn, "SELECT COUNT(*) FROM POP10110 WHERE PONUMBER = '" & p & "3'")))
+        Assert.Equal(0, CInt(Scalar(TitaniumGP.sConn, "SELECT COUNT(*) FROM POP10100 WHERE PONUMBER IN ('" & p & "3', '" & p & "5', '" & p & "6')")) + CInt(Scalar(TitaniumGP.sConn, "SELECT COUNT(*) FROM POP10110 WHERE PONUMBER IN ('" & p & "3', '" & p & "6')")))
     End Sub
 
     <Fact>
