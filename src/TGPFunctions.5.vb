@@ -783,13 +783,10 @@ Partial Public Class TGPFunctions
             Next
 
             Dim curRng As Microsoft.Office.Interop.Excel.Range
-            curRng = activeSheet.Range("frmTGP_PODet")
-            ' Offset(-1) moves the whole block up one row, so the row above the named range is
-            ' read and the block's last row is left out.
-            curRng = activeSheet.Range(curRng.Address).Offset(-1)
+            ' Each detail table is read whole: its header row and all 16 line rows.
+            curRng = activeSheet.ListObjects("frmTGP_PODet").Range
             Dim DetailDT1 As Data.DataTable = Range2DataTable(curRng)
-            curRng = activeSheet.Range("frmTGP_PODet2")
-            curRng = activeSheet.Range(curRng.Address).Offset(-1)
+            curRng = activeSheet.ListObjects("frmTGP_PODet2").Range
             Dim DetailDT2 As Data.DataTable = Range2DataTable(curRng)
 
             ' The prefixes keep the columns of the two detail blocks apart from each other and

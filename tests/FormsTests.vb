@@ -94,7 +94,8 @@ Public Class FormsTests
         ws.Range("H5").Value = "AARONFIT0001" : ws.Range("D8").Value = "JOE"
         ws.Range("D9").Value = 1 : ws.Range("H7").Value = "12 Main St" : ws.Range("H8").Value = "Suite 4" : ws.Range("H9").Value = "Chicago" : ws.Range("I33").Value = 5 : ws.Range("I35").Value = 2
         ws.Range("O16").Value = "128 SDRAM" : ws.Range("F16").Value = "Each" : ws.Range("G16").Value = 12 : ws.Range("H16").Value = 2.5
-        ws.Range("O17").Value = "ACCS-CRD-12WH" : ws.Range("F17").Value = "Each" : ws.Range("G17").Value = 4 : ws.Range("H17").Value = 31.75
+        ' The second line is typed in the form's last line row; its number is what C31's formula gives.
+        ws.Range("O31").Value = "ACCS-CRD-12WH" : ws.Range("F31").Value = "Each" : ws.Range("G31").Value = 4 : ws.Range("H31").Value = 31.75 : ws.Range("C31").Value = 2
         Dim seen = Upload()
         Assert.Contains("Purchase Order: ", String.Join("|", seen))
         Assert.StartsWith("frmTGP_PO_", ws.Name)
