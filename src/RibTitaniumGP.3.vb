@@ -433,8 +433,14 @@ Partial Public Class RibTitaniumGP
             Dim cp As TaskPane_CopyPaste
             Dim ctp As Microsoft.Office.Tools.CustomTaskPane
 
+            ' Any earlier results pane is removed before a new pane and control are created.
+            For i As Integer = Globals.ThisAddIn.CustomTaskPanes.Count - 1 To 0 Step -1
+                If Globals.ThisAddIn.CustomTaskPanes(i).Title = "TGP+ Copy/Paste" Then
+                    Globals.ThisAddIn.CustomTaskPanes.RemoveAt(i)
+                End If
+            Next
+
             cp = New TaskPane_CopyPaste
-            ' A new pane and control are created on every click.
             ctp = Globals.ThisAddIn.CustomTaskPanes.Add(cp, "TGP+ Copy/Paste")
             ' The text is filled in before the pane is made visible, so it opens with the results.
             cp.txtResults.Text = _result

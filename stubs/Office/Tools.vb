@@ -76,6 +76,10 @@ Namespace Microsoft.Office.Tools
             Return _list.Remove(customTaskPane)
         End Function
 
+        Public Sub RemoveAt(index As Integer)
+            Remove(_list(index))
+        End Sub
+
         Public ReadOnly Property Count As Integer
             Get
                 Return _list.Count
