@@ -894,7 +894,7 @@ Partial Public Class TGPExcelForms
                 .ShowError = False
             End With
             Globals.ThisAddIn.Application.CutCopyMode = XlCutCopyMode.xlCopy
-            objRange.Value = objSheet.Range("G5").Value2
+            objRange = objSheet.Range("G5")
             objRange.FormatConditions.Add(Type:=XlFormatConditionType.xlExpression, Formula1:="=LEN(G5)>15")
             objRange.FormatConditions(objRange.FormatConditions.Count).SetFirstPriority()
             objRange = objSheet.Range("E16:E31")
@@ -1034,6 +1034,7 @@ Partial Public Class TGPExcelForms
             objRange = objSheet.Range("G5")
             objRange.Select()
         Catch ex As Exception
+            MessageBox.Show(ex.Message)
         End Try
     End Sub
 

@@ -926,9 +926,11 @@ Partial Public Class TGPExcelForms
 
         Catch ex As Exception
             ' Errors whose message contains this text fall into an empty block. All other errors
-            ' are ignored too, since nothing else follows in the Catch.
+            ' are shown.
             If ex.Message.ToString.Contains("Exception from HRESULT") Then
 
+            Else
+                MessageBox.Show(ex.Message)
             End If
 
         End Try
