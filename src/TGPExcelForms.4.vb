@@ -13,7 +13,7 @@ Partial Public Class TGPExcelForms
 
     ''' <summary>
     ''' Applies validation, number formats, font and alignment to fixed cells of the purchase order
-    ''' sheet. Any exception stops the remaining steps without being reported, so later steps depend
+    ''' sheet. Any exception stops the remaining steps and is passed on to the caller, as later steps depend
     ''' on earlier ranges and the table existing.
     ''' </summary>
     Friend Shared Sub TGPPOForm_Format(ByVal activeWorkbook As Excel.Workbook, ByVal newWorksheet As Excel.Worksheet)
@@ -105,7 +105,7 @@ Partial Public Class TGPExcelForms
                 .Select()
             End With
         Catch ex As Exception
-
+            Throw
         End Try
     End Sub
 End Class
