@@ -136,7 +136,7 @@ Partial Public Class TGPExcelForms
             rng = CType(newWorksheet, _Worksheet).Range("D16:D31")
             ' D16 is relative to the range's top-left cell, so each row tests its own cell.
             ' Trailing spaces are not counted: "ABC  " has length 3.
-            rng.FormatConditions.Add(Type:=XlFormatConditionType.xlExpression, Formula1:="=LEN(RTRIM(D16))>30")
+            rng.FormatConditions.Add(Type:=XlFormatConditionType.xlExpression, Formula1:="=LEN(TRIM(D16))>30")
             rng.FormatConditions(rng.FormatConditions.Count).SetFirstPriority
             With (rng.FormatConditions(1).Font)
                 .Color = -16777024
@@ -221,7 +221,7 @@ Partial Public Class TGPExcelForms
             End With
 
             rng = CType(newWorksheet, _Worksheet).Range("G8")
-            rng.FormatConditions.Add(Type:=XlFormatConditionType.xlExpression, Formula1:="=LEN(RTRIM(G8))>30")
+            rng.FormatConditions.Add(Type:=XlFormatConditionType.xlExpression, Formula1:="=LEN(TRIM(G8))>30")
             rng.FormatConditions(rng.FormatConditions.Count).SetFirstPriority
             With (rng.FormatConditions(1).Font)
                 .Color = -16777024
@@ -230,7 +230,7 @@ Partial Public Class TGPExcelForms
             rng.FormatConditions(1).StopIfTrue = False
 
             rng = CType(newWorksheet, _Worksheet).Range("G9")
-            rng.FormatConditions.Add(Type:=XlFormatConditionType.xlExpression, Formula1:="=LEN(RTRIM(G9))>30")
+            rng.FormatConditions.Add(Type:=XlFormatConditionType.xlExpression, Formula1:="=LEN(TRIM(G9))>30")
             rng.FormatConditions(rng.FormatConditions.Count).SetFirstPriority
             With (rng.FormatConditions(1).Font)
                 .Color = -16777024
@@ -239,7 +239,7 @@ Partial Public Class TGPExcelForms
             rng.FormatConditions(1).StopIfTrue = False
 
             rng = CType(newWorksheet, _Worksheet).Range("D9")
-            rng.FormatConditions.Add(Type:=XlFormatConditionType.xlExpression, Formula1:="=LEN(RTRIM(D9))>30")
+            rng.FormatConditions.Add(Type:=XlFormatConditionType.xlExpression, Formula1:="=LEN(TRIM(D9))>30")
             rng.FormatConditions(rng.FormatConditions.Count).SetFirstPriority
             With (rng.FormatConditions(1).Font)
                 .Color = -16777024
