@@ -92,8 +92,8 @@ Partial Public Class TGPFunctions
 
                             SELECT @CompanyID = COALESCE(@CompanyID, 0),
                                    @dp_CurrentDate = CONVERT(DATE, Getdate()),
-                                   @dp_BeginingofWeek = Dateadd(day, 2 - Datepart(weekday, Getdate()), Cast(Getdate() AS DATE)),
-                                   @dp_EndofWeek = Dateadd(day, 8 - Datepart(weekday, Getdate()), Cast(Getdate() AS DATE)),
+                                   @dp_BeginingofWeek = Dateadd(day, -((Datepart(weekday, Getdate()) + @@DATEFIRST - 2) % 7), Cast(Getdate() AS DATE)),
+                                   @dp_EndofWeek = Dateadd(day, 6 - ((Datepart(weekday, Getdate()) + @@DATEFIRST - 2) % 7), Cast(Getdate() AS DATE)),
                                    @dp_BeginingofMonth = Dateadd(month, Datediff(month, 0, Getdate()), 0),
                                    @dp_EndofMonth = Dateadd (dd, -1, Dateadd(mm, Datediff(mm, 0, Getdate()) + 1, 0)),
                                    @dp_BeginningofPeriod = Dateadd(month, Datediff(month, 0, Getdate()), 0),
@@ -663,19 +663,19 @@ Partial Public Class TGPFunctions
                                                 + ']' + Char(9) + CASE ASI_Field_Comparison_1 
                                                             WHEN 0 THEN 
                                                                 CASE ASI_Search_Type_1 
-                                                                    WHEN 1 THEN ' LIKE ''%' + @dStartValue + '%''' 
-                                                                    WHEN 2 THEN ' = ''' + @dStartValue + '''' 
-                                                                    WHEN 3 THEN ' LIKE ''' + @dStartValue + '%''' 
-                                                                    WHEN 4 THEN ' BETWEEN ''' + @dStartValue + ''' AND ''' + @dEndValue + '''' 
-                                                                    WHEN 5 THEN ' <> ''' + @dStartValue + '''' 
-                                                                    WHEN 6 THEN ' > ''' + @dStartValue + '''' 
-                                                                    WHEN 7 THEN ' < ''' + @dStartValue + '''' 
+                                                                    WHEN 1 THEN ' LIKE ''%' + Replace(@dStartValue, '''', '''''') + '%''' 
+                                                                    WHEN 2 THEN ' = ''' + Replace(@dStartValue, '''', '''''') + '''' 
+                                                                    WHEN 3 THEN ' LIKE ''' + Replace(@dStartValue, '''', '''''') + '%''' 
+                                                                    WHEN 4 THEN ' BETWEEN ''' + Replace(@dStartValue, '''', '''''') + ''' AND ''' + Replace(@dEndValue, '''', '''''') + '''' 
+                                                                    WHEN 5 THEN ' <> ''' + Replace(@dStartValue, '''', '''''') + '''' 
+                                                                    WHEN 6 THEN ' > ''' + Replace(@dStartValue, '''', '''''') + '''' 
+                                                                    WHEN 7 THEN ' < ''' + Replace(@dStartValue, '''', '''''') + '''' 
                                                                 END 
                                                              ELSE 
                                                                 CASE ASI_Search_Type_1 
                                                                     WHEN 1 THEN ' LIKE ''%''' + '+[' + Rtrim(A20_1.ASI_Field_Name) + ']+' + '''%''' 
                                                                     WHEN 2 THEN ' = ' + '[' + Rtrim(A20_1.ASI_Field_Name) + ']' + '' 
-                                                                    WHEN 3 THEN ' LIKE ' + '[' + Rtrim(A20_1.ASI_Field_Name) + ']' + '''%''' 
+                                                                    WHEN 3 THEN ' LIKE ' + '[' + Rtrim(A20_1.ASI_Field_Name) + ']+' + '''%''' 
                                                                     WHEN 4 THEN ' BETWEEN ' + '[' + Rtrim(A20_1.ASI_Field_Name) + ']' + ' AND ' + '[' + Rtrim(A20_2.ASI_Field_Name) + ']' + '' 
                                                                     WHEN 5 THEN ' <> ' + '[' + Rtrim(A20_1.ASI_Field_Name) + ']' + '' 
                                                                     WHEN 6 THEN ' > ' + '[' + Rtrim(A20_1.ASI_Field_Name) + ']' + '' 
@@ -716,6 +716,7 @@ Partial Public Class TGPFunctions
                             WHERE  ASI_Favorite_Type = @tASIFavoriteType
                                    AND ASI_Field_Number = @tASIFieldList2
                                    AND ASI_Favorite_Dict_ID IN ( @DictionaryID, 3830 )
+                            ORDER BY IIF(ASI_Favorite_Dict_ID = @DictionaryID, 0, 1)
 
                             SELECT @ProcStartDate = CASE @tASIStartDateTokenDDL2
                                                       WHEN 1 THEN @tASIStartDate2
@@ -823,10 +824,10 @@ Partial Public Class TGPFunctions
 
                             SELECT @TGPWhere2 = '['
                                                 + Replace(Rtrim(A20.ASI_Field_Name), '''', '')
-                                                + ']'  + Char(9) + CASE ASI_Field_Comparison_2 WHEN 0 THEN CASE ASI_Search_Type_2 WHEN 1 THEN ' LIKE ''%' + @dStartValue + '%''' WHEN 2 THEN ' = ''' + @dStartValue + '''' WHEN 3 THEN ' LIKE ''' + @dStartValue + '%''' WHEN 4 THEN ' BETWEEN ''' +
-                                                       @dStartValue + ''' AND ''' + @dEndValue + '''' WHEN 5 THEN ' <> ''' + @dStartValue + '''' WHEN 6 THEN ' > ''' + @dStartValue + '''' WHEN 7 THEN ' < ''' + @dStartValue + '''' END ELSE CASE ASI_Search_Type_2 WHEN 1 THEN
+                                                + ']'  + Char(9) + CASE ASI_Field_Comparison_2 WHEN 0 THEN CASE ASI_Search_Type_2 WHEN 1 THEN ' LIKE ''%' + Replace(@dStartValue, '''', '''''') + '%''' WHEN 2 THEN ' = ''' + Replace(@dStartValue, '''', '''''') + '''' WHEN 3 THEN ' LIKE ''' + Replace(@dStartValue, '''', '''''') + '%''' WHEN 4 THEN ' BETWEEN ''' +
+                                                       Replace(@dStartValue, '''', '''''') + ''' AND ''' + Replace(@dEndValue, '''', '''''') + '''' WHEN 5 THEN ' <> ''' + Replace(@dStartValue, '''', '''''') + '''' WHEN 6 THEN ' > ''' + Replace(@dStartValue, '''', '''''') + '''' WHEN 7 THEN ' < ''' + Replace(@dStartValue, '''', '''''') + '''' END ELSE CASE ASI_Search_Type_2 WHEN 1 THEN
                                                 ' LIKE ''%''' +
-                                                       '+[' + Rtrim(A20_1.ASI_Field_Name) + ']+' + '''%''' WHEN 2 THEN ' = ' + '[' + Rtrim(A20_1.ASI_Field_Name) + ']' + '' WHEN 3 THEN ' LIKE ' + '[' + Rtrim(A20_1.ASI_Field_Name) + ']' + '''%''' WHEN 4 THEN ' BETWEEN ' + '[' +
+                                                       '+[' + Rtrim(A20_1.ASI_Field_Name) + ']+' + '''%''' WHEN 2 THEN ' = ' + '[' + Rtrim(A20_1.ASI_Field_Name) + ']' + '' WHEN 3 THEN ' LIKE ' + '[' + Rtrim(A20_1.ASI_Field_Name) + ']+' + '''%''' WHEN 4 THEN ' BETWEEN ' + '[' +
                                                        Rtrim(A20_1.ASI_Field_Name) + ']' + ' AND ' + '[' + Rtrim(A20_2.ASI_Field_Name) + ']' + '' WHEN 5 THEN ' <> ' + '[' + Rtrim(A20_1.ASI_Field_Name) + ']' + '' WHEN 6 THEN ' > ' + '[' + Rtrim(A20_1.ASI_Field_Name) + ']' + '' WHEN 7
                                                 THEN
                                                        ' < ' + '[' + Rtrim(
@@ -865,6 +866,7 @@ Partial Public Class TGPFunctions
                             WHERE  ASI_Favorite_Type = @tASIFavoriteType
                                    AND ASI_Field_Number = @tASIFieldList3
                                    AND ASI_Favorite_Dict_ID IN ( @DictionaryID, 3830 )
+                            ORDER BY IIF(ASI_Favorite_Dict_ID = @DictionaryID, 0, 1)
 
                             SELECT @ProcStartDate = CASE @tASIStartDateTokenDDL3
                                                       WHEN 1 THEN @tASIStartDate3
@@ -972,10 +974,10 @@ Partial Public Class TGPFunctions
 
                             SELECT @TGPWhere3 = '['
                                                 + Replace(Rtrim(A20.ASI_Field_Name), '''', '')
-                                                + ']'  + Char(9) + CASE ASI_Field_Comparison_3 WHEN 0 THEN CASE ASI_Search_Type_3 WHEN 1 THEN ' LIKE ''%' + @dStartValue + '%''' WHEN 2 THEN ' = ''' + @dStartValue + '''' WHEN 3 THEN ' LIKE ''' + @dStartValue + '%''' WHEN 4 THEN ' BETWEEN ''' +
-                                                       @dStartValue + ''' AND ''' + @dEndValue + '''' WHEN 5 THEN ' <> ''' + @dStartValue + '''' WHEN 6 THEN ' > ''' + @dStartValue + '''' WHEN 7 THEN ' < ''' + @dStartValue + '''' END ELSE CASE ASI_Search_Type_3 WHEN 1 THEN
+                                                + ']'  + Char(9) + CASE ASI_Field_Comparison_3 WHEN 0 THEN CASE ASI_Search_Type_3 WHEN 1 THEN ' LIKE ''%' + Replace(@dStartValue, '''', '''''') + '%''' WHEN 2 THEN ' = ''' + Replace(@dStartValue, '''', '''''') + '''' WHEN 3 THEN ' LIKE ''' + Replace(@dStartValue, '''', '''''') + '%''' WHEN 4 THEN ' BETWEEN ''' +
+                                                       Replace(@dStartValue, '''', '''''') + ''' AND ''' + Replace(@dEndValue, '''', '''''') + '''' WHEN 5 THEN ' <> ''' + Replace(@dStartValue, '''', '''''') + '''' WHEN 6 THEN ' > ''' + Replace(@dStartValue, '''', '''''') + '''' WHEN 7 THEN ' < ''' + Replace(@dStartValue, '''', '''''') + '''' END ELSE CASE ASI_Search_Type_3 WHEN 1 THEN
                                                 ' LIKE ''%''' +
-                                                       '+[' + Rtrim(A20_1.ASI_Field_Name) + ']+' + '''%''' WHEN 2 THEN ' = ' + '[' + Rtrim(A20_1.ASI_Field_Name) + ']' + '' WHEN 3 THEN ' LIKE ' + '[' + Rtrim(A20_1.ASI_Field_Name) + ']' + '''%''' WHEN 4 THEN ' BETWEEN ' + '[' +
+                                                       '+[' + Rtrim(A20_1.ASI_Field_Name) + ']+' + '''%''' WHEN 2 THEN ' = ' + '[' + Rtrim(A20_1.ASI_Field_Name) + ']' + '' WHEN 3 THEN ' LIKE ' + '[' + Rtrim(A20_1.ASI_Field_Name) + ']+' + '''%''' WHEN 4 THEN ' BETWEEN ' + '[' +
                                                        Rtrim(A20_1.ASI_Field_Name) + ']' + ' AND ' + '[' + Rtrim(A20_2.ASI_Field_Name) + ']' + '' WHEN 5 THEN ' <> ' + '[' + Rtrim(A20_1.ASI_Field_Name) + ']' + '' WHEN 6 THEN ' > ' + '[' + Rtrim(A20_1.ASI_Field_Name) + ']' + '' WHEN 7
                                                 THEN
                                                        ' < ' + '[' + Rtrim(
@@ -1124,19 +1126,19 @@ Partial Public Class TGPFunctions
                                                 + ']'  + Char(9) + CASE ASI_Field_Comparison_4 
                                                         WHEN 0 THEN 
                                                             CASE ASI_Search_Type_4 
-                                                                WHEN 1 THEN ' LIKE ''%' + @dStartValue + '%''' 
-                                                                WHEN 2 THEN ' = ''' + @dStartValue + '''' 
-                                                                WHEN 3 THEN ' LIKE ''' + @dStartValue + '%''' 
-                                                                WHEN 4 THEN ' BETWEEN ''' + @dStartValue + ''' AND ''' + @dEndValue + '''' 
-                                                                WHEN 5 THEN ' <> ''' + @dStartValue + '''' 
-                                                                WHEN 6 THEN ' > ''' + @dStartValue + '''' 
-                                                                WHEN 7 THEN ' < ''' + @dStartValue + '''' 
+                                                                WHEN 1 THEN ' LIKE ''%' + Replace(@dStartValue, '''', '''''') + '%''' 
+                                                                WHEN 2 THEN ' = ''' + Replace(@dStartValue, '''', '''''') + '''' 
+                                                                WHEN 3 THEN ' LIKE ''' + Replace(@dStartValue, '''', '''''') + '%''' 
+                                                                WHEN 4 THEN ' BETWEEN ''' + Replace(@dStartValue, '''', '''''') + ''' AND ''' + Replace(@dEndValue, '''', '''''') + '''' 
+                                                                WHEN 5 THEN ' <> ''' + Replace(@dStartValue, '''', '''''') + '''' 
+                                                                WHEN 6 THEN ' > ''' + Replace(@dStartValue, '''', '''''') + '''' 
+                                                                WHEN 7 THEN ' < ''' + Replace(@dStartValue, '''', '''''') + '''' 
                                                             END 
                                                            ELSE 
                                                             CASE ASI_Search_Type_4 
                                                                 WHEN 1 THEN ' LIKE ''%''' + '+[' + Rtrim(A20_1.ASI_Field_Name) + ']+' + '''%''' 
                                                                 WHEN 2 THEN ' = ' + '[' + Rtrim(A20_1.ASI_Field_Name) + ']' + '' 
-                                                                WHEN 3 THEN ' LIKE ' + '[' + Rtrim(A20_1.ASI_Field_Name) + ']' + '''%''' 
+                                                                WHEN 3 THEN ' LIKE ' + '[' + Rtrim(A20_1.ASI_Field_Name) + ']+' + '''%''' 
                                                                 WHEN 4 THEN ' BETWEEN ' + '[' + Rtrim(A20_1.ASI_Field_Name) + ']' + ' AND ' + '[' + Rtrim(A20_2.ASI_Field_Name) + ']' + '' 
                                                                 WHEN 5 THEN ' <> ' + '[' + Rtrim(A20_1.ASI_Field_Name) + ']' + '' 
                                                                 WHEN 6 THEN ' > ' + '[' + Rtrim(A20_1.ASI_Field_Name) + ']' + '' 

@@ -61,6 +61,15 @@ Public Class SmarterTests
         Assert.StartsWith("Filter: ([City]", CStr(sh.Cells(1, 1).Value))
         Assert.Equal({"Chicago", "Chicago"}, {sh.Cells(4, 3).Value, sh.Cells(5, 3).Value})
         Assert.Null(sh.Cells(6, 1).Value)
+
+        ' A saved value holding a quote is matched as it is.
+        Scalar(TitaniumGP.sConnSysDB, "UPDATE ASIEXP81 SET ASI_String_Start_1 = 'Coeur d''Alene' WHERE ASI_Favorite_Name = 'Chicago Customers'")
+        Try
+            Assert.Empty(Answering(DialogResult.OK, Sub() TitaniumGP.uTaskPaneSmarterList.RunFavorite(ws)))
+            Assert.Equal("0", Prop(Globals.ThisAddIn.Application.ActiveSheet, "TGPSL_Records"))
+        Finally
+            Scalar(TitaniumGP.sConnSysDB, "UPDATE ASIEXP81 SET ASI_String_Start_1 = 'Chicago' WHERE ASI_Favorite_Name = 'Chicago Customers'")
+        End Try
     End Sub
 
     <Fact>

@@ -706,6 +706,7 @@ Public Class Session
                     Case "@@ROWCOUNT" : Return RowCount.ToString()
                     Case "@@TRANCOUNT" : Return TranDepth.ToString()
                     Case "@@SPID" : Return Spid.ToString()
+                    Case "@@DATEFIRST" : Return "7"
                     Case "@@IDENTITY" : Return "last_insert_rowid()"
                     Case "@@ERROR" : Return "0"
                     Case "@@SERVERNAME" : Return "'127.0.0.1'"
