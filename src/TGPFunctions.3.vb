@@ -84,8 +84,8 @@ Partial Public Class TGPFunctions
 
                             SELECT @CompanyID = COALESCE(@CompanyID, 0),
                                    @dp_CurrentDate = CONVERT(DATE, Getdate()),
-                                   @dp_BeginingofWeek = Dateadd(day, 2 - Datepart(weekday, Getdate()), Cast(Getdate() AS DATE)),
-                                   @dp_EndofWeek = Dateadd(day, 8 - Datepart(weekday, Getdate()), Cast(Getdate() AS DATE)),
+                                   @dp_BeginingofWeek = Dateadd(day, -((Datepart(weekday, Getdate()) + @@DATEFIRST - 2) % 7), Cast(Getdate() AS DATE)),
+                                   @dp_EndofWeek = Dateadd(day, 6 - ((Datepart(weekday, Getdate()) + @@DATEFIRST - 2) % 7), Cast(Getdate() AS DATE)),
                                    @dp_BeginingofMonth = Dateadd(month, Datediff(month, 0, Getdate()), 0),
                                    @dp_EndofMonth = Dateadd (dd, -1, Dateadd(mm, Datediff(mm, 0, Getdate()) + 1, 0)),
                                    @dp_BeginningofPeriod = Dateadd(month, Datediff(month, 0, Getdate()), 0),
@@ -658,7 +658,7 @@ Partial Public Class TGPFunctions
                                                                 CASE ASI_Search_Type_1 
                                                                     WHEN 1 THEN ' LIKE ''%''' + '+[' + Rtrim(A101_1.ADHFieldDisplayName) + ']+' + '''%''' 
                                                                     WHEN 2 THEN ' = ' + '[' + Rtrim(A101_1.ADHFieldDisplayName) + ']' + '' 
-                                                                    WHEN 3 THEN ' LIKE ' + '[' + Rtrim(A101_1.ADHFieldDisplayName) + ']' + '''%''' 
+                                                                    WHEN 3 THEN ' LIKE ' + '[' + Rtrim(A101_1.ADHFieldDisplayName) + ']+' + '''%''' 
                                                                     WHEN 4 THEN ' BETWEEN ' + '[' + Rtrim(A101_1.ADHFieldDisplayName) + ']' + ' AND ' + '[' + Rtrim(A101_2.ADHFieldDisplayName) + ']' + '' 
                                                                     WHEN 5 THEN ' <> ' + '[' + Rtrim(A101_1.ADHFieldDisplayName) + ']' + '' 
                                                                     WHEN 6 THEN ' > ' + '[' + Rtrim(A101_1.ADHFieldDisplayName) + ']' + '' 
@@ -810,7 +810,7 @@ Partial Public Class TGPFunctions
                                                 + ']' + CASE ASI_Field_Comparison_2 WHEN 0 THEN CASE ASI_Search_Type_2 WHEN 1 THEN ' LIKE ''%' + Replace(@dStartValue, '''', '''''') + '%''' WHEN 2 THEN ' = ''' + Replace(@dStartValue, '''', '''''') + '''' WHEN 3 THEN ' LIKE ''' + Replace(@dStartValue, '''', '''''') + '%''' WHEN 4 THEN ' BETWEEN ''' +
                                                        Replace(@dStartValue, '''', '''''') + ''' AND ''' + Replace(@dEndValue, '''', '''''') + '''' WHEN 5 THEN ' <> ''' + Replace(@dStartValue, '''', '''''') + '''' WHEN 6 THEN ' > ''' + Replace(@dStartValue, '''', '''''') + '''' WHEN 7 THEN ' < ''' + Replace(@dStartValue, '''', '''''') + '''' END ELSE CASE ASI_Search_Type_2 WHEN 1 THEN
                                                 ' LIKE ''%''' +
-                                                       '+[' + Rtrim(A101_1.ADHFieldDisplayName) + ']+' + '''%''' WHEN 2 THEN ' = ' + '[' + Rtrim(A101_1.ADHFieldDisplayName) + ']' + '' WHEN 3 THEN ' LIKE ' + '[' + Rtrim(A101_1.ADHFieldDisplayName) + ']' + '''%''' WHEN 4 THEN ' BETWEEN ' + '[' +
+                                                       '+[' + Rtrim(A101_1.ADHFieldDisplayName) + ']+' + '''%''' WHEN 2 THEN ' = ' + '[' + Rtrim(A101_1.ADHFieldDisplayName) + ']' + '' WHEN 3 THEN ' LIKE ' + '[' + Rtrim(A101_1.ADHFieldDisplayName) + ']+' + '''%''' WHEN 4 THEN ' BETWEEN ' + '[' +
                                                        Rtrim(A101_1.ADHFieldDisplayName) + ']' + ' AND ' + '[' + Rtrim(A101_2.ADHFieldDisplayName) + ']' + '' WHEN 5 THEN ' <> ' + '[' + Rtrim(A101_1.ADHFieldDisplayName) + ']' + '' WHEN 6 THEN ' > ' + '[' + Rtrim(A101_1.ADHFieldDisplayName) + ']' + '' WHEN 7
                                                 THEN
                                                        ' < ' + '[' + Rtrim(
@@ -958,7 +958,7 @@ Partial Public Class TGPFunctions
                                                 + ']' + CASE ASI_Field_Comparison_3 WHEN 0 THEN CASE ASI_Search_Type_3 WHEN 1 THEN ' LIKE ''%' + Replace(@dStartValue, '''', '''''') + '%''' WHEN 2 THEN ' = ''' + Replace(@dStartValue, '''', '''''') + '''' WHEN 3 THEN ' LIKE ''' + Replace(@dStartValue, '''', '''''') + '%''' WHEN 4 THEN ' BETWEEN ''' +
                                                        Replace(@dStartValue, '''', '''''') + ''' AND ''' + Replace(@dEndValue, '''', '''''') + '''' WHEN 5 THEN ' <> ''' + Replace(@dStartValue, '''', '''''') + '''' WHEN 6 THEN ' > ''' + Replace(@dStartValue, '''', '''''') + '''' WHEN 7 THEN ' < ''' + Replace(@dStartValue, '''', '''''') + '''' END ELSE CASE ASI_Search_Type_3 WHEN 1 THEN
                                                 ' LIKE ''%''' +
-                                                       '+[' + Rtrim(A101_1.ADHFieldDisplayName) + ']+' + '''%''' WHEN 2 THEN ' = ' + '[' + Rtrim(A101_1.ADHFieldDisplayName) + ']' + '' WHEN 3 THEN ' LIKE ' + '[' + Rtrim(A101_1.ADHFieldDisplayName) + ']' + '''%''' WHEN 4 THEN ' BETWEEN ' + '[' +
+                                                       '+[' + Rtrim(A101_1.ADHFieldDisplayName) + ']+' + '''%''' WHEN 2 THEN ' = ' + '[' + Rtrim(A101_1.ADHFieldDisplayName) + ']' + '' WHEN 3 THEN ' LIKE ' + '[' + Rtrim(A101_1.ADHFieldDisplayName) + ']+' + '''%''' WHEN 4 THEN ' BETWEEN ' + '[' +
                                                        Rtrim(A101_1.ADHFieldDisplayName) + ']' + ' AND ' + '[' + Rtrim(A101_2.ADHFieldDisplayName) + ']' + '' WHEN 5 THEN ' <> ' + '[' + Rtrim(A101_1.ADHFieldDisplayName) + ']' + '' WHEN 6 THEN ' > ' + '[' + Rtrim(A101_1.ADHFieldDisplayName) + ']' + '' WHEN 7
                                                 THEN
                                                        ' < ' + '[' + Rtrim(
@@ -1107,7 +1107,7 @@ Partial Public Class TGPFunctions
                                                 + ']' + CASE ASI_Field_Comparison_4 WHEN 0 THEN CASE ASI_Search_Type_4 WHEN 1 THEN ' LIKE ''%' + Replace(@dStartValue, '''', '''''') + '%''' WHEN 2 THEN ' = ''' + Replace(@dStartValue, '''', '''''') + '''' WHEN 3 THEN ' LIKE ''' + Replace(@dStartValue, '''', '''''') + '%''' WHEN 4 THEN ' BETWEEN ''' +
                                                        Replace(@dStartValue, '''', '''''') + ''' AND ''' + Replace(@dEndValue, '''', '''''') + '''' WHEN 5 THEN ' <> ''' + Replace(@dStartValue, '''', '''''') + '''' WHEN 6 THEN ' > ''' + Replace(@dStartValue, '''', '''''') + '''' WHEN 7 THEN ' < ''' + Replace(@dStartValue, '''', '''''') + '''' END ELSE CASE ASI_Search_Type_4 WHEN 1 THEN
                                                 ' LIKE ''%''' +
-                                                       '+[' + Rtrim(A101_1.ADHFieldDisplayName) + ']+' + '''%''' WHEN 2 THEN ' = ' + '[' + Rtrim(A101_1.ADHFieldDisplayName) + ']' + '' WHEN 3 THEN ' LIKE ' + '[' + Rtrim(A101_1.ADHFieldDisplayName) + ']' + '''%''' WHEN 4 THEN ' BETWEEN ' + '[' +
+                                                       '+[' + Rtrim(A101_1.ADHFieldDisplayName) + ']+' + '''%''' WHEN 2 THEN ' = ' + '[' + Rtrim(A101_1.ADHFieldDisplayName) + ']' + '' WHEN 3 THEN ' LIKE ' + '[' + Rtrim(A101_1.ADHFieldDisplayName) + ']+' + '''%''' WHEN 4 THEN ' BETWEEN ' + '[' +
                                                        Rtrim(A101_1.ADHFieldDisplayName) + ']' + ' AND ' + '[' + Rtrim(A101_2.ADHFieldDisplayName) + ']' + '' WHEN 5 THEN ' <> ' + '[' + Rtrim(A101_1.ADHFieldDisplayName) + ']' + '' WHEN 6 THEN ' > ' + '[' + Rtrim(A101_1.ADHFieldDisplayName) + ']' + '' WHEN 7
                                                 THEN
                                                        ' < ' + '[' + Rtrim(
