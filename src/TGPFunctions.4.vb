@@ -124,7 +124,7 @@ Partial Public Class TGPFunctions
   ''' </summary>
   Public Shared Function GetFromGP_ColumnsSLD(A81RowID As Integer, AllColumns As String, Optional bForControl As Boolean = False) As String
     'Get column list for a seledted Smartlist
-    Dim fnctReturn As String = "    DECLARE @SQLScript varchar(4000) = '',
+    Dim fnctReturn As String = "    DECLARE @SQLScript nvarchar(max) = '',
                         @sDataTypes    varchar(4000) = '',
                         @PhysicalTables nvarchar(max) = '',
                         @PhysicalFields nvarchar(max) = '',
