@@ -28,7 +28,7 @@ SELECT TOP 1000000 -- Include number of rows to allow ORDER BY clause inside the
 		, Coalesce(DebitBeg-CreditBeg,0)                                Begining_Balance
 
 
-		, CONVERT(numeric(15,1),Coalesce(DebitJan,0))                   January_Debit
+		, Coalesce(DebitJan,0)                                          January_Debit
 		, Coalesce(-CreditJan,0)                                        January_Credit
 		, Coalesce(DebitJan-CreditJan,0)                                January_NetChange
 		, Coalesce(DebitBeg-CreditBeg,0) 
@@ -49,10 +49,9 @@ SELECT TOP 1000000 -- Include number of rows to allow ORDER BY clause inside the
 			+ Coalesce(DebitFeb -CreditFeb,0) 
 			+ Coalesce(DebitMar -CreditMar,0)                           March_Ending
 
-		, Coalesce(DebitJan+DebitFeb+DebitMar,0)                        QTR1_Debit
-		, Coalesce(-CreditJan-CreditFeb-CreditMar,0)                    QTR1_Credit
-		, Coalesce(DebitJan+DebitFeb+DebitMar 
-			-(-CreditJan-CreditFeb-CreditMar),0)                        QTR1_Netchange
+		, Coalesce(DebitJan,0)+Coalesce(DebitFeb,0)+Coalesce(DebitMar,0) QTR1_Debit
+		, Coalesce(-CreditJan,0)+Coalesce(-CreditFeb,0)+Coalesce(-CreditMar,0) QTR1_Credit
+		, Coalesce(DebitJan-CreditJan,0)+Coalesce(DebitFeb-CreditFeb,0)+Coalesce(DebitMar-CreditMar,0)  QTR1_Netchange
 		, Coalesce(DebitBeg-CreditBeg,0) 
 			+ Coalesce(DebitJan-CreditJan,0)  
 			+ Coalesce(DebitFeb -CreditFeb,0) 
@@ -91,14 +90,12 @@ SELECT TOP 1000000 -- Include number of rows to allow ORDER BY clause inside the
 			+ Coalesce(DebitJun -CreditJun,0)                           June_Ending
 
 
-		, Coalesce(DebitJan+DebitFeb+DebitMar
-					+DebitApr+DebitMay+DebitJun,0)                      QTR2_Debit
-		, Coalesce(-CreditJan-CreditFeb-CreditMar
-					-CreditApr-CreditMay-CreditJun,0)                   QTR2_Credit
-		, Coalesce(DebitJan+DebitFeb+DebitMar
-					+DebitApr+DebitMay+DebitJun
-				-(-CreditJan-CreditFeb-CreditMar
-					-CreditApr-CreditMay-CreditJun),0)                  QTR2_Netchange
+		, Coalesce(DebitJan,0)+Coalesce(DebitFeb,0)+Coalesce(DebitMar,0)
+					+Coalesce(DebitApr,0)+Coalesce(DebitMay,0)+Coalesce(DebitJun,0) QTR2_Debit
+		, Coalesce(-CreditJan,0)+Coalesce(-CreditFeb,0)+Coalesce(-CreditMar,0)
+					+Coalesce(-CreditApr,0)+Coalesce(-CreditMay,0)+Coalesce(-CreditJun,0) QTR2_Credit
+		, Coalesce(DebitJan-CreditJan,0)+Coalesce(DebitFeb-CreditFeb,0)+Coalesce(DebitMar-CreditMar,0)
+			+Coalesce(DebitApr-CreditApr,0)+Coalesce(DebitMay-CreditMay,0)+Coalesce(DebitJun-CreditJun,0)  QTR2_Netchange
 		, Coalesce(DebitBeg-CreditBeg,0) 
 			+ Coalesce(DebitJan -CreditJan,0)  
 			+ Coalesce(DebitFeb -CreditFeb,0) 
@@ -152,18 +149,15 @@ SELECT TOP 1000000 -- Include number of rows to allow ORDER BY clause inside the
 
 
 
-		, Coalesce(DebitJan+DebitFeb+DebitMar
-					+DebitApr+DebitMay+DebitJun
-					+DebitJul+DebitAug+DebitSep,0)                      QTR3_Debit
-		, Coalesce(-CreditJan-CreditFeb-CreditMar
-					-CreditApr-CreditMay-CreditJun
-					-CreditJul-CreditAug-CreditSep,0)                   QTR3_Credit
-		, Coalesce(DebitJan+DebitFeb+DebitMar
-					+DebitApr+DebitMay+DebitJun
-					+DebitJul+DebitAug+DebitSep
-				-(-CreditJan-CreditFeb-CreditMar
-					-CreditApr-CreditMay-CreditJun
-					-CreditJul-CreditAug-CreditSep),0)                  QTR3_Netchange
+		, Coalesce(DebitJan,0)+Coalesce(DebitFeb,0)+Coalesce(DebitMar,0)
+					+Coalesce(DebitApr,0)+Coalesce(DebitMay,0)+Coalesce(DebitJun,0)
+					+Coalesce(DebitJul,0)+Coalesce(DebitAug,0)+Coalesce(DebitSep,0) QTR3_Debit
+		, Coalesce(-CreditJan,0)+Coalesce(-CreditFeb,0)+Coalesce(-CreditMar,0)
+					+Coalesce(-CreditApr,0)+Coalesce(-CreditMay,0)+Coalesce(-CreditJun,0)
+					+Coalesce(-CreditJul,0)+Coalesce(-CreditAug,0)+Coalesce(-CreditSep,0) QTR3_Credit
+		, Coalesce(DebitJan-CreditJan,0)+Coalesce(DebitFeb-CreditFeb,0)+Coalesce(DebitMar-CreditMar,0)
+			+Coalesce(DebitApr-CreditApr,0)+Coalesce(DebitMay-CreditMay,0)+Coalesce(DebitJun-CreditJun,0)
+			+Coalesce(DebitJul-CreditJul,0)+Coalesce(DebitAug-CreditAug,0)+Coalesce(DebitSep-CreditSep,0)  QTR3_Netchange
 		, Coalesce(DebitBeg - CreditBeg,0) 
 			+ Coalesce(DebitJan -CreditJan,0)  
 			+ Coalesce(DebitFeb -CreditFeb,0) 
@@ -225,22 +219,18 @@ SELECT TOP 1000000 -- Include number of rows to allow ORDER BY clause inside the
 			+ Coalesce(DebitDec -CreditDec,0)							Ending_December
 
 
-		, Coalesce(DebitJan+DebitFeb+DebitMar
-					+DebitApr+DebitMay+DebitJun
-					+DebitJul+DebitAug+DebitSep
-					+DebitOct+DebitNov+DebitDec,0)                      QTR4_Debit
-		, Coalesce(-CreditJan-CreditFeb-CreditMar
-					-CreditApr-CreditMay-CreditJun
-					-CreditJul-CreditAug-CreditSep
-					-CreditOct-CreditNov-CreditDec,0)                   QTR4_Credit
-		, Coalesce(DebitJan+DebitFeb+DebitMar
-					+DebitApr+DebitMay+DebitJun
-					+DebitJul+DebitAug+DebitSep
-					+DebitOct+DebitNov+DebitDec
-				-(-CreditJan-CreditFeb-CreditMar
-					-CreditApr-CreditMay-CreditJun
-					-CreditJul-CreditAug-CreditSep
-					-CreditOct-CreditNov-CreditDec),0)                  QTR4_Netchange
+		, Coalesce(DebitJan,0)+Coalesce(DebitFeb,0)+Coalesce(DebitMar,0)
+					+Coalesce(DebitApr,0)+Coalesce(DebitMay,0)+Coalesce(DebitJun,0)
+					+Coalesce(DebitJul,0)+Coalesce(DebitAug,0)+Coalesce(DebitSep,0)
+					+Coalesce(DebitOct,0)+Coalesce(DebitNov,0)+Coalesce(DebitDec,0) QTR4_Debit
+		, Coalesce(-CreditJan,0)+Coalesce(-CreditFeb,0)+Coalesce(-CreditMar,0)
+					+Coalesce(-CreditApr,0)+Coalesce(-CreditMay,0)+Coalesce(-CreditJun,0)
+					+Coalesce(-CreditJul,0)+Coalesce(-CreditAug,0)+Coalesce(-CreditSep,0)
+					+Coalesce(-CreditOct,0)+Coalesce(-CreditNov,0)+Coalesce(-CreditDec,0) QTR4_Credit
+		, Coalesce(DebitJan-CreditJan,0)+Coalesce(DebitFeb-CreditFeb,0)+Coalesce(DebitMar-CreditMar,0)
+			+Coalesce(DebitApr-CreditApr,0)+Coalesce(DebitMay-CreditMay,0)+Coalesce(DebitJun-CreditJun,0)
+			+Coalesce(DebitJul-CreditJul,0)+Coalesce(DebitAug-CreditAug,0)+Coalesce(DebitSep-CreditSep,0)
+			+Coalesce(DebitOct-CreditOct,0)+Coalesce(DebitNov-CreditNov,0)+Coalesce(DebitDec-CreditDec,0)  QTR4_Netchange
 		, Coalesce(DebitBeg - CreditBeg,0) 
 			+ Coalesce(DebitJan -CreditJan,0)  
 			+ Coalesce(DebitFeb -CreditFeb,0) 
