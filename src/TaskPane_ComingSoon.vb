@@ -3,7 +3,9 @@ Imports Microsoft.Web.WebView2.Core
 Public Class TaskPane_ComingSoon
 
     Private Sub BtnOpenInBrowser_Click(sender As System.Object, e As System.EventArgs) Handles btnOpenInBrowser.Click
-        Process.Start(wbComingSoon.Source.ToString())
+        If wbComingSoon.Source IsNot Nothing Then
+            Process.Start(wbComingSoon.Source.ToString())
+        End If
         TitaniumGP.utaskCustomPaneComingSoon.Visible = False
 
     End Sub
@@ -15,7 +17,8 @@ Public Class TaskPane_ComingSoon
             ' Assigned only after initialization, because setting Source first would start
             ' WebView2 with its default environment instead of the temp-folder one.
             wbComingSoon.Source = (New System.Uri("https://addin.example/coming-soon/"))
-        Catch
+        Catch ex As Exception
+            System.Windows.Forms.MessageBox.Show(ex.Message)
         End Try
     End Sub
     Private Async Function InitializeCoreWebView2Async() As Task
@@ -29,6 +32,7 @@ Public Class TaskPane_ComingSoon
 
             Await wbComingSoon.EnsureCoreWebView2Async(oEnvironment)
         Catch
+            Throw
         End Try
     End Function
 End Class

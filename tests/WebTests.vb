@@ -119,7 +119,7 @@ Public Class WebTests
     Public Sub WhatsNewAndReportsOpenTheirPanes()
         AddIn()
         Dim rib = Globals.Ribbons.Ribbon1
-        rib.RbBtn_Help_WhstsNew.PerformClick()
+        Answering(DialogResult.OK, Sub() rib.RbBtn_Help_WhstsNew.PerformClick())
         Assert.True(TitaniumGP.utaskCustomPaneComingSoon.Visible)
         rib.RbBtn_Help_WhstsNew.PerformClick()
         Assert.False(TitaniumGP.utaskCustomPaneComingSoon.Visible)
