@@ -61,6 +61,9 @@ Public Class TaskPane_Reconciliation
             'check to make sure there is 1 record in the table
             If ARowInd < 1 Then
                 ARowInd = 1
+                If dgvReconcileValues.Rows.Count > 0 AndAlso dgvReconcileValues.Rows(0).Cells(0).Value IsNot Nothing AndAlso dgvReconcileValues.Rows(0).Cells(0).Value.ToString.Trim() <> "" Then
+                    ARowInd = dgvReconcileValues.Rows.Count
+                End If
             End If
 
             If ARowInd > 1 Then
@@ -108,6 +111,7 @@ Public Class TaskPane_Reconciliation
 
 
         Catch ex As FormatException
+            dgvReconcileValues.AllowUserToAddRows = True
             Call MessageBox.Show("The data you pasted is in the wrong format for the cell")
         End Try
 
@@ -146,7 +150,7 @@ Public Class TaskPane_Reconciliation
             If Not objListObj Is Nothing Then
 
                 ' The placeholder sits at index 0 and is selected below. If it is still chosen at
-                ' reconcile time, searchColumnIndex stays 0 unless a table column has that name.
+                ' reconcile time, the user is asked to select a column.
                 If objListObj.ListColumns.Count > 0 Then cmbReconcileColumns.Items.Add("Select column...")
                 For Each objListColumn As Microsoft.Office.Interop.Excel.ListColumn In
                 objListObj.ListColumns
@@ -179,7 +183,7 @@ Public Class TaskPane_Reconciliation
         Dim searchColumnIndex As Integer = 0
 
         Try
-            If cmbReconcileColumns.SelectedItem Is Nothing Then
+            If cmbReconcileColumns.SelectedItem Is Nothing OrElse cmbReconcileColumns.SelectedIndex = 0 Then
                 MessageBox.Show("Select a column from the dropdown to use to reconcile", "TGP+")
                 Exit Sub
             End If
@@ -226,13 +230,14 @@ Public Class TaskPane_Reconciliation
             ' column is removed, so StringList ends holding only the pasted values missing from
             ' the table.
             For Each rowC As Microsoft.Office.Interop.Excel.ListRow In objListObj.ListRows
-                If StringList.Find(Function(p) p = rowC.Range(1, x(cmbReconcileColumns.SelectedItem.ToString).Index).Value) <> "" Then
-                    StringList.Remove(rowC.Range(1, x(cmbReconcileColumns.SelectedItem.ToString).Index).Value)
+                If StringList.Find(Function(p) p = Convert.ToString(rowC.Range(1, x(cmbReconcileColumns.SelectedItem.ToString).Index).Value)) <> "" Then
+                    StringList.Remove(Convert.ToString(rowC.Range(1, x(cmbReconcileColumns.SelectedItem.ToString).Index).Value))
                 End If
 
             Next
 
             For Each rowC As DataGridViewRow In dgvReconcileValues.Rows
+                rowC.Cells(0).Style.BackColor = System.Drawing.Color.Empty
                 If rowC.Cells(0).Value IsNot Nothing Then
                     ' Both sides are trimmed here. Values still in StringList get the highlight.
                     If StringList.Find(Function(p) p.Trim = rowC.Cells(0).Value.ToString.Trim) <> "" Then

@@ -61,12 +61,15 @@ Public Class VerifyTests
         Assert.Empty(Answering(DialogResult.OK,
                                Sub()
                                    pane.Button2.PerformClick()
+                                   ' A second paste adds its value below the first ones.
+                                   Clipboard.SetText("ADVANCED0001" & vbCrLf)
+                                   pane.Button2.PerformClick()
                                    pane.btnLoadFields.PerformClick()
                                    pane.cmbReconcileColumns.SelectedItem = "Vendor"
                                    pane.Reconcile.PerformClick()
                                End Sub))
 
-        Assert.Equal({False, True, False}, {ws.Range("A2").Hidden, ws.Range("A3").Hidden, ws.Range("A4").Hidden})
+        Assert.Equal({False, False, False}, {ws.Range("A2").Hidden, ws.Range("A3").Hidden, ws.Range("A4").Hidden})
         Dim marked = pane.dgvReconcileValues.Rows.Cast(Of DataGridViewRow).
             Where(Function(r) r.Cells(0).Style.BackColor = Drawing.Color.LightSalmon).Select(Function(r) r.Cells(0).Value)
         Assert.Equal({"MISSING0001"}, marked)
