@@ -13,7 +13,7 @@ Public Class TaskPane_SSRS
 
 
             'Retrieve an Assembly and declare an instance
-            Dim inst As Object = [Assembly].LoadFile(asmName).CreateInstance(asmName)
+            Dim inst As Object = [Assembly].Load(asmName).CreateInstance(asmName)
 
 
         Catch ex As Exception
