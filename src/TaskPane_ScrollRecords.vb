@@ -89,7 +89,7 @@ Public Class TaskPane_ScrollRecords
                     ColSQL = ColSQL & "WHERE PONUMBER = @KeyCode "
                     ColSQL = ColSQL & "ORDER BY DEX_ROW_ID "
                     If Not ColDef Then
-                        FullSQL = ""
+                        ColSQL = ""
                     End If
                     FullSQL = FullSQL & ColSQL
                     ColDef = False
@@ -344,6 +344,7 @@ Public Class TaskPane_ScrollRecords
     ''' </summary>
     Private Sub CmbEntity_SelectedIndexChanged(sender As Object, e As EventArgs) Handles CmbEntity.SelectedIndexChanged
         DgvLookupRecords.DataBindings.Clear()
+        DgvLookupRecords.DataSource = Nothing
         DgvLookupRecords.Refresh()
         lblFilter1.Text = ""
         lblFilter2.Text = ""
@@ -511,6 +512,7 @@ Public Class TaskPane_ScrollRecords
             DgvLookupRecords.AutoResizeColumns()
 
         Catch ex As Exception
+            MessageBox.Show("Error:" & ex.Message, "FillList")
 
         End Try
     End Sub
@@ -531,6 +533,7 @@ Public Class TaskPane_ScrollRecords
                 lblFilter1.Text = "" : lblFilter2.Text = "" : CmbEntity.SelectedIndex = 0
             End If
             DgvLookupRecords.DataBindings.Clear()
+            DgvLookupRecords.DataSource = Nothing
             DgvLookupRecords.Refresh()
         Catch ex As Exception
 
@@ -720,7 +723,7 @@ Public Class TaskPane_ScrollRecords
         Dim row1 As Microsoft.Office.Interop.Excel.ListRow = list.ListRows.Add()
         list.ListRows(row1.Index).Range.Value2 = New String() {"John", "Doe", "johndoe@example.com", "123-456-7890"}
 
-        list.ListRows(row1.Index).Range.Value2 = New String() {"Jane", "Doe", "janedoe@example.com", "123-456-7890"}
+        list.ListRows(list.ListRows.Add().Index).Range.Value2 = New String() {"Jane", "Doe", "janedoe@example.com", "123-456-7890"}
 
         Dim row2 As Microsoft.Office.Interop.Excel.ListRow = list.ListRows.Add()
         list.ListRows(row2.Index).Range.Value2 = New String() {"Bob", "Smith", "bobsmith@example.com", "123-456-7890"}
