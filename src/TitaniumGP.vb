@@ -552,6 +552,7 @@ Public Class TitaniumGP
             If sConn.State = ConnectionState.Open Then Exit Sub
             ' Both connections are replaced together, so sConnSysDB is rebuilt even when only the
             ' company connection needed it.
+            If sConnSysDB IsNot Nothing Then sConnSysDB.Dispose()
             sConn = Nothing : sConn = New SqlConnection : sConnSysDB = Nothing : sConnSysDB = New SqlConnection
             ' The strings hold only the database, application name, timeout and MARS setting;
             ' server and credentials are passed later through GPOpen. MultipleActiveResultSets
