@@ -95,20 +95,23 @@ Public Class clsUDFunctions
                 ' Trailing spaces are stripped from the value returned.
                 GetGP = RTrim(sn2(0))
             Else
-                GetGP = RTrim(sn2(FieldToRetrieve))
+                GetGP = RTrim(sn2(0))
             End If
         End If
+
+        sn2.Close()
 
         trnGPCalc.Rollback()
 
         sWk = 0
 
-        sn2.Close()
-
         Return GetGP
 
 
 Trap:
+        If Not sn2 Is Nothing Then
+            sn2.Close()
+        End If
         If sWk > 0 Then
             trnGPCalc.Rollback()
         End If
@@ -119,10 +122,11 @@ Trap:
     Public Shared Sub RegisterFunction(ByVal type As Type)
         ' A Programmable subkey under the class's CLSID lets Excel list the class as an automation
         ' add-in.
-        Registry.ClassesRoot.CreateSubKey(GetSubKeyName(type, "Programmable"))
+        Registry.ClassesRoot.CreateSubKey(GetSubKeyName(type, "Programmable")).Close()
         Dim key As RegistryKey = Registry.ClassesRoot.OpenSubKey(GetSubKeyName(type, "InprocServer32"), True)
         ' The default value names the full path of mscoree.dll.
         key.SetValue("", Environment.SystemDirectory & "\mscoree.dll", RegistryValueKind.String)
+        key.Close()
     End Sub
 
     <ComUnregisterFunction()> _
