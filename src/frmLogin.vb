@@ -231,6 +231,7 @@ Public Class frmLogin
                 Else
                     GetServerfromODBC = sODBC
                 End If
+                rkBase.Close()
             End If
         Catch ex As Exception
             GetServerfromODBC = ""
@@ -244,6 +245,9 @@ Public Class frmLogin
         Try
             sRegKey = ""
             Dim rkBase As RegistryKey = Registry.LocalMachine.OpenSubKey("SOFTWARE\WOW6432Node\ODBC\ODBC.INI\" & sODBC)
+            If rkBase Is Nothing Then
+                rkBase = Registry.LocalMachine.OpenSubKey("SOFTWARE\ODBC\ODBC.INI\" & sODBC)
+            End If
 
             GetDatabasefromODBC = ""
             If Not rkBase Is Nothing Then
@@ -260,6 +264,7 @@ Public Class frmLogin
                 Else
                     GetDatabasefromODBC = "DYNAMICS"
                 End If
+                rkBase.Close()
             Else
                 GetDatabasefromODBC = "DYNAMICS"
             End If
@@ -441,7 +446,7 @@ Public Class frmLogin
 
     End Sub
     Public Function PrintCurrentLine(ByVal ex As Exception) As Integer
-        Dim st As New StackTrace(ex)
+        Dim st As New StackTrace(ex, True)
         Dim sf As StackFrame = st.GetFrame(st.FrameCount - 1)
         Return sf.GetFileLineNumber
     End Function
@@ -469,6 +474,7 @@ Public Class frmLogin
 
                     End If
                 Next
+                rkBase.Close()
             Else
                 cmbServer.DropDownStyle = ComboBoxStyle.DropDown
             End If
@@ -490,6 +496,7 @@ Public Class frmLogin
                         cmbServer.Items.Add(arrValue(i))
                     End If
                 Next
+                rkBase.Close()
             Else
                 cmbServer.DropDownStyle = ComboBoxStyle.DropDown
             End If
@@ -530,8 +537,10 @@ Public Class frmLogin
                 SaveSetting("ELRITRO+", "Connection Settings", "RememberCompany", "FALSE")
             End If
             SetConnectionToCompany()
-            HasLoggedIn = True
-            InDialogProcess = False
+            If DialogResult = DialogResult.OK Then
+                HasLoggedIn = True
+                InDialogProcess = False
+            End If
         Catch ex As Exception
             MessageBox.Show("Error connecting company: " & ex.Message, "ELRITRO+ BtnOK2", MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
