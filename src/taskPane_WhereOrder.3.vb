@@ -49,7 +49,7 @@ Partial Public Class taskPane_WhereOrder
             ' first column.
             For i As Integer = 0 To SLDataTypes.GetLength(1) - 1
                 If Not SLDataTypes(0, i) Is Nothing Then
-                    If cmbWO_Field1.SelectedItem.ToString.Trim = SLDataTypes(0, i) Then
+                    If Convert.ToString(cmbWO_Field1.SelectedItem).Trim = SLDataTypes(0, i) Then
                         cmbWO_Field1.Tag = SLDataTypes(1, i).Trim
                         Exit For
                     End If
@@ -104,7 +104,7 @@ Partial Public Class taskPane_WhereOrder
         Try
             For i As Integer = 0 To SLDataTypes.GetLength(1) - 1
                 If Not SLDataTypes(0, i) Is Nothing Then
-                    If cmbWO_Field2.SelectedItem.ToString.Trim = SLDataTypes(0, i) Then
+                    If Convert.ToString(cmbWO_Field2.SelectedItem).Trim = SLDataTypes(0, i) Then
                         cmbWO_Field2.Tag = SLDataTypes(1, i).Trim
                         Exit For
                     End If
@@ -153,7 +153,7 @@ Partial Public Class taskPane_WhereOrder
         Try
             For i As Integer = 0 To SLDataTypes.GetLength(1) - 1
                 If Not SLDataTypes(0, i) Is Nothing Then
-                    If cmbWO_Field3.SelectedItem.ToString.Trim = SLDataTypes(0, i) Then
+                    If Convert.ToString(cmbWO_Field3.SelectedItem).Trim = SLDataTypes(0, i) Then
                         cmbWO_Field3.Tag = SLDataTypes(1, i).Trim
                         Exit For
                     End If
@@ -201,7 +201,7 @@ Partial Public Class taskPane_WhereOrder
         Try
             For i As Integer = 0 To SLDataTypes.GetLength(1) - 1
                 If Not SLDataTypes(0, i) Is Nothing Then
-                    If cmbWO_Field4.SelectedItem.ToString.Trim = SLDataTypes(0, i) Then
+                    If Convert.ToString(cmbWO_Field4.SelectedItem).Trim = SLDataTypes(0, i) Then
                         cmbWO_Field4.Tag = SLDataTypes(1, i).Trim
                         Exit For
                     End If
@@ -272,6 +272,8 @@ Partial Public Class taskPane_WhereOrder
             End If
         Catch oExcp As Exception
 
+        Finally
+            ListBox.Dispose()
         End Try
     End Sub
 
@@ -287,6 +289,8 @@ Partial Public Class taskPane_WhereOrder
             End If
         Catch oExcp As Exception
 
+        Finally
+            ListBox.Dispose()
         End Try
 
     End Sub
@@ -303,6 +307,8 @@ Partial Public Class taskPane_WhereOrder
             End If
         Catch oExcp As Exception
 
+        Finally
+            ListBox.Dispose()
         End Try
     End Sub
 
@@ -318,6 +324,8 @@ Partial Public Class taskPane_WhereOrder
             End If
         Catch oExcp As Exception
 
+        Finally
+            ListBox.Dispose()
         End Try
     End Sub
 

@@ -200,6 +200,8 @@ Partial Public Class taskPane_WhereOrder
             End If
         Catch oExcp As Exception
 
+        Finally
+            ListBox.Dispose()
         End Try
     End Sub
 
