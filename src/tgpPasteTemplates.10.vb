@@ -286,8 +286,8 @@ Partial Class tgpPasteTemplates
     ''' markers.
     ''' </summary>
     Public Shared Sub HtmlToClipBoard(html As String)
-        ' Every exception here is caught and dropped, so callers get no sign of whether the
-        ' clipboard was set.
+        ' Every exception here is passed on to the caller, so a failure to set the clipboard
+        ' is not hidden.
         Try
             ' All offsets are UTF-8 byte counts, not character counts, so non-ASCII text in a
             ' title still lands at the right offset. The same encoding's WebName is written into
@@ -337,11 +337,12 @@ Partial Class tgpPasteTemplates
             If TitaniumGP.ClipboardType = "TEXT" Then
                 Clipboard.SetText(htmlDataString, TextDataFormat.Text)
             Else
-                ' Both branches store the whole string, header lines included, in a text format.
-                Clipboard.SetData(DataFormats.UnicodeText, htmlDataString)
+                ' This branch stores the whole string, header lines included, in the HTML format.
+                Clipboard.SetText(htmlDataString, TextDataFormat.Html)
             End If
 
         Catch ex As Exception
+            Throw
         End Try
     End Sub
 End Class
