@@ -17,7 +17,7 @@ Partial Class tgpPasteTemplates
         Dim cmd As New SqlCommand
         Dim reader As SqlDataReader
 
-        ' Any exception ends the method silently. Because the clipboard has already been cleared,
+        ' Any exception ends the method after showing its message. Because the clipboard has already been cleared,
         ' a failure before HtmlToClipBoard leaves the clipboard empty rather than holding an older
         ' template.
         Try
@@ -462,7 +462,7 @@ Partial Class tgpPasteTemplates
             HtmlToClipBoard(sHtml)
 
         Catch ex As Exception
-
+            MsgBox(ex.Message, MsgBoxStyle.Exclamation)
         End Try
 
     End Sub
