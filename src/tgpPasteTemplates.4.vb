@@ -89,7 +89,7 @@ Partial Friend Class tgpPasteTemplates
             html1 = html1 + "<td width=151 style='border:solid windowtext 1.0pt;background:#FFFFCC'><p align=center><span style='color:black'>Expiration Date</span></p></td>"
             html1 = html1 + "<td width=151 style='border:solid windowtext 1.0pt;background:#FFFFCC'><p align=center><span style='color:black'>Manufacturing Date</span></p></td>"
             html1 = html1 + "<td width=151 style='border:solid windowtext 1.0pt;background:#BDD7EE'><p align=center><span style='color:black'>Autocreate Lot Numbers On The Fly</span></p></td>"
-            html1 = html1 + "<td width=151 style='border:solid windowtext 1.0pt;background:#BDD7EE'><p align=center><span style='color:black'>Bin</span></p></td>"
+            html1 = html1 + "<td width=151 style='border:solid windowtext 1.0pt;background:#D8F6CE'><p align=center><span style='color:black'>Bin</span></p></td>"
             html1 = html1 + "<td width=151 style='border:solid windowtext 1.0pt;background:#BDD7EE'><p align=center><span style='color:black'>Create Bin On The Fly</span></p></td>"
             html1 = html1 + "<td width=151 style='border:solid windowtext 1.0pt;background:#BDD7EE'><p align=center><span style='color:black'>Override Bin Shortage</span></p></td>"
         End If
