@@ -35,6 +35,7 @@ Partial Friend Class tgpPasteTemplates
         ' the same index as its heading, so adding, removing or reordering a heading needs the
         ' same change here. In extended mode there are 65 notes and 65 headings. "(s:N)" marks a
         ' string field limited to N characters.
+        sHTML += "<tr>"
         sHTML += "<td>(s:30)</td>"
         sHTML += "<td>(s:100)</td>"
         sHTML += "<td>(s:15)</td>"
