@@ -88,10 +88,10 @@ Partial Class tgpPasteTemplates
             strRichText = strRichText & "<td></td><td></td><td></td><td></td><td></td><td></td><td></td><td></td>"
             ' Option 5 is listed only when the version string contains "18.3" anywhere. Any
             ' version text holding that substring gets it, and every other version omits it.
-            strRichText = strRichText & "<td><p align=Left><span style='color:black'><font size=1>1=Not a 1099 vendor 2=Dividend 3=Interest 4=Miscellaneous" & IIf(DynamicsGPVersion.Contains("18.3"), "5=NonEmployee Compensation", "") & "</font></p></td>"
+            strRichText = strRichText & "<td><p align=Left><span style='color:black'><font size=1>1=Not a 1099 vendor 2=Dividend 3=Interest 4=Miscellaneous" & IIf(DynamicsGPVersion.Contains("18.3"), " 5=NonEmployee Compensation", "") & "</font></p></td>"
             ' Blank cell above Tax 1099 Box Number.
             strRichText = strRichText & "<td></td>"
-            strRichText = strRichText & "<td><p align=Left><span style='color:black'></font>1=None 2=Origin 3=Destination</font></p></td>"
+            strRichText = strRichText & "<td><p align=Left><span style='color:black'><font size=1>1=None 2=Origin 3=Destination</font></p></td>"
             ' Blank cell above User Language.
             strRichText = strRichText & "<td></td>"
             strRichText = strRichText & "<td><p align=Left><span style='color:black'><font size=1>0=No minimum 1=Percent 2=Amount</font></p></td>"
