@@ -169,8 +169,8 @@ Friend Partial Class tgpPasteTemplates
             strHTMLTable = strHTMLTable & "<td width=151 style='border:solid windowtext 1.0pt;background:#BDD7EE'><p align=center><span style='color:black'>EFT Account Type</span></b></p></td>"
             ' The two EFT date columns close the extended set. They are the last headers, so any
             ' new column added after them also needs a matching hint position.
-            strHTMLTable = strHTMLTable & "<td width=151 style='border:solid windowtext 1.0pt;background:#BDD7EE'><p align=center><span style='color:black'>EFT Prenote Date</span></b></p></td>"
-            strHTMLTable = strHTMLTable & "<td width=151 style='border:solid windowtext 1.0pt;background:#BDD7EE'><p align=center><span style='color:black'>EFT Termination Date</span></b></p></td>"
+            strHTMLTable = strHTMLTable & "<td width=151 style='border:solid windowtext 1.0pt;background:#FFFFCC'><p align=center><span style='color:black'>EFT Prenote Date</span></b></p></td>"
+            strHTMLTable = strHTMLTable & "<td width=151 style='border:solid windowtext 1.0pt;background:#FFFFCC'><p align=center><span style='color:black'>EFT Termination Date</span></b></p></td>"
 
         End If
 
