@@ -41,7 +41,7 @@ Partial Friend Class tgpPasteTemplates
         ' The hint row begins here. Each cell must sit directly above the header it describes.
         ' This first cell is over Batch Number, then Document Type, Doc. Date and Description
         ' follow in turn.
-        html &= "<td><p align=Left><span style='color:black'><font size=1> </font></p></td>"
+        html &= "<tr><td><p align=Left><span style='color:black'><font size=1> </font></p></td>"
         ' The bold "1=Invoice" marks the type most rows will use. The numbers are the codes
         ' entered in the Document Type column.
         html &= "<td><font size=1><b>1=Invoice</b>  2=Finance Charge  3=Miscellaneous Charge  4=Return  5=Credit Memo</font> </td>"
@@ -73,7 +73,7 @@ Partial Friend Class tgpPasteTemplates
         End If
         ' The exchange hints are emitted after the tax-box hint, matching the headers. There, the
         ' exchange columns come after 1099 Box Number and before Discount Amount Available.
-        If TitaniumGP.TemplateIncludeExchangeRate Then
+        If TitaniumGP.TemplateAllFields AndAlso TitaniumGP.TemplateIncludeExchangeRate Then
             ' Fourteen cells for the fourteen exchange-rate headers. The seventh, "0=None
             ' 1=Daily", sits over Rate Expiration, which is the seventh exchange header.
             html &= "<td></td><td></td><td></td><td></td><td></td><td></td><td>0=None 1=Daily</td><td></td><td></td><td></td><td></td><td></td><td></td><td></td>"
