@@ -230,7 +230,6 @@ Partial Friend Class tgpPasteTemplates
             htmlText &= "<td style='text-align: center;font-size: xx-small;' width=151>PO line status: 1=New; 2=Released; 3=Change order; 4=Received; 5=Closed; 6=Cancelled</td>"
             htmlText &= "<td style='text-align: center;font-size: xx-small;' width=151>Comment text; used only if utilizing COMMENT_1 through COMMENT_4 (s:500)</td>"
             htmlText &= "<td style='text-align: center;font-size: xx-small;' width=151>(s:15)</td>"
-            htmlText &= "<td style='text-align: center;font-size: xx-small;' width=151>(s:15)</td>"
             htmlText &= "<td style='text-align: center;font-size: xx-small;' width=151>(s:64)</td>"
             htmlText &= "<td style='text-align: center;font-size: xx-small;' width=151>(s:30)</td>"
             htmlText &= "<td style='text-align: center;font-size: xx-small;' width=151>(s:30)</td>"
