@@ -57,10 +57,10 @@ Partial Friend Class tgpPasteTemplates
         sHTMC = sHTMC & "<td><p align=Left><span style='color:black'><font size=1>Up to 20 Characters</font></p></td>" 'account alias
         sHTMC = sHTMC & "<td><p align=Left><span style='color:black'><font size=1>1=Posting, 2=Unit</font></p></td>" 'ACCTTYPE
         sHTMC = sHTMC & "<td><p align=Left><span style='color:black'><font size=1>Up to 50 Characters</font></p></td>" 'ACTCATEGORY 
-        sHTMC = sHTMC & "<td><p align=Left><span style='color:black'><font size=1>Debit / Credit</font></p></td>" 'ACTNUMST
+        sHTMC = sHTMC & "<td><p align=Left><span style='color:black'><font size=1>Balance / Profit</font></p></td>" 'ACTNUMST
         sHTMC = sHTMC & "<td></td>"
         sHTMC = sHTMC & "<td><p align=Left><span style='color:black'><font size=1>Active/Inactive</font></p></td>" 'ACTIVE
-        sHTMC = sHTMC & "<td><p align=Left><span style='color:black'><font size=1>Balance / Profit</font></p></td>" 'INCLDBAL
+        sHTMC = sHTMC & "<td><p align=Left><span style='color:black'><font size=1>Debit / Credit</font></p></td>" 'INCLDBAL
         sHTMC = sHTMC & "<td><p align=Left><span style='color:black'><font size=2></font></p></td>" 'ALLOWDETAIL
         ' This closes the note row, emits an empty spacer row and opens the next row. The same
         ' sequence separates the description row from the header row in every template.
@@ -211,16 +211,18 @@ Partial Friend Class tgpPasteTemplates
                 sHTMC = sHTMC & "<td width=151 style='border:solid windowtext 1.0pt;border-width: thin;background:#D8F6CE'><p align=center><span style='color:black'>For GP 2018.X</span></p></td>" 'USERDEF2
             End If
         End If
+        If TitaniumGP.TemplateIncludeExchangeRate Then
+            sHTMC = sHTMC & "<td><p align=Left><span style='color:black'><font size=2></font></p></td>"
+            sHTMC = sHTMC & "<td></td><td></td><td></td><td></td><td></td><td></td><td></td><td></td><td></td>"
+            sHTMC = sHTMC & "<td><p align=Left><span style='color:black'><font size=1>0=None 1=Daily</font></p></td>" 'rate calc method
+            sHTMC = sHTMC & "<td></td><td></td><td></td>"
+        End If
         sHTMC = sHTMC & "<td><p align=Left><span style='color:black'><font size=1>Account Number with or without dashes</font></p></td>" 'Account
         ' A blank Debit or Credit is read as zero. The empty cell after this note sits over
         ' Credit, which the same note covers.
         sHTMC = sHTMC & "<td><p align=Left><span style='color:black'><font size=1>Empty = Zero</font></p></td>" 'debit
         sHTMC = sHTMC & "<td></td>" 'credit
         sHTMC = sHTMC & "<td><p align=Left><span style='color:black'><font size=1>Up to 30 characters</font></p></td>" 'distribution reference
-        If TitaniumGP.TemplateIncludeExchangeRate Then
-            sHTMC = sHTMC & "<td><p align=Left><span style='color:black'><font size=2></font></p></td>"
-        End If
-        sHTMC = sHTMC & "<td><p align=Left><span style='color:black'><font size=1>0=None 1=Daily</font></p></td>" 'rate calc method
         sHTMC = sHTMC & "</tr><tr></tr><tr>"
         ' In multi-document mode these columns come first, before the exchange-rate and
         ' distribution columns. With the option off, the header row starts at the exchange-rate
@@ -360,23 +362,23 @@ Partial Friend Class tgpPasteTemplates
             sHTMC = sHTMC & "<td width=151 style='border:solid windowtext 1.0pt;background:#BDD7EE'><p align=center><b><span style='color:black'>Option</span><span style='color:red'>*</span></b></p></td>" 'option 
             sHTMC = sHTMC & "<td width=151 style='border:solid windowtext 1.0pt;background:#BDD7EE'><p align=center><b><span style='color:black'>Transaction Type</span><span style='color:red'>*</span></b></p></td>" 'tran Type
             sHTMC = sHTMC & "<td width=151 style='border:solid windowtext 1.0pt;background:#BDD7EE'><p align=center><b><span style='color:black'>Receipt Type</span></b></p></td>" 'receipt type
-            sHTMC = sHTMC & "<td width=151 style='border:solid windowtext 1.0pt;background:#BDD7EE'><p align=center><b><span style='color:black'>Transaction Date</span></b></p></td>" 'date
-            sHTMC = sHTMC & "<td width=151 style='border:solid windowtext 1.0pt;background:#BDD7EE'><p align=center><b><span style='color:black'>Checkbook Id</span><span style='color:red'>*</span></b></p></td>" 'checkbook
-            sHTMC = sHTMC & "<td width=151 style='border:solid windowtext 1.0pt;background:#BDD7EE'><p align=center><span style='color:black'>Currency Id</span></p></td>" 'currency
-            sHTMC = sHTMC & "<td width=151 style='border:solid windowtext 1.0pt;background:#BDD7EE'><p align=center><span style='color:black'>Transaction Number</span></p></td>" 'tran Number
-            sHTMC = sHTMC & "<td width=151 style='border:solid windowtext 1.0pt;background:#BDD7EE'><p align=center><span style='color:black'>Credit Card Name</span></p></td>" 'credit card
-            sHTMC = sHTMC & "<td width=151 style='border:solid windowtext 1.0pt;background:#BDD7EE'><p align=center><span style='color:black'>Paid To</span></p></td>" 'paid to
-            sHTMC = sHTMC & "<td width=151 style='border:solid windowtext 1.0pt;background:#BDD7EE'><p align=center><span style='color:black'>Description</span></p></td>" 'comment
+            sHTMC = sHTMC & "<td width=151 style='border:solid windowtext 1.0pt;background:#FFFFCC'><p align=center><b><span style='color:black'>Transaction Date</span></b></p></td>" 'date
+            sHTMC = sHTMC & "<td width=151 style='border:solid windowtext 1.0pt;background:#D8F6CE'><p align=center><b><span style='color:black'>Checkbook Id</span><span style='color:red'>*</span></b></p></td>" 'checkbook
+            sHTMC = sHTMC & "<td width=151 style='border:solid windowtext 1.0pt;background:#D8F6CE'><p align=center><span style='color:black'>Currency Id</span></p></td>" 'currency
+            sHTMC = sHTMC & "<td width=151 style='border:solid windowtext 1.0pt;background:#D8F6CE'><p align=center><span style='color:black'>Transaction Number</span></p></td>" 'tran Number
+            sHTMC = sHTMC & "<td width=151 style='border:solid windowtext 1.0pt;background:#D8F6CE'><p align=center><span style='color:black'>Credit Card Name</span></p></td>" 'credit card
+            sHTMC = sHTMC & "<td width=151 style='border:solid windowtext 1.0pt;background:#D8F6CE'><p align=center><span style='color:black'>Paid To</span></p></td>" 'paid to
+            sHTMC = sHTMC & "<td width=151 style='border:solid windowtext 1.0pt;background:#D8F6CE'><p align=center><span style='color:black'>Description</span></p></td>" 'comment
             sHTMC = sHTMC & "<td width=151 style='border:solid windowtext 1.0pt;background:#BDD7EE'><p align=center><span style='color:black'>Transaction Amount</span></p></td>" 'tran amount
-            sHTMC = sHTMC & "<td width=151 style='border:solid windowtext 1.0pt;background:#BDD7EE'><p align=center><span style='color:black'>Gl Posting Date</span></p></td>" 'GL Post date
-            sHTMC = sHTMC & "<td width=151 style='border:solid windowtext 1.0pt;background:#BDD7EE'><p align=center><span style='color:black'>Gl Batch Number</span></p></td>" 'GL Batch Number
+            sHTMC = sHTMC & "<td width=151 style='border:solid windowtext 1.0pt;background:#FFFFCC'><p align=center><span style='color:black'>Gl Posting Date</span></p></td>" 'GL Post date
+            sHTMC = sHTMC & "<td width=151 style='border:solid windowtext 1.0pt;background:#D8F6CE'><p align=center><span style='color:black'>Gl Batch Number</span></p></td>" 'GL Batch Number
         End If
         ' The distribution columns are always present. Account, Debit and Credit are marked
         ' required.
-        sHTMC = sHTMC & "<td width=151 style='border:solid windowtext 1.0pt;background:#BDD7EE'><p align=center><b><span style='color:black'>Account</span><span style='color:red'>*</span></b></p></td>" 'account
+        sHTMC = sHTMC & "<td width=151 style='border:solid windowtext 1.0pt;background:#D8F6CE'><p align=center><b><span style='color:black'>Account</span><span style='color:red'>*</span></b></p></td>" 'account
         sHTMC = sHTMC & "<td width=151 style='border:solid windowtext 1.0pt;background:#BDD7EE'><p align=center><b><span style='color:black'>Debit</span><span style='color:red'>*</span></b></p></td>" 'debits
         sHTMC = sHTMC & "<td width=151 style='border:solid windowtext 1.0pt;background:#BDD7EE'><p align=center><b><span style='color:black'>Credit</span><span style='color:red'>*</span></b></p></td>" 'credits
-        sHTMC = sHTMC & "<td width=151 style='border:solid windowtext 1.0pt;background:#BDD7EE'><p align=center><span style='color:black'>Reference</span></p></td>" 'distribution reference
+        sHTMC = sHTMC & "<td width=151 style='border:solid windowtext 1.0pt;background:#D8F6CE'><p align=center><span style='color:black'>Reference</span></p></td>" 'distribution reference
         sHTMC = sHTMC & "</tr></table></body>"
         HtmlToClipBoard(sHTMC)
 
