@@ -2,7 +2,7 @@ Option Strict Off
 Option Explicit On
 
 ''' <summary>
-''' Contract of CreateSubscriptionSoapClient (Reference.2.vb). Each operation's Action and message
+''' Contract of CreateSubscriptionSoapClient. Each operation's Action and message
 ''' namespace are those of its request body: service.example for the first four, the other
 ''' namespace for the last four.
 ''' </summary>

@@ -2,7 +2,7 @@ Option Strict Off
 Option Explicit On
 
 ''' <summary>
-''' Message wrappers of the EmailFunctionsSoap contract (Reference.3.vb). Each Body is one element
+''' Message wrappers of the EmailFunctionsSoap contract. Each Body is one element
 ''' named after the operation, in the service namespace.
 ''' </summary>
 <System.Diagnostics.DebuggerStepThroughAttribute(),  _

@@ -1,4 +1,0 @@
-Partial Class taskPane_WhereOrder
-    Inherits System.Windows.Forms.UserControl
-
-End Class
