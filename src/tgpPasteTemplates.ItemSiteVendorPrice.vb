@@ -333,7 +333,7 @@ Partial Class tgpPasteTemplates
                     startFrag,
                     endFrag) & htmlBegin & html & htmlEnd
             ' Only the exact value "TEXT" takes this branch. Any other value, including Nothing,
-            ' goes to SetData.
+            ' goes to the HTML format.
             If TitaniumGP.ClipboardType = "TEXT" Then
                 Clipboard.SetText(htmlDataString, TextDataFormat.Text)
             Else
