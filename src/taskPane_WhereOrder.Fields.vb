@@ -262,18 +262,18 @@ Partial Public Class taskPane_WhereOrder
     ''' Nothing, which the mapping turns into an empty name.
     ''' </summary>
     Private Sub btnFind1_2_Click(sender As System.Object, e As System.EventArgs) Handles btnFind1_2.Click
-        Dim ListBox As New frmListLookup
+        Dim ListLookup As New frmListLookup
         Try
-            ListBox.lmTable = ConvertColumnToLookup(CType(cmbWO_Field1.SelectedItem, String))
+            ListLookup.lmTable = ConvertColumnToLookup(CType(cmbWO_Field1.SelectedItem, String))
             ' ShowDialog blocks until the list closes. Only OK copies the first selected value,
             ' and only into the second value box; any other result leaves that box unchanged.
-            If ListBox.ShowDialog = Windows.Forms.DialogResult.OK Then
-                txtFilter1_2.Text = ListBox.SelectedValue1
+            If ListLookup.ShowDialog = Windows.Forms.DialogResult.OK Then
+                txtFilter1_2.Text = ListLookup.SelectedValue1
             End If
         Catch oExcp As Exception
 
         Finally
-            ListBox.Dispose()
+            ListLookup.Dispose()
         End Try
     End Sub
 
@@ -281,16 +281,16 @@ Partial Public Class taskPane_WhereOrder
     ''' Same lookup as row 1, for field 2 and its second value box.
     ''' </summary>
     Private Sub btnFind2_2_Click(sender As System.Object, e As System.EventArgs) Handles btnFind2_2.Click
-        Dim ListBox As New frmListLookup
+        Dim ListLookup As New frmListLookup
         Try
-            ListBox.lmTable = ConvertColumnToLookup(CType(cmbWO_Field2.SelectedItem, String))
-            If ListBox.ShowDialog = Windows.Forms.DialogResult.OK Then
-                txtFilter2_2.Text = ListBox.SelectedValue1
+            ListLookup.lmTable = ConvertColumnToLookup(CType(cmbWO_Field2.SelectedItem, String))
+            If ListLookup.ShowDialog = Windows.Forms.DialogResult.OK Then
+                txtFilter2_2.Text = ListLookup.SelectedValue1
             End If
         Catch oExcp As Exception
 
         Finally
-            ListBox.Dispose()
+            ListLookup.Dispose()
         End Try
 
     End Sub
@@ -299,16 +299,16 @@ Partial Public Class taskPane_WhereOrder
     ''' Same lookup as row 1, for field 3 and its second value box.
     ''' </summary>
     Private Sub btnFind3_2_Click(sender As System.Object, e As System.EventArgs) Handles btnFind3_2.Click
-        Dim ListBox As New frmListLookup
+        Dim ListLookup As New frmListLookup
         Try
-            ListBox.lmTable = ConvertColumnToLookup(CType(cmbWO_Field3.SelectedItem, String))
-            If ListBox.ShowDialog = Windows.Forms.DialogResult.OK Then
-                txtFilter3_2.Text = ListBox.SelectedValue1
+            ListLookup.lmTable = ConvertColumnToLookup(CType(cmbWO_Field3.SelectedItem, String))
+            If ListLookup.ShowDialog = Windows.Forms.DialogResult.OK Then
+                txtFilter3_2.Text = ListLookup.SelectedValue1
             End If
         Catch oExcp As Exception
 
         Finally
-            ListBox.Dispose()
+            ListLookup.Dispose()
         End Try
     End Sub
 
@@ -316,16 +316,16 @@ Partial Public Class taskPane_WhereOrder
     ''' Same lookup as row 1, for field 4 and its second value box.
     ''' </summary>
     Private Sub btnFind4_2_Click(sender As System.Object, e As System.EventArgs) Handles btnFind4_2.Click
-        Dim ListBox As New frmListLookup
+        Dim ListLookup As New frmListLookup
         Try
-            ListBox.lmTable = ConvertColumnToLookup(CType(cmbWO_Field4.SelectedItem, String))
-            If ListBox.ShowDialog = Windows.Forms.DialogResult.OK Then
-                txtFilter4_2.Text = ListBox.SelectedValue1
+            ListLookup.lmTable = ConvertColumnToLookup(CType(cmbWO_Field4.SelectedItem, String))
+            If ListLookup.ShowDialog = Windows.Forms.DialogResult.OK Then
+                txtFilter4_2.Text = ListLookup.SelectedValue1
             End If
         Catch oExcp As Exception
 
         Finally
-            ListBox.Dispose()
+            ListLookup.Dispose()
         End Try
     End Sub
 

@@ -192,16 +192,16 @@ Partial Public Class taskPane_WhereOrder
     ''' <summary>Opens the lookup list for the table mapped from the row's field; OK puts the pick into the row's first value box.</summary>
     Private Sub btnFind_Click(sender As Object, e As EventArgs) Handles btnFind1.Click, btnFind2.Click, btnFind3.Click, btnFind4.Click
         Dim n As String = sender.Name.Substring(7)
-        Dim ListBox As New frmListLookup
+        Dim ListLookup As New frmListLookup
         Try
-            ListBox.lmTable = ConvertColumnToLookup(CType(CType(GroupBox1.Controls("cmbWO_Field" & n), ComboBox).SelectedItem, String))
-            If ListBox.ShowDialog = Windows.Forms.DialogResult.OK Then
-                Controls.Find("txtFilter" & n, True)(0).Text = ListBox.SelectedValue1
+            ListLookup.lmTable = ConvertColumnToLookup(CType(CType(GroupBox1.Controls("cmbWO_Field" & n), ComboBox).SelectedItem, String))
+            If ListLookup.ShowDialog = Windows.Forms.DialogResult.OK Then
+                Controls.Find("txtFilter" & n, True)(0).Text = ListLookup.SelectedValue1
             End If
         Catch oExcp As Exception
 
         Finally
-            ListBox.Dispose()
+            ListLookup.Dispose()
         End Try
     End Sub
 
