@@ -247,7 +247,6 @@ Public Class TaskPane_Reconciliation
                     End If
                 End If
             Next
-            searchColumnIndex = searchColumnIndex
 
         Catch exc As Exception
             MessageBox.Show("Error:" & exc.Message, "btnLoadFields_Click")

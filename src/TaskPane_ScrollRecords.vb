@@ -220,9 +220,6 @@ Public Class TaskPane_ScrollRecords
 
                     For Each wrkName As Microsoft.Office.Interop.Excel.Name In activeWS.Names
                         ColumnName = wrkName.Name.Replace(activeWS.Name.Trim & "!", "")
-                        If ColumnName.Contains("PromisedShipDate") Then
-                            ColumnName = ColumnName
-                        End If
                         If TGPDataReader.GetName(i) = ColumnName Then
 
                             Dim physAddressRng As Microsoft.Office.Interop.Excel.Name
@@ -261,9 +258,6 @@ Public Class TaskPane_ScrollRecords
 
                         For Each wrkName As Microsoft.Office.Interop.Excel.Name In activeWS.Names
                             ColumnName = wrkName.Name.Replace(activeWS.Name.Trim & "!", "")
-                            If ColumnName.Contains("PromisedShipDate") Then
-                                ColumnName = ColumnName
-                            End If
                             If TGPDataReader.GetName(i) = ColumnName Then
 
                                 cParam = activeWS.Range(TGPDataReader.GetName(i)).Cells

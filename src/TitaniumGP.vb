@@ -601,7 +601,6 @@ Public Class TitaniumGP
                 TGP_GlobalGPConnVersion = sMessage
                 sMessage = "GP Server connection open: " & sMessage
             Else
-                sMessage = sMessage
                 ' On failure the status is written with SaveSetting to the current user's registry
                 ' under "TGP+" / "Connection Settings" / "Logging", so it can still be read after
                 ' the session ends.

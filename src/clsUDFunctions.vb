@@ -23,7 +23,7 @@ Public Class clsUDFunctions
 
 
     Public Function GetColumnValue() As Double
-        Return Convert.ToDouble(2)
+        Return 2
     End Function
 
     Public Function GetGreeting() As String
