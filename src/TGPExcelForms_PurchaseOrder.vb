@@ -293,7 +293,7 @@ Public Class TGPFormulas
     <ComRegisterFunction()>
     Public Shared Sub RegisterFunction(ByVal type As Type)
         ' Dermine the location in the registry that contains the control guid
-        Microsoft.Win32.Registry.ClassesRoot.CreateSubKey(GetSubkeyName(type))
+        Microsoft.Win32.Registry.ClassesRoot.CreateSubKey(GetSubkeyName(type)).Close()
     End Sub
 
     <ComUnregisterFunction()>
