@@ -307,9 +307,9 @@ Partial Public Class RibTitaniumGP
     Private Sub BtnValidate_Click(sender As Object, e As RibbonControlEventArgs) Handles BtnVerify.Click
         Try
             Dim r As Excel.Range = CType(CType(Globals.ThisAddIn.Application.ActiveSheet, Excel.Worksheet).Cells.Application.Selection, Excel.Range)
-            Dim V As String = DdValidateEntity.SelectedItem.ToString
+            Dim V As String = DdValidateEntity.SelectedItem.Label
             If V Is Nothing Then V = "All"
-            VerifyRange(r, If(V <> "All", DdValidateEntity.SelectedItem.ToString, ""))
+            VerifyRange(r, If(V <> "All", DdValidateEntity.SelectedItem.Label, ""))
             SetupTaskPanes("TGPTASKPANE_VERIFY", "OPEN")
             uTaskPaneVerify.TaskPane_Verify_Refresh()
         Catch ex As Exception

@@ -248,10 +248,6 @@ Namespace Microsoft.Office.Tools.Ribbon
         Public Property Label As String
         Public Property OfficeImageId As String
         Public Property Image As System.Drawing.Image
-
-        Public Overrides Function ToString() As String
-            Return Label
-        End Function
     End Class
 
 End Namespace
