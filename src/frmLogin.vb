@@ -167,7 +167,7 @@ Public Class frmLogin
                 SaveSetting("ELRITRO+", "Connection Settings", "SystemDatabase", TGPSystemDatabase.ToString)
                 If chkRememberUIDandPWD.Checked = True Then
                     SaveSetting("ELRITRO+", "Connection Settings", "UserID", txtUserName.Text)
-                    SaveSetting("ELRITRO+", "Connection Settings", "Password", txtPassword.Text)
+                    SaveSetting("ELRITRO+", "Connection Settings", "Password", Convert.ToBase64String(System.Security.Cryptography.ProtectedData.Protect(System.Text.Encoding.Unicode.GetBytes(txtPassword.Text), Nothing, System.Security.Cryptography.DataProtectionScope.CurrentUser)))
                 Else
                     SaveSetting("ELRITRO+", "Connection Settings", "UserID", "")
                     SaveSetting("ELRITRO+", "Connection Settings", "Password", "")

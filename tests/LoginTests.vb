@@ -25,9 +25,13 @@ Public Class LoginTests
     <Fact>
     Public Sub Step1ListsTheSeededCompanies()
         Dim f = StartLogin()
+        f.chkRememberUIDandPWD.Checked = True
         Answering(DialogResult.OK, Sub() f.btnOk.PerformClick())
         Assert.Equal({"Fabrikam, Inc."}, CompanyNames(f))
         Assert.Equal("DYNAMICS", TitaniumGP.TGPSystemDatabase)
+        ' The remembered password is kept protected for this user, not as typed.
+        Dim saved = Convert.FromBase64String(GetSetting("ELRITRO+", "Connection Settings", "Password", ""))
+        Assert.Equal("pass", Text.Encoding.Unicode.GetString(Security.Cryptography.ProtectedData.Unprotect(saved, Nothing, Security.Cryptography.DataProtectionScope.CurrentUser)))
         f.Close()
     End Sub
 
