@@ -88,15 +88,17 @@ Partial Public Class RibTitaniumGP
         Catch ex As Exception
         End Try
     End Sub
+    ' The mapping stays open, so another process can read it, until the next call replaces it.
+    Private ConnectionInfoMap As System.IO.MemoryMappedFiles.MemoryMappedFile
     Friend Sub PrepareMemoryFile()
         Dim MemoryMapName As String = "ELRITRO" & Process.GetCurrentProcess.SessionId.ToString.Trim & System.Net.Dns.GetHostName.Trim & "ELRITRO"
-        Dim databuff() As Byte = System.Text.Encoding.ASCII.GetBytes("|" & SQLServerName & "|" & TGP_GlobalIntercompanyID & "|" & TGP_GlobalUserID & "|" & TGP_GlobalSQLPassword & "|" & TGPSystemDatabase & "|")
+        Dim databuff() As Byte = System.Text.Encoding.ASCII.GetBytes(TGPFunctions.EncDataELRITROInstruction("|" & SQLServerName & "|" & TGP_GlobalIntercompanyID & "|" & TGP_GlobalUserID & "|" & TGP_GlobalSQLPassword & "|" & TGPSystemDatabase & "|"))
         Try
-            Using mmf = System.IO.MemoryMappedFiles.MemoryMappedFile.CreateNew(MemoryMapName, databuff.Length)
-                ' Create a view accessor
-                Using accessor = mmf.CreateViewAccessor()
-                    accessor.WriteArray(0, databuff, 0, databuff.Length)
-                End Using
+            ConnectionInfoMap?.Dispose()
+            ConnectionInfoMap = System.IO.MemoryMappedFiles.MemoryMappedFile.CreateNew(MemoryMapName, databuff.Length)
+            ' Create a view accessor
+            Using accessor = ConnectionInfoMap.CreateViewAccessor()
+                accessor.WriteArray(0, databuff, 0, databuff.Length)
             End Using
         Catch ex As Exception
             MessageBox.Show("Error creating MemoryMappedFile: " & ex.Message)

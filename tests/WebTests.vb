@@ -111,6 +111,11 @@ Public Class WebTests
             Assert.Equal(TGPFunctions.EncDataELRITROInstruction("|127.0.0.1," & Port & "|THREE|sa|pass|DYNAMICS|"), line)
         End Using
         TitaniumGP.TGP_GlobalIntercompanyID = "TWO"
+        ' The shared memory block holds the same message as the pipe, and stays readable after the call.
+        Globals.Ribbons.Ribbon1.PrepareMemoryFile()
+        Using map = IO.MemoryMappedFiles.MemoryMappedFile.OpenExisting("ELRITRO" & Process.GetCurrentProcess.SessionId & Net.Dns.GetHostName & "ELRITRO"), view = map.CreateViewStream()
+            Assert.Equal(TGPFunctions.EncDataELRITROInstruction("|" & TitaniumGP.SQLServerName & "|TWO|sa|pass|DYNAMICS|"), New IO.StreamReader(view).ReadToEnd().TrimEnd(ChrW(0)))
+        End Using
         Dim feed = CType(GetType(RibTitaniumGP).GetField("serverThread", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(Globals.Ribbons.Ribbon1), Threading.Thread)
         Assert.True(feed.IsBackground)
     End Sub
