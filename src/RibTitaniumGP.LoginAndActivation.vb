@@ -125,6 +125,7 @@ Partial Public Class RibTitaniumGP
                 rb_GP_btnLogin.Label = "Disconnected (" & TGP_GlobalUserID & ")"
                 Activated = False
                 DeActivateRibbon()
+                Exit Sub
             Else
                 rb_GP_btnLogin.Label = "Logged as: " & TGP_GlobalIntercompanyID & " (" & TGP_GlobalUserID & ")"
             End If
