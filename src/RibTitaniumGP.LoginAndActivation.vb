@@ -154,7 +154,7 @@ Partial Public Class RibTitaniumGP
 
             RbGrp_Settings.Visible = True
 
-            If LastConfigCheck.AddSeconds(60) > Now() Then
+            If LastConfigCheck.AddSeconds(60) < Now() Then
                 GetGPConfig()
                 LastConfigCheck = Now()
             End If
